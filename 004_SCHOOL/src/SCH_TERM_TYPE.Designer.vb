@@ -1,0 +1,514 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class SCH_TERM_TYPE
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(SCH_TERM_TYPE))
+        Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Me.MAIN = New System.Windows.Forms.MenuStrip()
+        Me.M_NEW = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_SAVE = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_DUP = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_DELETE = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_IMPORT = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_EXPORT = New System.Windows.Forms.ToolStripMenuItem()
+        Me.M_ATTACH = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MS_CLOSE = New System.Windows.Forms.ToolStripMenuItem()
+        Me.T_ID = New System.Windows.Forms.TextBox()
+        Me.L_Id = New System.Windows.Forms.Label()
+        Me.L_Name = New System.Windows.Forms.Label()
+        Me.T_NAME = New System.Windows.Forms.TextBox()
+        Me.K_INA = New System.Windows.Forms.CheckBox()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.MAIN_1 = New System.Windows.Forms.MenuStrip()
+        Me.B_L = New System.Windows.Forms.ToolStripMenuItem()
+        Me.B_N = New System.Windows.Forms.ToolStripMenuItem()
+        Me.T_Page = New System.Windows.Forms.ToolStripTextBox()
+        Me.B_P = New System.Windows.Forms.ToolStripMenuItem()
+        Me.B_F = New System.Windows.Forms.ToolStripMenuItem()
+        Me.L_Page = New System.Windows.Forms.ToolStripMenuItem()
+        Me.L_DESC = New System.Windows.Forms.Label()
+        Me.T_DESC = New System.Windows.Forms.TextBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.L_NoD = New System.Windows.Forms.Label()
+        Me.T_NUM_DAY = New System.Windows.Forms.TextBox()
+        Me.DGV = New CustomClass.CustomDataGridView()
+        Me.L_NoT = New System.Windows.Forms.Label()
+        Me.T_NUM_TERM = New System.Windows.Forms.TextBox()
+        Me.L_PERIOD = New System.Windows.Forms.Label()
+        Me.COM_PERIOD = New System.Windows.Forms.ComboBox()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.MAIN.SuspendLayout()
+        Me.MAIN_1.SuspendLayout()
+        CType(Me.DGV, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'MAIN
+        '
+        Me.MAIN.AllowMerge = False
+        Me.MAIN.BackColor = System.Drawing.SystemColors.ActiveCaption
+        Me.MAIN.Font = New System.Drawing.Font("Segoe UI Semibold", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.MAIN.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.M_NEW, Me.M_SAVE, Me.M_DUP, Me.M_DELETE, Me.M_IMPORT, Me.M_EXPORT, Me.M_ATTACH, Me.MS_CLOSE})
+        Me.MAIN.Location = New System.Drawing.Point(0, 0)
+        Me.MAIN.Name = "MAIN"
+        Me.MAIN.Size = New System.Drawing.Size(844, 24)
+        Me.MAIN.TabIndex = 0
+        '
+        'M_NEW
+        '
+        Me.M_NEW.Name = "M_NEW"
+        Me.M_NEW.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.N), System.Windows.Forms.Keys)
+        Me.M_NEW.Size = New System.Drawing.Size(43, 20)
+        Me.M_NEW.Text = "New"
+        '
+        'M_SAVE
+        '
+        Me.M_SAVE.Name = "M_SAVE"
+        Me.M_SAVE.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.S), System.Windows.Forms.Keys)
+        Me.M_SAVE.Size = New System.Drawing.Size(44, 20)
+        Me.M_SAVE.Text = "Save"
+        '
+        'M_DUP
+        '
+        Me.M_DUP.Name = "M_DUP"
+        Me.M_DUP.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.D), System.Windows.Forms.Keys)
+        Me.M_DUP.Size = New System.Drawing.Size(46, 20)
+        Me.M_DUP.Text = "Copy"
+        '
+        'M_DELETE
+        '
+        Me.M_DELETE.Name = "M_DELETE"
+        Me.M_DELETE.Size = New System.Drawing.Size(53, 20)
+        Me.M_DELETE.Text = "Delete"
+        '
+        'M_IMPORT
+        '
+        Me.M_IMPORT.Name = "M_IMPORT"
+        Me.M_IMPORT.Size = New System.Drawing.Size(56, 20)
+        Me.M_IMPORT.Text = "Import"
+        '
+        'M_EXPORT
+        '
+        Me.M_EXPORT.Name = "M_EXPORT"
+        Me.M_EXPORT.Size = New System.Drawing.Size(53, 20)
+        Me.M_EXPORT.Text = "Export"
+        '
+        'M_ATTACH
+        '
+        Me.M_ATTACH.Name = "M_ATTACH"
+        Me.M_ATTACH.Size = New System.Drawing.Size(87, 20)
+        Me.M_ATTACH.Text = "Attachments"
+        '
+        'MS_CLOSE
+        '
+        Me.MS_CLOSE.Name = "MS_CLOSE"
+        Me.MS_CLOSE.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Q), System.Windows.Forms.Keys)
+        Me.MS_CLOSE.Size = New System.Drawing.Size(47, 20)
+        Me.MS_CLOSE.Text = "Close"
+        '
+        'T_ID
+        '
+        Me.T_ID.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_ID.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_ID.Location = New System.Drawing.Point(148, 34)
+        Me.T_ID.MaxLength = 100
+        Me.T_ID.Name = "T_ID"
+        Me.T_ID.Size = New System.Drawing.Size(518, 23)
+        Me.T_ID.TabIndex = 3
+        '
+        'L_Id
+        '
+        Me.L_Id.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_Id.Location = New System.Drawing.Point(12, 34)
+        Me.L_Id.Name = "L_Id"
+        Me.L_Id.Size = New System.Drawing.Size(130, 23)
+        Me.L_Id.TabIndex = 1
+        Me.L_Id.Text = "Term Type Code"
+        Me.L_Id.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'L_Name
+        '
+        Me.L_Name.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_Name.Location = New System.Drawing.Point(12, 63)
+        Me.L_Name.Name = "L_Name"
+        Me.L_Name.Size = New System.Drawing.Size(130, 23)
+        Me.L_Name.TabIndex = 5
+        Me.L_Name.Text = "Term Type Name"
+        Me.L_Name.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'T_NAME
+        '
+        Me.T_NAME.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_NAME.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_NAME.Location = New System.Drawing.Point(148, 63)
+        Me.T_NAME.MaxLength = 250
+        Me.T_NAME.Name = "T_NAME"
+        Me.T_NAME.Size = New System.Drawing.Size(684, 23)
+        Me.T_NAME.TabIndex = 7
+        '
+        'K_INA
+        '
+        Me.K_INA.AutoSize = True
+        Me.K_INA.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.K_INA.Location = New System.Drawing.Point(148, 208)
+        Me.K_INA.Name = "K_INA"
+        Me.K_INA.Size = New System.Drawing.Size(67, 19)
+        Me.K_INA.TabIndex = 18
+        Me.K_INA.Text = "Inactive"
+        Me.K_INA.UseVisualStyleBackColor = True
+        '
+        'Label4
+        '
+        Me.Label4.BackColor = System.Drawing.Color.Red
+        Me.Label4.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label4.Location = New System.Drawing.Point(148, 34)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(2, 23)
+        Me.Label4.TabIndex = 2
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'MAIN_1
+        '
+        Me.MAIN_1.AllowMerge = False
+        Me.MAIN_1.AutoSize = False
+        Me.MAIN_1.BackColor = System.Drawing.SystemColors.Control
+        Me.MAIN_1.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.MAIN_1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.B_L, Me.B_N, Me.T_Page, Me.B_P, Me.B_F, Me.L_Page})
+        Me.MAIN_1.Location = New System.Drawing.Point(0, 534)
+        Me.MAIN_1.Name = "MAIN_1"
+        Me.MAIN_1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.MAIN_1.Size = New System.Drawing.Size(844, 27)
+        Me.MAIN_1.TabIndex = 20
+        '
+        'B_L
+        '
+        Me.B_L.Image = CType(resources.GetObject("B_L.Image"), System.Drawing.Image)
+        Me.B_L.Margin = New System.Windows.Forms.Padding(0, 0, 10, 0)
+        Me.B_L.Name = "B_L"
+        Me.B_L.Padding = New System.Windows.Forms.Padding(0)
+        Me.B_L.Size = New System.Drawing.Size(20, 23)
+        '
+        'B_N
+        '
+        Me.B_N.Image = CType(resources.GetObject("B_N.Image"), System.Drawing.Image)
+        Me.B_N.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.B_N.Name = "B_N"
+        Me.B_N.Padding = New System.Windows.Forms.Padding(0)
+        Me.B_N.ShowShortcutKeys = False
+        Me.B_N.Size = New System.Drawing.Size(20, 23)
+        '
+        'T_Page
+        '
+        Me.T_Page.AutoSize = False
+        Me.T_Page.BackColor = System.Drawing.Color.White
+        Me.T_Page.Name = "T_Page"
+        Me.T_Page.ReadOnly = True
+        Me.T_Page.Size = New System.Drawing.Size(50, 23)
+        Me.T_Page.TextBoxTextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        '
+        'B_P
+        '
+        Me.B_P.Image = CType(resources.GetObject("B_P.Image"), System.Drawing.Image)
+        Me.B_P.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.B_P.Name = "B_P"
+        Me.B_P.Padding = New System.Windows.Forms.Padding(0)
+        Me.B_P.ShowShortcutKeys = False
+        Me.B_P.Size = New System.Drawing.Size(20, 23)
+        '
+        'B_F
+        '
+        Me.B_F.Image = CType(resources.GetObject("B_F.Image"), System.Drawing.Image)
+        Me.B_F.Name = "B_F"
+        Me.B_F.Padding = New System.Windows.Forms.Padding(0)
+        Me.B_F.Size = New System.Drawing.Size(20, 23)
+        '
+        'L_Page
+        '
+        Me.L_Page.AutoToolTip = True
+        Me.L_Page.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.L_Page.Name = "L_Page"
+        Me.L_Page.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.L_Page.Size = New System.Drawing.Size(123, 23)
+        Me.L_Page.Text = "No record in page 1"
+        '
+        'L_DESC
+        '
+        Me.L_DESC.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_DESC.Location = New System.Drawing.Point(12, 150)
+        Me.L_DESC.Name = "L_DESC"
+        Me.L_DESC.Size = New System.Drawing.Size(130, 23)
+        Me.L_DESC.TabIndex = 14
+        Me.L_DESC.Text = "Description"
+        Me.L_DESC.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'T_DESC
+        '
+        Me.T_DESC.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_DESC.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_DESC.Location = New System.Drawing.Point(148, 150)
+        Me.T_DESC.MaxLength = 2000
+        Me.T_DESC.Name = "T_DESC"
+        Me.T_DESC.Size = New System.Drawing.Size(684, 23)
+        Me.T_DESC.TabIndex = 15
+        '
+        'Label1
+        '
+        Me.Label1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label1.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label1.Location = New System.Drawing.Point(672, 34)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(160, 23)
+        Me.Label1.TabIndex = 4
+        Me.Label1.Text = "Recommend: 3 Characters"
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label2
+        '
+        Me.Label2.BackColor = System.Drawing.Color.Red
+        Me.Label2.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label2.Location = New System.Drawing.Point(148, 63)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(2, 23)
+        Me.Label2.TabIndex = 6
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'L_NoD
+        '
+        Me.L_NoD.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_NoD.Location = New System.Drawing.Point(12, 92)
+        Me.L_NoD.Name = "L_NoD"
+        Me.L_NoD.Size = New System.Drawing.Size(130, 23)
+        Me.L_NoD.TabIndex = 8
+        Me.L_NoD.Text = "Number of Day"
+        Me.L_NoD.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'T_NUM_DAY
+        '
+        Me.T_NUM_DAY.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_NUM_DAY.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_NUM_DAY.Location = New System.Drawing.Point(148, 92)
+        Me.T_NUM_DAY.MaxLength = 2000
+        Me.T_NUM_DAY.Name = "T_NUM_DAY"
+        Me.T_NUM_DAY.Size = New System.Drawing.Size(684, 23)
+        Me.T_NUM_DAY.TabIndex = 10
+        '
+        'DGV
+        '
+        Me.DGV.AllowUserToAddRows = False
+        Me.DGV.AllowUserToDeleteRows = False
+        Me.DGV.AllowUserToResizeRows = False
+        Me.DGV.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.DGV.BackgroundColor = System.Drawing.Color.White
+        Me.DGV.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.DGV.ColumnHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.None
+        DataGridViewCellStyle1.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle1.Font = New System.Drawing.Font("Khmer UI", 8.25!)
+        Me.DGV.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle1
+        Me.DGV.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+        DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle2.BackColor = System.Drawing.SystemColors.Window
+        DataGridViewCellStyle2.Font = New System.Drawing.Font("Khmer UI", 8.25!)
+        DataGridViewCellStyle2.ForeColor = System.Drawing.SystemColors.ControlText
+        DataGridViewCellStyle2.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle2.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.DGV.DefaultCellStyle = DataGridViewCellStyle2
+        Me.DGV.GridColor = System.Drawing.SystemColors.Control
+        Me.DGV.IsDisplayRowNumber = True
+        Me.DGV.IsNumberDoubleFormatIndex = New String(-1) {}
+        Me.DGV.IsNumberDoubleIndex = New Integer(-1) {}
+        Me.DGV.IsNumberIntegerFormatIndex = New String(-1) {}
+        Me.DGV.IsNumberIntegerIndex = New Integer(-1) {}
+        Me.DGV.Location = New System.Drawing.Point(12, 233)
+        Me.DGV.MultiSelect = False
+        Me.DGV.Name = "DGV"
+        Me.DGV.RowHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.None
+        DataGridViewCellStyle3.Font = New System.Drawing.Font("Khmer UI", 8.25!)
+        DataGridViewCellStyle3.Padding = New System.Windows.Forms.Padding(4)
+        Me.DGV.RowHeadersDefaultCellStyle = DataGridViewCellStyle3
+        Me.DGV.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        Me.DGV.RowTemplate.Height = 23
+        Me.DGV.ShowButtonImage = CType(resources.GetObject("DGV.ShowButtonImage"), System.Drawing.Image)
+        Me.DGV.ShowButtonIndex = New Integer(-1) {}
+        Me.DGV.ShowEditingIcon = False
+        Me.DGV.Size = New System.Drawing.Size(820, 301)
+        Me.DGV.TabIndex = 19
+        '
+        'L_NoT
+        '
+        Me.L_NoT.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_NoT.Location = New System.Drawing.Point(12, 121)
+        Me.L_NoT.Name = "L_NoT"
+        Me.L_NoT.Size = New System.Drawing.Size(130, 23)
+        Me.L_NoT.TabIndex = 11
+        Me.L_NoT.Text = "Number of Term"
+        Me.L_NoT.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'T_NUM_TERM
+        '
+        Me.T_NUM_TERM.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.T_NUM_TERM.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.T_NUM_TERM.Location = New System.Drawing.Point(148, 121)
+        Me.T_NUM_TERM.MaxLength = 2000
+        Me.T_NUM_TERM.Name = "T_NUM_TERM"
+        Me.T_NUM_TERM.Size = New System.Drawing.Size(684, 23)
+        Me.T_NUM_TERM.TabIndex = 13
+        '
+        'L_PERIOD
+        '
+        Me.L_PERIOD.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_PERIOD.Location = New System.Drawing.Point(12, 179)
+        Me.L_PERIOD.Name = "L_PERIOD"
+        Me.L_PERIOD.Size = New System.Drawing.Size(130, 23)
+        Me.L_PERIOD.TabIndex = 16
+        Me.L_PERIOD.Text = "Accrue Method"
+        Me.L_PERIOD.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'COM_PERIOD
+        '
+        Me.COM_PERIOD.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.COM_PERIOD.FormattingEnabled = True
+        Me.COM_PERIOD.Location = New System.Drawing.Point(148, 179)
+        Me.COM_PERIOD.Name = "COM_PERIOD"
+        Me.COM_PERIOD.Size = New System.Drawing.Size(200, 23)
+        Me.COM_PERIOD.TabIndex = 17
+        '
+        'Label3
+        '
+        Me.Label3.BackColor = System.Drawing.Color.Red
+        Me.Label3.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label3.Location = New System.Drawing.Point(148, 92)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(2, 23)
+        Me.Label3.TabIndex = 9
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label5
+        '
+        Me.Label5.BackColor = System.Drawing.Color.Red
+        Me.Label5.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label5.Location = New System.Drawing.Point(148, 121)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(2, 23)
+        Me.Label5.TabIndex = 12
+        Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label6
+        '
+        Me.Label6.BackColor = System.Drawing.Color.Red
+        Me.Label6.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label6.Location = New System.Drawing.Point(148, 179)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(2, 23)
+        Me.Label6.TabIndex = 21
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'SCH_TERM_TYPE
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(844, 561)
+        Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.COM_PERIOD)
+        Me.Controls.Add(Me.L_NoT)
+        Me.Controls.Add(Me.T_NUM_TERM)
+        Me.Controls.Add(Me.L_NoD)
+        Me.Controls.Add(Me.T_NUM_DAY)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.L_DESC)
+        Me.Controls.Add(Me.T_DESC)
+        Me.Controls.Add(Me.MAIN_1)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.K_INA)
+        Me.Controls.Add(Me.DGV)
+        Me.Controls.Add(Me.L_Name)
+        Me.Controls.Add(Me.T_NAME)
+        Me.Controls.Add(Me.L_Id)
+        Me.Controls.Add(Me.MAIN)
+        Me.Controls.Add(Me.T_ID)
+        Me.Controls.Add(Me.L_PERIOD)
+        Me.MainMenuStrip = Me.MAIN
+        Me.Name = "SCH_TERM_TYPE"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Tag = "SCH_TERM_TYPE"
+        Me.Text = "Term Type"
+        Me.MAIN.ResumeLayout(False)
+        Me.MAIN.PerformLayout()
+        Me.MAIN_1.ResumeLayout(False)
+        Me.MAIN_1.PerformLayout()
+        CType(Me.DGV, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents MAIN As System.Windows.Forms.MenuStrip
+    Friend WithEvents M_NEW As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_SAVE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_DELETE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MS_CLOSE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents T_ID As System.Windows.Forms.TextBox
+    Friend WithEvents L_Id As System.Windows.Forms.Label
+    Friend WithEvents L_Name As System.Windows.Forms.Label
+    Friend WithEvents T_NAME As System.Windows.Forms.TextBox
+    Friend WithEvents DGV As CustomClass.CustomDataGridView
+    Friend WithEvents K_INA As System.Windows.Forms.CheckBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents M_IMPORT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_EXPORT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MAIN_1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents B_L As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents B_N As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents T_Page As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents B_P As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents B_F As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents L_Page As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents L_DESC As System.Windows.Forms.Label
+    Friend WithEvents T_DESC As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents M_DUP As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M_ATTACH As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents L_NoD As System.Windows.Forms.Label
+    Friend WithEvents T_NUM_DAY As System.Windows.Forms.TextBox
+    Friend WithEvents L_NoT As System.Windows.Forms.Label
+    Friend WithEvents T_NUM_TERM As System.Windows.Forms.TextBox
+    Friend WithEvents L_PERIOD As System.Windows.Forms.Label
+    Friend WithEvents COM_PERIOD As System.Windows.Forms.ComboBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+End Class
