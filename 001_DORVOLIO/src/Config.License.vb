@@ -93,7 +93,7 @@ Public Class License
                 txtDate.Text = ""
                 Dim rnd As New Random
                 Randomize()
-                Dim Rnd_Key As String = String.Format("{0:00}", Conversion.Hex(rnd.Next(0, 255)))
+                Dim Rnd_Key As String = Conversion.Hex(rnd.Next(0, 255)).PadLeft(2, "0"c)
                 txtKey.Text = Rnd_Key & HardWare.GetDriveSerialNumber
                 txtKey.TextMaskFormat = MaskFormat.ExcludePromptAndLiterals
                 Dim hash As String = txtKey.Text
@@ -122,7 +122,7 @@ Public Class License
                     Do Until Key1 <> Key2
                         Dim Rnd_KeyL As New Random
                         Randomize()
-                        Dim Rnd_Key As String = String.Format("{0:00}", Conversion.Hex(Rnd_KeyL.Next(0, 255)))
+                        Dim Rnd_Key As String = Conversion.Hex(Rnd_KeyL.Next(0, 255)).PadLeft(2, "0"c)
                         Dim NewKeyDT As New List(Of String)
                         Using Re As New BinaryReader(File.Open(FilePath, FileMode.Open))
                             While Re.BaseStream.Position <> Re.BaseStream.Length
@@ -161,7 +161,7 @@ Public Class License
                         Do Until Key1 <> Key2
                             Dim Rnd_KeyL As New Random
                             Randomize()
-                            Dim Rnd_Key As String = String.Format("{0:00}", Conversion.Hex(Rnd_KeyL.Next(0, 255)))
+                            Dim Rnd_Key As String = Conversion.Hex(Rnd_KeyL.Next(0, 255)).PadLeft(2, "0"c)
                             Dim NewKeyDT As New List(Of String)
                             Using Re As New BinaryReader(File.Open(FilePath, FileMode.Open))
                                 While Re.BaseStream.Position <> Re.BaseStream.Length

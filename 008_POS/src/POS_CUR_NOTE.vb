@@ -53,7 +53,7 @@ Public Class POS_CUR_NOTE
         ' Rows clash when they have the same upper-cased code and the same conversion rounded to 2
         ' places. For example, "usd" 1.004 and "USD" 1 both become USD and 1.00. Groups with a
         ' blank code are ignored.
-        Dim Check = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow).AsEnumerable Where Not r.IsNewRow Group By Name = New With {.CurrencyId = UCase(r.Cells("Currency Code").Value), .conv = ToDouble(r.Cells("Notes Conversion").Value, 2)} Into NameGroup = Group Where NameGroup.Count > 1 AndAlso Name.CurrencyId <> "").FirstOrDefault
+        Dim Check = (From r As DataGridViewRow In DGV.Rows.Cast(Of DataGridViewRow).AsEnumerable Where Not r.IsNewRow Group By Name = New With {Key .CurrencyId = UCase(r.Cells("Currency Code").Value), Key .conv = ToDouble(r.Cells("Notes Conversion").Value, 2)} Into NameGroup = Group Where NameGroup.Count > 1 AndAlso Name.CurrencyId <> "").FirstOrDefault
         If Not IsNothing(Check) Then
             MsgBox("Duplicate Line:'" & Check.Name.CurrencyId & "' - '" & Check.Name.conv & "'", MsgBoxStyle.Exclamation, AppMsg)
             DGV.Focus()
@@ -98,6 +98,7 @@ Public Class POS_CUR_NOTE
             Dim CMB As New MySqlCommandBuilder(Da(0))
             Da(0).Update(Ds.Tables(0))
             Loading_Message(MSG_TYPE.Info, MSG_KEY.Add_Save)
+            Edited = False
         Catch ex As Exception
             Loading_Message(MSG_TYPE.Error, MSG_KEY.Message, {ex.Message})
         End Try
@@ -124,6 +125,10 @@ Public Class POS_CUR_NOTE
         Else
             Me.Close()
         End If
+    End Sub
+
+    Private Sub DGV_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles DGV.CellValueChanged, DGV.UserDeletedRow
+        Edited = True
     End Sub
 
     Public Sub MT_GEN_SET_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

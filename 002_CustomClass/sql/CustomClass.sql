@@ -1,0 +1,42 @@
+-- Shared system tables: grid layouts (GridProperty), users, roles and form rights (MyPermission).
+
+CREATE TABLE dorvolio_sys_grid (
+  var_key VARCHAR(50) NOT NULL,
+  var_caption VARCHAR(100) NOT NULL DEFAULT '',
+  int_line INT NOT NULL,
+  var_name VARCHAR(100) NOT NULL,
+  var_type VARCHAR(20) NOT NULL DEFAULT 'TEXT',
+  int_width INT NOT NULL DEFAULT 100,
+  int_dec INT NOT NULL DEFAULT 0,
+  tin_readonly TINYINT NOT NULL DEFAULT 0,
+  tin_button TINYINT NOT NULL DEFAULT 0,
+  PRIMARY KEY (var_key, var_caption, int_line)
+);
+
+CREATE TABLE dorvolio_sys_role (
+  int_id INT NOT NULL PRIMARY KEY,
+  var_name VARCHAR(100) NOT NULL,
+  var_desc VARCHAR(255),
+  tin_inactive TINYINT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE dorvolio_sys_user (
+  var_id VARCHAR(50) NOT NULL PRIMARY KEY,
+  var_name VARCHAR(100),
+  int_roleid INT NOT NULL
+);
+
+-- One row per role and form; tin_per<n> is the right of CustomModule.Permission value n.
+CREATE TABLE dorvolio_user_per_frm (
+  int_id INT NOT NULL,
+  var_modid VARCHAR(50) NOT NULL,
+  tin_per1 TINYINT NOT NULL DEFAULT 0, tin_per2 TINYINT NOT NULL DEFAULT 0,
+  tin_per3 TINYINT NOT NULL DEFAULT 0, tin_per4 TINYINT NOT NULL DEFAULT 0,
+  tin_per5 TINYINT NOT NULL DEFAULT 0, tin_per6 TINYINT NOT NULL DEFAULT 0,
+  tin_per7 TINYINT NOT NULL DEFAULT 0, tin_per8 TINYINT NOT NULL DEFAULT 0,
+  tin_per9 TINYINT NOT NULL DEFAULT 0, tin_per10 TINYINT NOT NULL DEFAULT 0,
+  PRIMARY KEY (int_id, var_modid)
+);
+
+INSERT INTO dorvolio_sys_role VALUES (1, 'Administrator', 'Allowed everything', 0);
+INSERT INTO dorvolio_sys_user VALUES ('ADMIN', 'Administrator', 1);

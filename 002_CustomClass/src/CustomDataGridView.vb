@@ -1,0 +1,111 @@
+Imports System.ComponentModel
+
+''' <summary>
+''' The project's grid: row numbers in the row header, numeric input in number columns, Delete
+''' clearing the selected cells, and an in-cell button (att_Button) in the columns of
+''' ShowButtonIndex. The button's Tag is the column's name; the form handles its Click.
+''' </summary>
+Public Class CustomDataGridView
+    Inherits DataGridView
+
+    Public ReadOnly att_Button As New Button With {.Visible = False, .Width = 20, .FlatStyle = FlatStyle.Flat, .TabStop = False, .Text = "..."}
+
+    Public Property IsDisplayRowNumber As Boolean
+    Public Property IsAllowUserToDeleteCells As Boolean
+    Public Property IsNumberDoubleIndex As Integer() = {}
+    Public Property IsNumberDoubleFormatIndex As String() = {}
+    Public Property IsNumberIntegerIndex As Integer() = {}
+    Public Property IsNumberIntegerFormatIndex As String() = {}
+    Public Property ShowButtonIndex As Integer() = {}
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property ShowButtonImage As Image
+        Get
+            Return att_Button.Image
+        End Get
+        Set(ByVal value As Image)
+            att_Button.Image = value
+        End Set
+    End Property
+
+    Public Sub New()
+        Controls.Add(att_Button)
+    End Sub
+
+    ''' <summary>Shows the button at the right edge of the current cell when its column has one.</summary>
+    Private Sub PlaceButton()
+        If CurrentCell Is Nothing OrElse Not ShowButtonIndex.Contains(CurrentCell.ColumnIndex) Then
+            att_Button.Visible = False
+            Return
+        End If
+        Dim Rect = GetCellDisplayRectangle(CurrentCell.ColumnIndex, CurrentCell.RowIndex, False)
+        att_Button.Tag = Columns(CurrentCell.ColumnIndex).Name
+        att_Button.SetBounds(Rect.Right - att_Button.Width, Rect.Top, att_Button.Width, Rect.Height)
+        att_Button.Visible = Rect.Width > 0
+        att_Button.BringToFront()
+    End Sub
+
+    Protected Overrides Sub OnCurrentCellChanged(ByVal e As EventArgs)
+        MyBase.OnCurrentCellChanged(e)
+        PlaceButton()
+    End Sub
+
+    Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)
+        MyBase.OnScroll(e)
+        PlaceButton()
+    End Sub
+
+    Protected Overrides Sub OnColumnWidthChanged(ByVal e As DataGridViewColumnEventArgs)
+        MyBase.OnColumnWidthChanged(e)
+        PlaceButton()
+    End Sub
+
+    Protected Overrides Sub OnColumnAdded(ByVal e As DataGridViewColumnEventArgs)
+        MyBase.OnColumnAdded(e)
+        Dim i As Integer = Array.IndexOf(IsNumberDoubleIndex, e.Column.Index)
+        If i >= 0 AndAlso i < IsNumberDoubleFormatIndex.Length Then e.Column.DefaultCellStyle.Format = IsNumberDoubleFormatIndex(i)
+    End Sub
+
+    ''' <summary>Mono rebinds an unbound grid when a form is added to its form, and loses the current cell.</summary>
+    Protected Overrides Sub OnBindingContextChanged(ByVal e As EventArgs)
+        Dim Cell = CurrentCell
+        MyBase.OnBindingContextChanged(e)
+        If DataSource Is Nothing AndAlso Cell IsNot Nothing AndAlso Cell.DataGridView Is Me AndAlso CurrentCell IsNot Cell Then CurrentCell = Cell
+    End Sub
+
+    ''' <summary>The editor's Tag is the column's name, so lookups know which column they serve.</summary>
+    Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
+        e.Control.Tag = Columns(CurrentCell.ColumnIndex).Name
+        RemoveHandler e.Control.KeyPress, AddressOf NumberKeyPress
+        AddHandler e.Control.KeyPress, AddressOf NumberKeyPress
+        MyBase.OnEditingControlShowing(e)
+    End Sub
+
+    ''' <summary>Number columns take digits, and a sign and one point where the column is a double.</summary>
+    Private Sub NumberKeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+        If CurrentCell Is Nothing OrElse Char.IsControl(e.KeyChar) OrElse Char.IsDigit(e.KeyChar) Then Return
+        Dim Col As Integer = CurrentCell.ColumnIndex
+        If IsNumberIntegerIndex.Contains(Col) Then
+            e.Handled = True
+        ElseIf IsNumberDoubleIndex.Contains(Col) Then
+            e.Handled = Not (e.KeyChar = "-"c OrElse (e.KeyChar = "."c AndAlso Not CStr(CType(sender, Control).Text).Contains(".")))
+        End If
+    End Sub
+
+    Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+        If IsAllowUserToDeleteCells AndAlso e.KeyCode = Keys.Delete AndAlso Not IsCurrentCellInEditMode Then
+            For Each Cell As DataGridViewCell In SelectedCells
+                If Not Cell.ReadOnly AndAlso Not Cell.OwningRow.IsNewRow Then Cell.Value = If(TypeOf Cell Is DataGridViewCheckBoxCell, CObj(False), Nothing)
+            Next
+            e.Handled = True
+        End If
+        MyBase.OnKeyDown(e)
+    End Sub
+
+    Protected Overrides Sub OnRowPostPaint(ByVal e As DataGridViewRowPostPaintEventArgs)
+        MyBase.OnRowPostPaint(e)
+        If IsDisplayRowNumber AndAlso RowHeadersVisible Then
+            TextRenderer.DrawText(e.Graphics, CStr(e.RowIndex + 1), If(RowHeadersDefaultCellStyle.Font, Font), New Rectangle(e.RowBounds.Left, e.RowBounds.Top, RowHeadersWidth, e.RowBounds.Height), If(RowHeadersDefaultCellStyle.ForeColor.IsEmpty, ForeColor, RowHeadersDefaultCellStyle.ForeColor), TextFormatFlags.VerticalCenter Or TextFormatFlags.Right)
+        End If
+    End Sub
+End Class

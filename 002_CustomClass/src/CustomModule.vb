@@ -1,0 +1,244 @@
+Imports System.Configuration
+Imports MySql.Data.MySqlClient
+
+''' <summary>
+''' Helpers shared by every part: database access (tables, procedures, adapters), grid layouts,
+''' messages, permissions and value conversions.
+''' </summary>
+Public Module CustomModule
+    ''' <summary>Title of every message box.</summary>
+    Public AppMsg As String = "DORVOLIO"
+    ''' <summary>Id of the current user (setting "UserId").</summary>
+    Public UID As String = ConfigurationManager.AppSettings("UserId")
+    ''' <summary>The main MDI window; forms opened from others use it as MdiParent.</summary>
+    Public F As Form
+
+    Public Enum MSG_TYPE
+        [Error] = 0
+        Info = 1
+        Warning = 3
+    End Enum
+
+    Public Enum MSG_KEY
+        Message
+        NoData
+        NotFind
+        Add_Save
+    End Enum
+
+    ''' <summary>Form or report: which permission table MyPermission reads.</summary>
+    Public Enum FrmRep
+        Frm = 0
+        POS_CUR_NOTE = Frm
+    End Enum
+
+    ''' <summary>A right n is the column tin_per{n} of the role's row in dorvolio_user_per_frm.</summary>
+    Public Enum Permission
+        Save = 5
+    End Enum
+
+    Private ReadOnly Messages As New Dictionary(Of MSG_KEY, String) From {
+        {MSG_KEY.Message, "{0}"},
+        {MSG_KEY.NoData, "{0} does not exist!"},
+        {MSG_KEY.NotFind, "No record found!"},
+        {MSG_KEY.Add_Save, "Saved successfully."}}
+
+    ''' <summary>A new connection from the setting "DORVOLIO" (connectionStrings).</summary>
+    Public Function Connection() As MySqlConnection
+        Return New MySqlConnection(ConfigurationManager.ConnectionStrings("DORVOLIO").ConnectionString)
+    End Function
+
+    ''' <summary>
+    ''' Shows the message of Key formatted with Args. Returns True when a question is answered Yes.
+    ''' </summary>
+    Public Function Loading_Message(ByVal Type As MSG_TYPE, ByVal Key As MSG_KEY, ByVal ParamArray Args() As String) As Boolean
+        Dim Text As String = String.Format(Messages(Key), If(Args, New String() {}).Cast(Of Object).Concat(Enumerable.Repeat(CObj(""), 3)).ToArray)
+        Dim Style As MsgBoxStyle
+        Select Case Type
+            Case MSG_TYPE.Error : Style = MsgBoxStyle.Critical
+            Case MSG_TYPE.Warning : Style = MsgBoxStyle.Exclamation
+            Case Else : Style = MsgBoxStyle.Information
+        End Select
+        Return MsgBox(Text, Style, AppMsg) = MsgBoxResult.Yes
+    End Function
+
+    ''' <summary>Unwraps a ParamArray that was handed a single array, as in DeleteTable("t", {"col", "=", v}).</summary>
+    Private Function Flat(ByVal Values() As Object) As Object()
+        If Values Is Nothing Then Return New Object() {}
+        If Values.Length = 1 AndAlso TypeOf Values(0) Is Object() Then Return DirectCast(Values(0), Object())
+        Return Values
+    End Function
+
+    ''' <summary>
+    ''' Turns {"col", "op", value, "AND", "col", "op", value, ...} into " WHERE ..." with parameters
+    ''' added to Cmd. The IN operator takes an array value.
+    ''' </summary>
+    Private Function Where(ByVal Cond() As Object, ByVal Cmd As MySqlCommand) As String
+        Cond = Flat(Cond)
+        If Cond.Length = 0 Then Return ""
+        Dim Sql As New System.Text.StringBuilder(" WHERE ")
+        Dim i As Integer = 0
+        While i < Cond.Length
+            If i > 0 Then Sql.Append(" " & CStr(Cond(i)) & " ") : i += 1
+            Dim Op As String = UCase(CStr(Cond(i + 1)).Trim)
+            If Op = "IN" Then
+                Dim Names As New List(Of String)
+                For Each v In DirectCast(Cond(i + 2), IEnumerable)
+                    Names.Add("@w" & Cmd.Parameters.Count)
+                    Cmd.Parameters.AddWithValue(Names.Last, If(v, DBNull.Value))
+                Next
+                If Names.Count = 0 Then Names.Add("NULL")
+                Sql.Append(Cond(i) & " IN (" & String.Join(",", Names) & ")")
+            Else
+                Dim Name As String = "@w" & Cmd.Parameters.Count
+                Cmd.Parameters.AddWithValue(Name, If(Cond(i + 2), DBNull.Value))
+                Sql.Append(Cond(i) & " " & Op & " " & Name)
+            End If
+            i += 3
+        End While
+        Return Sql.ToString
+    End Function
+
+    ''' <summary>SELECT Fields FROM Table [WHERE Cond] [ORDER BY OrderBy].</summary>
+    Public Function GetTable(ByVal Table As String, ByVal Fields As String, Optional ByVal OrderBy As String = Nothing, Optional ByVal Cond() As Object = Nothing) As DataTable
+        Using Cn = Connection(), Cmd As New MySqlCommand("", Cn)
+            Cmd.CommandText = "SELECT " & Fields & " FROM " & Table & Where(Cond, Cmd) & If(String.IsNullOrEmpty(OrderBy), "", " ORDER BY " & OrderBy)
+            Dim Dt As New DataTable
+            Using Da As New MySql.Data.MySqlClient.MySqlDataAdapter(Cmd)
+                Da.Fill(Dt)
+            End Using
+            Return Dt
+        End Using
+    End Function
+
+    ''' <summary>DELETE FROM Table [WHERE Cond]; no condition deletes every row.</summary>
+    Public Sub DeleteTable(ByVal Table As String, ByVal ParamArray Cond() As Object)
+        Using Cn = Connection(), Cmd As New MySqlCommand("", Cn)
+            Cmd.CommandText = "DELETE FROM " & Table & Where(Cond, Cmd)
+            Cn.Open()
+            Cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>CALL Name(@P1, @P2, ...) with Pairs {"P1", v1, "P2", v2, ...}; every result set is a table.</summary>
+    Public Function GetProcedure(ByVal Name As String, ByVal ParamArray Pairs() As Object) As DataSet
+        Pairs = Flat(Pairs)
+        Using Cn = Connection(), Cmd As New MySqlCommand("", Cn)
+            Dim Names As New List(Of String)
+            For i As Integer = 0 To Pairs.Length - 2 Step 2
+                Names.Add("@" & CStr(Pairs(i)))
+                Cmd.Parameters.AddWithValue(Names.Last, If(Pairs(i + 1), DBNull.Value))
+            Next
+            Cmd.CommandText = "CALL " & Name & "(" & String.Join(",", Names) & ")"
+            Dim Ds As New DataSet
+            Using Da As New MySql.Data.MySqlClient.MySqlDataAdapter(Cmd)
+                Da.Fill(Ds)
+            End Using
+            Return Ds
+        End Using
+    End Function
+
+    ''' <summary>The rows of a lookup procedure, given its parameters in order as P1, P2, ...</summary>
+    Friend Function LookupRows(ByVal Name As String, ByVal Param As List(Of Object)) As DataTable
+        Dim Pairs As New List(Of Object)
+        For i As Integer = 0 To Param.Count - 1
+            Pairs.Add("P" & (i + 1)) : Pairs.Add(Param(i))
+        Next
+        Return GetProcedure(Name, Pairs.ToArray).Tables(0)
+    End Function
+
+    ''' <summary>
+    ''' One adapter per table. Ds gets each table's empty schema, in the table's column order.
+    ''' Where Keys(i) is given ("var_id = @var_id"), the adapter also updates and deletes by it.
+    ''' </summary>
+    Public Function MySqlDataAdapter(ByVal Tables() As String, ByVal Key As String, ByVal Keys() As String, ByRef Ds As DataSet) As MySql.Data.MySqlClient.MySqlDataAdapter()
+        Ds = New DataSet(Key)
+        Dim Result As New List(Of MySql.Data.MySqlClient.MySqlDataAdapter)
+        For i As Integer = 0 To Tables.Length - 1
+            Dim Da As New MySql.Data.MySqlClient.MySqlDataAdapter("SELECT * FROM " & Tables(i) & " WHERE 1 = 0", Connection())
+            Da.Fill(Ds, Tables(i))
+            If Keys IsNot Nothing AndAlso i < Keys.Length AndAlso Keys(i) <> "" Then
+                Dim Cols = Ds.Tables(i).Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToList
+                Da.UpdateCommand = New MySqlCommand("UPDATE " & Tables(i) & " SET " & String.Join(", ", Cols.Select(Function(c) c & " = @" & c)) & " WHERE " & Keys(i), Da.SelectCommand.Connection)
+                Da.DeleteCommand = New MySqlCommand("DELETE FROM " & Tables(i) & " WHERE " & Keys(i), Da.SelectCommand.Connection)
+                For Each c In Cols
+                    Da.UpdateCommand.Parameters.Add(New MySqlParameter With {.ParameterName = "@" & c, .SourceColumn = c})
+                    Da.DeleteCommand.Parameters.Add(New MySqlParameter With {.ParameterName = "@" & c, .SourceColumn = c})
+                Next
+            End If
+            Result.Add(Da)
+        Next
+        Return Result.ToArray
+    End Function
+
+    ''' <summary>
+    ''' Builds the grid's columns from the layout stored under Key and Caption in dorvolio_sys_grid.
+    ''' Column names are the header texts. Types: TEXT, DOUBLE, INTEGER, CHECK; a button column shows
+    ''' the grid's in-cell button; width 0 hides a column.
+    ''' </summary>
+    Public Sub GridProperty(ByVal Key As String, ByVal Caption As String, ByVal DGV As DataGridView)
+        Dim Dt = GetTable("dorvolio_sys_grid", "var_name, var_type, int_width, int_dec, tin_readonly, tin_button", "int_line", {"var_key", "=", Key, "AND", "var_caption", "=", Caption})
+        Dim Grid As CustomDataGridView = TryCast(DGV, CustomDataGridView)
+        Dim Buttons As New List(Of Integer), Doubles As New List(Of Integer), DoubleFormats As New List(Of String), Integers As New List(Of Integer)
+        DGV.Columns.Clear()
+        For Each r As DataRow In Dt.Rows
+            Dim Col As DataGridViewColumn = If(UCase(r("var_type")) = "CHECK", New DataGridViewCheckBoxColumn, CType(New DataGridViewTextBoxColumn, DataGridViewColumn))
+            Col.Name = r("var_name") : Col.HeaderText = r("var_name")
+            Col.ReadOnly = ToBoolean(r("tin_readonly"))
+            Col.SortMode = DataGridViewColumnSortMode.NotSortable
+            If ToDouble(r("int_width"), 0) > 0 Then Col.Width = r("int_width") Else Col.Visible = False
+            Dim Index As Integer = DGV.Columns.Add(Col)
+            Select Case UCase(r("var_type"))
+                Case "DOUBLE"
+                    Doubles.Add(Index) : DoubleFormats.Add("N" & ToDouble(r("int_dec"), 0))
+                    Col.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                Case "INTEGER"
+                    Integers.Add(Index)
+                    Col.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            End Select
+            If ToBoolean(r("tin_button")) Then Buttons.Add(Index)
+        Next
+        If Grid IsNot Nothing Then
+            Grid.ShowButtonIndex = Buttons.ToArray
+            Grid.IsNumberDoubleIndex = Doubles.ToArray
+            Grid.IsNumberDoubleFormatIndex = DoubleFormats.ToArray
+            Grid.IsNumberIntegerIndex = Integers.ToArray
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' True (after a message) when the current user's role lacks the right on FormName.
+    ''' </summary>
+    Public Function MyPermission(ByVal Kind As FrmRep, ByVal Right As Permission, ByVal FormName As String) As Boolean
+        Dim Dt = GetTable("dorvolio_sys_user T1 INNER JOIN dorvolio_user_per_frm T2 ON T2.int_id = T1.int_roleid", "T2.tin_per" & CInt(Right), Nothing, {"T1.var_id", "=", UID, "AND", "T2.var_modid", "=", FormName})
+        If Dt.Rows.Count > 0 AndAlso ToBoolean(Dt.Rows(0)(0)) Then Return False
+        MsgBox("You have no permission to " & Right.ToString & " in " & FormName & ".", MsgBoxStyle.Exclamation, AppMsg)
+        Return True
+    End Function
+
+    ''' <summary>"" for Nothing and DBNull, otherwise the value as text.</summary>
+    Public Function NullOK(ByVal Value As Object) As String
+        If Value Is Nothing OrElse IsDBNull(Value) Then Return ""
+        Return CStr(Value)
+    End Function
+
+    ''' <summary>A number from any cell or text value, rounded to Decimals; blank or bad input gives 0.</summary>
+    Public Function ToDouble(ByVal Value As Object, ByVal Decimals As Integer) As Double
+        Dim Result As Double
+        If Value Is Nothing OrElse IsDBNull(Value) OrElse Not Double.TryParse(CStr(Value), Result) Then Return 0
+        Return Math.Round(Result, Decimals, MidpointRounding.AwayFromZero)
+    End Function
+
+    ''' <summary>True for True, "True", 1 or "1"; False for anything else, DBNull and Nothing included.</summary>
+    Public Function ToBoolean(ByVal Value As Object) As Boolean
+        If Value Is Nothing OrElse IsDBNull(Value) Then Return False
+        Dim B As Boolean
+        If Boolean.TryParse(CStr(Value), B) Then Return B
+        Return ToDouble(Value, 0) <> 0
+    End Function
+
+    ''' <summary>Gives Form the main window's icon.</summary>
+    Public Sub MyIcon(ByVal Form As Form)
+        If F IsNot Nothing AndAlso F IsNot Form Then Form.Icon = F.Icon
+    End Sub
+End Module

@@ -1,0 +1,49 @@
+''' <summary>
+''' Lookup list shown inside a form (TopLevel False) under the box or cell it serves. It runs
+''' Pro_ProcedureName with Pro_Param as P1, P2, ... and lists the rows in DGV (named "dgv"). Keys
+''' typed in the list go to Pro_TextBox and filter the list through P1; Escape closes it. The
+''' caller handles DGV's CellDoubleClick and KeyDown to take the selected row.
+''' </summary>
+Public Class SHOW
+    Inherits Form
+
+    Public WithEvents DGV As New CustomDataGridView With {.Name = "dgv", .Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False, .RowHeadersVisible = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = False, .BackgroundColor = Color.White, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
+    Public Pro_ProcedureName As String
+    Public Pro_Param As New List(Of Object)
+    Public Pro_TextBox As TextBox
+
+    Public Sub New()
+        Name = "SHOW"
+        FormBorderStyle = FormBorderStyle.FixedSingle
+        ControlBox = False
+        ShowInTaskbar = False
+        Controls.Add(DGV)
+    End Sub
+
+    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        MyBase.OnLoad(e)
+        LoadRows()
+    End Sub
+
+    Private Sub LoadRows()
+        DGV.DataSource = LookupRows(Pro_ProcedureName, Pro_Param)
+        If DGV.RowCount > 0 Then DGV.Rows(0).Selected = True
+    End Sub
+
+    Private Sub DGV_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles DGV.KeyDown
+        If e.KeyCode = Keys.Escape Then Close()
+    End Sub
+
+    Private Sub DGV_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles DGV.KeyPress
+        If Pro_TextBox Is Nothing OrElse Pro_Param.Count = 0 Then Return
+        If e.KeyChar = ChrW(Keys.Back) Then
+            If Pro_TextBox.Text.Length > 0 Then Pro_TextBox.Text = Pro_TextBox.Text.Substring(0, Pro_TextBox.Text.Length - 1)
+        ElseIf Not Char.IsControl(e.KeyChar) Then
+            Pro_TextBox.Text &= e.KeyChar
+        Else
+            Return
+        End If
+        Pro_Param(0) = Pro_TextBox.Text.Trim
+        LoadRows()
+    End Sub
+End Class

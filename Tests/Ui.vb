@@ -1,0 +1,81 @@
+Imports System.Reflection
+Imports System.Threading
+
+''' <summary>
+''' Runs a test's windows on one STA thread and answers the dialogs they open: a WinForms timer
+''' ticks inside every modal loop and hands each open form to the test's answer.
+''' </summary>
+Public Module Ui
+    ''' <summary>Runs Body on an STA thread and rethrows what it threw.</summary>
+    Public Sub Run(ByVal Body As Action)
+        Dim Failure As Exception = Nothing
+        Dim T As New Thread(Sub()
+                                ' Every window seen is disposed at the end: Mono fails to finalize a closed dialog.
+                                Dim Seen As New HashSet(Of Form)
+                                Dim Watch As New Windows.Forms.Timer With {.Interval = 50, .Enabled = True}
+                                AddHandler Watch.Tick, Sub() Seen.UnionWith(Application.OpenForms.Cast(Of Form))
+                                Try
+                                    Body()
+                                Catch ex As Exception
+                                    Failure = ex
+                                Finally
+                                    ' Questions asked while the windows close (save changes?) are answered No.
+                                    Answering(Sub(Box) If MessageText(Box) IsNot Nothing AndAlso Box.Controls.OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "No") Then Click(Box, "No"))
+                                    Seen.UnionWith(Application.OpenForms.Cast(Of Form))
+                                    For Each Form In Seen
+                                        Form.Dispose()
+                                    Next
+                                    Watch.Dispose()
+                                End Try
+                            End Sub)
+        T.IsBackground = True
+        T.SetApartmentState(ApartmentState.STA)
+        T.Start()
+        If Not T.Join(TimeSpan.FromSeconds(60)) Then Throw New TimeoutException("The windows did not close.")
+        If Failure IsNot Nothing Then Throw New Exception(Failure.Message, Failure)
+    End Sub
+
+    ''' <summary>
+    ''' Hands each open form to Answer, every 200 ms, until Stop is called. Answer runs from the
+    ''' message loop, so a dialog that it opens does not stop the ticks.
+    ''' </summary>
+    Public Function Answering(ByVal Answer As Action(Of Form)) As Windows.Forms.Timer
+        Dim Timer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler Timer.Tick, Sub()
+                                   For Each Form In Application.OpenForms.Cast(Of Form).ToList
+                                       If Form.Visible Then Form.BeginInvoke(Sub() If Not Form.IsDisposed AndAlso Form.Visible Then Answer(Form))
+                                   Next
+                               End Sub
+        Timer.Start()
+        Return Timer
+    End Function
+
+    ''' <summary>The text of a message box, or Nothing for any other form.</summary>
+    Public Function MessageText(ByVal Form As Form) As String
+        If Form.GetType.Name <> "MessageBoxForm" Then Return Nothing
+        Return CStr(Form.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Form))
+    End Function
+
+    ''' <summary>Clicks the button of Form whose text (without the mnemonic) is Text.</summary>
+    Public Sub Click(ByVal Form As Form, ByVal Text As String)
+        Form.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = Text).PerformClick()
+    End Sub
+
+    ''' <summary>Lets queued window messages and timers run for Milliseconds.</summary>
+    Public Sub Pump(Optional ByVal Milliseconds As Integer = 300)
+        Dim Until = Now.AddMilliseconds(Milliseconds)
+        While Now < Until
+            Application.DoEvents()
+            Thread.Sleep(20)
+        End While
+    End Sub
+
+    ''' <summary>Runs an SQL statement on the test database.</summary>
+    Public Function Query(ByVal Sql As String) As DataTable
+        Using Cn = CustomClass.CustomModule.Connection(), Da As New MySql.Data.MySqlClient.MySqlDataAdapter(Sql, Cn)
+            Dim Dt As New DataTable
+            Da.Fill(Dt)
+            Return Dt
+        End Using
+    End Function
+End Module
