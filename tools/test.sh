@@ -13,6 +13,9 @@ for tests in $(find . -path '*Tests*/bin/Debug/net48/*Tests.dll' -not -path './.
   out=$(dirname "$tests")
   cp "$runner"/xunit.console.exe "$runner"/*.dll "$out"/
   cp "$tests.config" "$out/xunit.console.exe.config"
-  xvfb-run -a -s "-screen 0 1280x1024x24" mono "$out/xunit.console.exe" "$tests" -noshadow -noappdomain -parallel none || status=1
+  xvfb-run -a -s "-screen 0 1280x1024x24" mono "$out/xunit.console.exe" "$tests" -noshadow -noappdomain -parallel none | tee "$out/result.txt" || status=1
 done
+# One closing line for all test projects.
+cat $(find . -name result.txt -path '*Tests*/bin/*') | awk '/Total:/ { gsub(",", ""); for (i = 1; i < NF; i++) { if ($i == "Total:") t += $(i+1); if ($i == "Failed:") f += $(i+1) } }
+  END { print t - f " passed, " f " failed" }'
 exit $status

@@ -11,6 +11,7 @@ Public Class FRM_MAIN
     Public Sub New()
         Text = "DORVOLIO"
         IsMdiContainer = True
+        Size = New Size(1000, 680)
         WindowState = FormWindowState.Maximized
         MAIN.Items.Add(New ToolStripMenuItem("POS", Nothing, M_POS_CUR_NOTE))
         MAIN.Items.Add(New ToolStripMenuItem("Help", Nothing, M_LICENSE))

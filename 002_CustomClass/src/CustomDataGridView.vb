@@ -60,12 +60,6 @@ Public Class CustomDataGridView
         PlaceButton()
     End Sub
 
-    Protected Overrides Sub OnColumnAdded(ByVal e As DataGridViewColumnEventArgs)
-        MyBase.OnColumnAdded(e)
-        Dim i As Integer = Array.IndexOf(IsNumberDoubleIndex, e.Column.Index)
-        If i >= 0 AndAlso i < IsNumberDoubleFormatIndex.Length Then e.Column.DefaultCellStyle.Format = IsNumberDoubleFormatIndex(i)
-    End Sub
-
     ''' <summary>Mono rebinds an unbound grid when a form is added to its form, and loses the current cell.</summary>
     Protected Overrides Sub OnBindingContextChanged(ByVal e As EventArgs)
         Dim Cell = CurrentCell

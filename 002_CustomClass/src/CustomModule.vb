@@ -191,6 +191,7 @@ Public Module CustomModule
             Select Case UCase(r("var_type"))
                 Case "DOUBLE"
                     Doubles.Add(Index) : DoubleFormats.Add("N" & ToDouble(r("int_dec"), 0))
+                    Col.DefaultCellStyle.Format = DoubleFormats.Last
                     Col.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 Case "INTEGER"
                     Integers.Add(Index)
