@@ -10,6 +10,8 @@ Public Module CustomModule
     Public AppMsg As String = "DORVOLIO"
     ''' <summary>Id of the current user (setting "UserId").</summary>
     Public UID As String = ConfigurationManager.AppSettings("UserId")
+    ''' <summary>Decimals of percentages.</summary>
+    Public P_DEC_PER_SYS As Integer = 2
     ''' <summary>The main MDI window; forms opened from others use it as MdiParent.</summary>
     Public F As Form
 
@@ -173,7 +175,7 @@ Public Module CustomModule
 
     ''' <summary>
     ''' Builds the grid's columns from the layout stored under Key and Caption in dorvolio_sys_grid.
-    ''' Column names are the header texts. Types: TEXT, DOUBLE, INTEGER, CHECK; a button column shows
+    ''' Column names are the header texts. Types: TEXT, DOUBLE, INTEGER, CHECK, DATE (a CalendarColumn); a button column shows
     ''' the grid's in-cell button; width 0 hides a column.
     ''' </summary>
     Public Sub GridProperty(ByVal Key As String, ByVal Caption As String, ByVal DGV As DataGridView)
@@ -182,7 +184,12 @@ Public Module CustomModule
         Dim Buttons As New List(Of Integer), Doubles As New List(Of Integer), DoubleFormats As New List(Of String), Integers As New List(Of Integer)
         DGV.Columns.Clear()
         For Each r As DataRow In Dt.Rows
-            Dim Col As DataGridViewColumn = If(UCase(r("var_type")) = "CHECK", New DataGridViewCheckBoxColumn, CType(New DataGridViewTextBoxColumn, DataGridViewColumn))
+            Dim Col As DataGridViewColumn
+            Select Case UCase(r("var_type"))
+                Case "CHECK" : Col = New DataGridViewCheckBoxColumn
+                Case "DATE" : Col = New CalendarColumn With {.ValueType = GetType(DateTime)}
+                Case Else : Col = New DataGridViewTextBoxColumn
+            End Select
             Col.Name = r("var_name") : Col.HeaderText = r("var_name")
             Col.ReadOnly = ToBoolean(r("tin_readonly"))
             Col.SortMode = DataGridViewColumnSortMode.NotSortable
@@ -228,6 +235,16 @@ Public Module CustomModule
         Dim Result As Double
         If Value Is Nothing OrElse IsDBNull(Value) OrElse Not Double.TryParse(CStr(Value), Result) Then Return 0
         Return Math.Round(Result, Decimals, MidpointRounding.AwayFromZero)
+    End Function
+
+    ''' <summary>Value as a number with Decimals decimals and thousands separators, as "1,234.50".</summary>
+    Public Function ToDoubleFormat(ByVal Value As Object, ByVal Decimals As Integer) As String
+        Return ToDouble(Value, Decimals).ToString("N" & Decimals)
+    End Function
+
+    ''' <summary>A formatted number back to plain digits, as "1,234.50" to "1234.50".</summary>
+    Public Function ToDFNum(ByVal Text As String) As String
+        Return NullOK(Text).Replace(Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator, "")
     End Function
 
     ''' <summary>True for True, "True", 1 or "1"; False for anything else, DBNull and Nothing included.</summary>
