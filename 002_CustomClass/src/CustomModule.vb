@@ -255,6 +255,17 @@ Public Module CustomModule
         Return ToDouble(Value, 0) <> 0
     End Function
 
+    ''' <summary>The image in the file at Path, or Nothing when it is missing or no image.</summary>
+    Public Function SafeImageFromFile(ByVal Path As String) As Image
+        Try
+            Using Bytes As New IO.MemoryStream(IO.File.ReadAllBytes(Path))
+                Return New Bitmap(Image.FromStream(Bytes))
+            End Using
+        Catch ex As Exception
+            Return Nothing
+        End Try
+    End Function
+
     ''' <summary>Gives Form the main window's icon.</summary>
     Public Sub MyIcon(ByVal Form As Form)
         If F IsNot Nothing AndAlso F IsNot Form Then Form.Icon = F.Icon

@@ -19,3 +19,25 @@ BEGIN
   ORDER BY var_id;
 END //
 DELIMITER ;
+
+-- Items, as far as the POS menu reads them.
+CREATE TABLE dorvolio_mt_ite (
+  var_id VARCHAR(50) NOT NULL PRIMARY KEY,
+  var_name VARCHAR(250),
+  var_groupid VARCHAR(50),
+  var_img VARCHAR(250),
+  tin_no_disc TINYINT NOT NULL DEFAULT 0,
+  tin_vat TINYINT NOT NULL DEFAULT 0,
+  tin_sct TINYINT NOT NULL DEFAULT 0,
+  tin_svc TINYINT NOT NULL DEFAULT 0,
+  tin_inactive TINYINT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE dorvolio_mt_ite_pri (
+  var_id VARCHAR(50) NOT NULL,
+  var_pricecode VARCHAR(50) NOT NULL,
+  var_uomid VARCHAR(100) NOT NULL,
+  var_cur VARCHAR(10) NOT NULL,
+  dou_price DOUBLE,
+  PRIMARY KEY (var_id, var_pricecode, var_uomid, var_cur)
+);
