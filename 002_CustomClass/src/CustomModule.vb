@@ -140,14 +140,15 @@ Public Module CustomModule
         End Using
     End Function
 
-    ''' <summary>The rows of a lookup procedure, given its parameters in order as P1, P2, ...</summary>
-    Friend Function LookupRows(ByVal Name As String, ByVal Param As List(Of Object)) As DataTable
+    ''' <summary>Lists in Grid the rows of a lookup procedure, given its parameters in order as P1, P2, ...; the first row is selected.</summary>
+    Friend Sub FillLookup(ByVal Grid As DataGridView, ByVal Name As String, ByVal Param As List(Of Object))
         Dim Pairs As New List(Of Object)
         For i As Integer = 0 To Param.Count - 1
             Pairs.Add("P" & (i + 1)) : Pairs.Add(Param(i))
         Next
-        Return GetProcedure(Name, Pairs.ToArray).Tables(0)
-    End Function
+        Grid.DataSource = GetProcedure(Name, Pairs.ToArray).Tables(0)
+        If Grid.RowCount > 0 Then Grid.Rows(0).Selected = True
+    End Sub
 
     ''' <summary>
     ''' One adapter per table. Ds gets each table's empty schema, in the table's column order.

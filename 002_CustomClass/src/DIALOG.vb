@@ -31,18 +31,13 @@ Public Class DIALOG
         MyIcon(Me)
         If Pro_Param.Count > 0 Then T_SEARCH.Text = NullOK(Pro_Param(0))
         Loaded = True
-        LoadRows()
-    End Sub
-
-    Private Sub LoadRows()
-        dgv.DataSource = LookupRows(Pro_ProcedureName, Pro_Param)
-        If dgv.RowCount > 0 Then dgv.Rows(0).Selected = True
+        FillLookup(dgv, Pro_ProcedureName, Pro_Param)
     End Sub
 
     Private Sub T_SEARCH_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles T_SEARCH.TextChanged
         If Not Loaded OrElse Pro_Param.Count = 0 Then Return
         Pro_Param(0) = T_SEARCH.Text.Trim
-        LoadRows()
+        FillLookup(dgv, Pro_ProcedureName, Pro_Param)
     End Sub
 
     Private Sub dgv_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgv.CellDoubleClick

@@ -22,12 +22,7 @@ Public Class SHOW
 
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         MyBase.OnLoad(e)
-        LoadRows()
-    End Sub
-
-    Private Sub LoadRows()
-        DGV.DataSource = LookupRows(Pro_ProcedureName, Pro_Param)
-        If DGV.RowCount > 0 Then DGV.Rows(0).Selected = True
+        FillLookup(DGV, Pro_ProcedureName, Pro_Param)
     End Sub
 
     Private Sub DGV_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles DGV.KeyDown
@@ -44,6 +39,6 @@ Public Class SHOW
             Return
         End If
         Pro_Param(0) = Pro_TextBox.Text.Trim
-        LoadRows()
+        FillLookup(DGV, Pro_ProcedureName, Pro_Param)
     End Sub
 End Class
