@@ -60,6 +60,21 @@ Public Class PosCurNoteTests
     End Sub
 
     <Fact>
+    Public Sub SavingIsRefusedWhenTheUsersRoleLacksTheRight()
+        Ui.Run(Sub()
+                   Query("DELETE FROM pos_cur_note; UPDATE dorvolio_user_per_frm SET tin_per5 = 0 WHERE var_modid = 'POS_CUR_NOTE'")
+                   Try
+                       Dim Form = Open()
+                       AddNote(Form, "Hundred", "USD", 100)
+                       Assert.Equal({"You have no permission to Save in POS_CUR_NOTE."}, Save(Form))
+                       Assert.Equal(0, Query("SELECT * FROM pos_cur_note").Rows.Count)
+                   Finally
+                       Query("UPDATE dorvolio_user_per_frm SET tin_per5 = 1 WHERE var_modid = 'POS_CUR_NOTE'")
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub TheCurrencyPickersFillTheCell()
         Ui.Run(Sub()
                    Dim Form = Open()
