@@ -152,7 +152,7 @@ Public Module CustomModule
 
     ''' <summary>
     ''' One adapter per table. Ds gets each table's empty schema, in the table's column order.
-    ''' Where Keys(i) is given ("var_id = @var_id"), the adapter also updates and deletes by it.
+    ''' Keys(i) ("var_id = @var_id") is the key of table i for updates; no built form updates yet.
     ''' </summary>
     Public Function MySqlDataAdapter(ByVal Tables() As String, ByVal Key As String, ByVal Keys() As String, ByRef Ds As DataSet) As MySql.Data.MySqlClient.MySqlDataAdapter()
         Ds = New DataSet(Key)
@@ -160,15 +160,6 @@ Public Module CustomModule
         For i As Integer = 0 To Tables.Length - 1
             Dim Da As New MySql.Data.MySqlClient.MySqlDataAdapter("SELECT * FROM " & Tables(i) & " WHERE 1 = 0", Connection())
             Da.Fill(Ds, Tables(i))
-            If Keys IsNot Nothing AndAlso i < Keys.Length AndAlso Keys(i) <> "" Then
-                Dim Cols = Ds.Tables(i).Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToList
-                Da.UpdateCommand = New MySqlCommand("UPDATE " & Tables(i) & " SET " & String.Join(", ", Cols.Select(Function(c) c & " = @" & c)) & " WHERE " & Keys(i), Da.SelectCommand.Connection)
-                Da.DeleteCommand = New MySqlCommand("DELETE FROM " & Tables(i) & " WHERE " & Keys(i), Da.SelectCommand.Connection)
-                For Each c In Cols
-                    Da.UpdateCommand.Parameters.Add(New MySqlParameter With {.ParameterName = "@" & c, .SourceColumn = c})
-                    Da.DeleteCommand.Parameters.Add(New MySqlParameter With {.ParameterName = "@" & c, .SourceColumn = c})
-                Next
-            End If
             Result.Add(Da)
         Next
         Return Result.ToArray
