@@ -61,6 +61,14 @@ Public Module Ui
         Form.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = Text).PerformClick()
     End Sub
 
+    ''' <summary>Enters Path in a file dialog and clicks its Open or Save; False for any other form.</summary>
+    Public Function ChooseFile(ByVal Form As Form, ByVal Path As String) As Boolean
+        If Form.GetType.Name <> "DialogForm" Then Return False
+        Form.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Path
+        Form.Controls.OfType(Of Button).First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+        Return True
+    End Function
+
     ''' <summary>Lets queued window messages and timers run for Milliseconds.</summary>
     Public Sub Pump(Optional ByVal Milliseconds As Integer = 300)
         Dim Until = Now.AddMilliseconds(Milliseconds)

@@ -5,6 +5,7 @@ Public Class FRM_MAIN
     Inherits Form
 
     Public WithEvents MAIN As New MenuStrip
+    Public WithEvents M_MT_UOM As New ToolStripMenuItem("Unit of Measure")
     Public WithEvents M_POS_CUR_NOTE As New ToolStripMenuItem("POS Currency Notes")
     Public WithEvents M_LICENSE As New ToolStripMenuItem("License")
 
@@ -13,6 +14,7 @@ Public Class FRM_MAIN
         IsMdiContainer = True
         Size = New Size(1000, 680)
         WindowState = FormWindowState.Maximized
+        MAIN.Items.Add(New ToolStripMenuItem("Master Tables", Nothing, M_MT_UOM))
         MAIN.Items.Add(New ToolStripMenuItem("POS", Nothing, M_POS_CUR_NOTE))
         MAIN.Items.Add(New ToolStripMenuItem("Help", Nothing, M_LICENSE))
         Controls.Add(MAIN)
@@ -25,6 +27,10 @@ Public Class FRM_MAIN
         Child.MdiParent = Me
         Child.Show()
         Child.BringToFront()
+    End Sub
+
+    Private Sub M_MT_UOM_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_MT_UOM.Click
+        ShowChild(New MT.MT_UOM)
     End Sub
 
     Private Sub M_POS_CUR_NOTE_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_POS_CUR_NOTE.Click

@@ -40,3 +40,13 @@ CREATE TABLE dorvolio_user_per_frm (
 
 INSERT INTO dorvolio_sys_role VALUES (1, 'Administrator', 'Allowed everything', 0);
 INSERT INTO dorvolio_sys_user VALUES ('ADMIN', 'Administrator', 1);
+
+-- The log (MyLog): who did which action to which record of a module, and when.
+CREATE TABLE dorvolio_sys_log (
+  int_id INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
+  var_modid VARCHAR(50) NOT NULL,
+  var_action VARCHAR(20) NOT NULL,
+  var_num TEXT,
+  var_user VARCHAR(50),
+  dat_log DATETIME NOT NULL DEFAULT CURRENT_TIMESTAMP
+);

@@ -67,6 +67,23 @@ Public Class CustomDataGridView
         If DataSource Is Nothing AndAlso Cell IsNot Nothing AndAlso Cell.DataGridView Is Me AndAlso CurrentCell IsNot Cell Then CurrentCell = Cell
     End Sub
 
+    ''' <summary>Cells whose CellValueChanged is running.</summary>
+    Private ReadOnly Raising As New HashSet(Of DataGridViewCell)
+
+    ''' <summary>
+    ''' A cell set again by a handler of its own CellValueChanged raises no second event: Mono raises
+    ''' one for every set, .NET only for another value, and the list forms set the edited row again.
+    ''' </summary>
+    Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
+        Dim Cell = If(e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0, Rows(e.RowIndex).Cells(e.ColumnIndex), Nothing)
+        If Cell IsNot Nothing AndAlso Not Raising.Add(Cell) Then Return
+        Try
+            MyBase.OnCellValueChanged(e)
+        Finally
+            If Cell IsNot Nothing Then Raising.Remove(Cell)
+        End Try
+    End Sub
+
     ''' <summary>The editor's Tag is the column's name, so lookups know which column they serve.</summary>
     Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
         e.Control.Tag = Columns(CurrentCell.ColumnIndex).Name

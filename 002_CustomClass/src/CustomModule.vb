@@ -14,11 +14,29 @@ Public Module CustomModule
     Public P_DEC_PER_SYS As Integer = 2
     ''' <summary>The main MDI window; forms opened from others use it as MdiParent.</summary>
     Public F As Form
+    ''' <summary>Folder of the attached files (setting "AttachFolder", relative to the program folder).</summary>
+    Public AttachFolder As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, If(ConfigurationManager.AppSettings("AttachFolder"), "Attachments"))
+    ''' <summary>Rows in a page of Pagination_GridView.</summary>
+    Public PageSize As Integer = 50
+    ''' <summary>Procedure and parameters (P1, P2, ... in order) of the list that Pagination_GridView pages.</summary>
+    Public Pro_ProcedureName As String
+    Public Param As New List(Of Object)
+    ''' <summary>The same list as Param: the forms fill it under this name and index it under the other.</summary>
+    Public ReadOnly Property Pro_Param As List(Of Object)
+        Get
+            Return Param
+        End Get
+    End Property
 
+    ''' <summary>Kind of message; CON asks Yes or No.</summary>
     Public Enum MSG_TYPE
         [Error] = 0
         Info = 1
         Warning = 3
+        CON = 4
+        ERR = [Error]
+        COL = Info
+        WAR = Warning
     End Enum
 
     Public Enum MSG_KEY
@@ -26,24 +44,61 @@ Public Module CustomModule
         NoData
         NotFind
         Add_Save
+        Exception
+        INFORMATION_REQUIRED
+        SAVED
+        UPDATED
+        [ERROR]
+        DELETE
+        DELETED
     End Enum
 
     ''' <summary>Form or report: which permission table MyPermission reads.</summary>
     Public Enum FrmRep
         Frm = 0
         POS_CUR_NOTE = Frm
+        APP_MASTERTABLE_UOM = Frm
     End Enum
 
     ''' <summary>A right n is the column tin_per{n} of the role's row in dorvolio_user_per_frm.</summary>
     Public Enum Permission
+        ADD = 1
+        EDIT = 2
+        DELETE = 3
         Save = 5
+        IMPORT = 8
+        EXPORT = 9
+    End Enum
+
+    ''' <summary>Module and action of a line of the log (dorvolio_sys_log).</summary>
+    Public Enum ModuleType
+        MT_UOM
+    End Enum
+
+    Public Enum ActionType
+        ADD
+        EDIT
+        DEL
+    End Enum
+
+    ''' <summary>Kind of a GridHeader column; CBX is a check box.</summary>
+    Public Enum ColumnType
+        TXT
+        CBX
     End Enum
 
     Private ReadOnly Messages As New Dictionary(Of MSG_KEY, String) From {
         {MSG_KEY.Message, "{0}"},
         {MSG_KEY.NoData, "{0} does not exist!"},
         {MSG_KEY.NotFind, "No record found!"},
-        {MSG_KEY.Add_Save, "Saved successfully."}}
+        {MSG_KEY.Add_Save, "Saved successfully."},
+        {MSG_KEY.Exception, "{0}"},
+        {MSG_KEY.INFORMATION_REQUIRED, "Please fill in the required information."},
+        {MSG_KEY.SAVED, "The {0}: '{1}' is saved successfully."},
+        {MSG_KEY.UPDATED, "The {0}: '{1}' is updated successfully."},
+        {MSG_KEY.ERROR, "Error: {0}"},
+        {MSG_KEY.DELETE, "Do you want to delete the {0}: '{1}'?"},
+        {MSG_KEY.DELETED, "The {0}: '{1}' is deleted successfully."}}
 
     ''' <summary>A new connection from the setting "DORVOLIO" (connectionStrings).</summary>
     Public Function Connection() As MySqlConnection
@@ -59,6 +114,7 @@ Public Module CustomModule
         Select Case Type
             Case MSG_TYPE.Error : Style = MsgBoxStyle.Critical
             Case MSG_TYPE.Warning : Style = MsgBoxStyle.Exclamation
+            Case MSG_TYPE.CON : Style = MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2
             Case Else : Style = MsgBoxStyle.Information
         End Select
         Return MsgBox(Text, Style, AppMsg) = MsgBoxResult.Yes
@@ -151,19 +207,132 @@ Public Module CustomModule
     End Sub
 
     ''' <summary>
-    ''' One adapter per table. Ds gets each table's empty schema, in the table's column order.
-    ''' Keys(i) ("var_id = @var_id") is the key of table i for updates; no built form updates yet.
+    ''' One adapter per table. Ds gets each table's empty schema, in the table's column order (a table
+    ''' named twice is filled under its name and index). Keys(i) ("var_id = @var_id") is the WHERE of
+    ''' table i's UPDATE, which sets every column from the row; command builders add INSERT.
     ''' </summary>
     Public Function MySqlDataAdapter(ByVal Tables() As String, ByVal Key As String, ByVal Keys() As String, ByRef Ds As DataSet) As MySql.Data.MySqlClient.MySqlDataAdapter()
         Ds = New DataSet(Key)
         Dim Result As New List(Of MySql.Data.MySqlClient.MySqlDataAdapter)
         For i As Integer = 0 To Tables.Length - 1
             Dim Da As New MySql.Data.MySqlClient.MySqlDataAdapter("SELECT * FROM " & Tables(i) & " WHERE 1 = 0", Connection())
-            Da.Fill(Ds, Tables(i))
+            Dim Name As String = If(Ds.Tables.Contains(Tables(i)), Tables(i) & i, Tables(i))
+            Da.Fill(Ds, Name)
+            If Keys IsNot Nothing AndAlso i < Keys.Length Then
+                Dim Cols = Ds.Tables(Name).Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToList
+                Da.UpdateCommand = New MySqlCommand("UPDATE " & Tables(i) & " SET " & String.Join(", ", Cols.Select(Function(c) c & " = @" & c)) & " WHERE " & Keys(i), Da.SelectCommand.Connection)
+                Cols.ForEach(Sub(c) Da.UpdateCommand.Parameters.Add(New MySqlParameter With {.ParameterName = "@" & c, .SourceColumn = c}))
+            End If
             Result.Add(Da)
         Next
         Return Result.ToArray
     End Function
+
+    ''' <summary>INSERT INTO Table the pairs {"col", value, "col", value, ...}.</summary>
+    Public Sub InsertTable(ByVal Table As String, ByVal ParamArray Pairs() As Object)
+        Pairs = Flat(Pairs)
+        Using Cn = Connection(), Cmd As New MySqlCommand("", Cn)
+            Dim Cols As New List(Of String), Names As New List(Of String)
+            For i As Integer = 0 To Pairs.Length - 2 Step 2
+                Cols.Add(CStr(Pairs(i))) : Names.Add("@i" & Names.Count)
+                Cmd.Parameters.AddWithValue(Names.Last, If(Pairs(i + 1), DBNull.Value))
+            Next
+            Cmd.CommandText = "INSERT INTO " & Table & " (" & String.Join(", ", Cols) & ") VALUES (" & String.Join(", ", Names) & ")"
+            Cn.Open()
+            Cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>True when Table has a row for Cond; with ShowMessage it says that Args(0) Args(1) already exists.</summary>
+    Public Function Exist(ByVal Table As String, ByVal Field As String, ByVal Cond() As Object, ByVal Args() As String, Optional ByVal ShowMessage As Boolean = True) As Boolean
+        If GetTable(Table, Field, Nothing, Cond).Rows.Count = 0 Then Return False
+        If ShowMessage Then MsgBox("The " & Args(0) & ": '" & Args(1) & "' is already existed.", MsgBoxStyle.Exclamation, AppMsg)
+        Return True
+    End Function
+
+    ''' <summary>A line of the log: who did Action on record Id of Kind, and when.</summary>
+    Public Sub MyLog(ByVal Kind As ModuleType, ByVal Action As ActionType, ByVal Id As String)
+        InsertTable("dorvolio_sys_log", "var_modid", Kind.ToString, "var_action", Action.ToString, "var_num", Id, "var_user", UID)
+    End Sub
+
+    ''' <summary>The tables and columns that refer to a record of each list.</summary>
+    Private ReadOnly References As New Dictionary(Of String, String()()) From {
+        {"MT_UOM", {New String() {"dorvolio_mt_ite_pri", "var_uomid"}}}}
+
+    ''' <summary>True (after a message) when another table refers to record Id of list Key.</summary>
+    Public Function SysInUsed(ByVal Key As String, ByVal Id As String) As Boolean
+        For Each Ref In References(Key)
+            If GetTable(Ref(0), Ref(1), Nothing, {Ref(1), "=", Id}).Rows.Count > 0 Then
+                MsgBox("The code '" & Id & "' is in use in " & Ref(0) & ". It can't be deleted.", MsgBoxStyle.Exclamation, AppMsg)
+                Return True
+            End If
+        Next
+        Return False
+    End Function
+
+    ''' <summary>Empties text boxes, unticks check boxes, unselects combo boxes; Focus puts the cursor in the first.</summary>
+    Public Sub ClearCtrl(ByVal Ctrls() As Control, ByVal Focus As Boolean)
+        For Each C In Ctrls
+            If TypeOf C Is CheckBox Then
+                DirectCast(C, CheckBox).Checked = False
+            ElseIf TypeOf C Is ComboBox Then
+                DirectCast(C, ComboBox).SelectedIndex = -1
+            Else
+                C.Text = ""
+            End If
+        Next
+        If Focus AndAlso Ctrls.Length > 0 Then Ctrls(0).Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Unbound grid columns, named and headed Names, sized by the weights Widths; the columns named
+    ''' in Special take the kind in Types. Rows are selected whole.
+    ''' </summary>
+    Public Sub GridHeader(ByVal DGV As DataGridView, ByVal Names() As String, ByVal Widths() As Integer, ByVal Special() As String, ByVal Types() As ColumnType, Optional ByVal Format() As String = Nothing)
+        DGV.Columns.Clear()
+        DGV.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
+        DGV.SelectionMode = DataGridViewSelectionMode.FullRowSelect
+        For i As Integer = 0 To Names.Length - 1
+            Dim k As Integer = If(Special Is Nothing, -1, Array.IndexOf(Special, Names(i)))
+            Dim Col As DataGridViewColumn = If(k >= 0 AndAlso Types(k) = ColumnType.CBX, New DataGridViewCheckBoxColumn, CType(New DataGridViewTextBoxColumn, DataGridViewColumn))
+            Col.Name = Names(i) : Col.HeaderText = Names(i) : Col.FillWeight = Widths(i)
+            Col.SortMode = DataGridViewColumnSortMode.NotSortable
+            DGV.Columns.Add(Col)
+        Next
+    End Sub
+
+    ''' <summary>Makes the named columns read-only (or editable).</summary>
+    Public Sub GridCellReadOnly(ByVal Value As Boolean, ByVal DGV As DataGridView, ByVal Names() As String)
+        For Each Name In Names
+            DGV.Columns(Name).ReadOnly = Value
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Fills the grid with a page of Pro_ProcedureName, called with Param as P1, P2, ... then the page
+    ''' and PageSize. Mode 2 and 3 show page Page (0 is the first), mode 4 the last. The procedure
+    ''' returns the rows, then the record count, the page it shows and the page count.
+    ''' </summary>
+    Public Sub Pagination_GridView(ByVal DGV As DataGridView, ByVal T_Page As ToolStripItem, ByVal L_Page As ToolStripItem, ByVal Mode As Integer, Optional ByVal Page As Integer = 0)
+        Dim Pairs As New List(Of Object)
+        Dim Values As New List(Of Object)(Param)
+        Values.Add(If(Mode = 4, Integer.MaxValue, Math.Max(Page, 1))) : Values.Add(PageSize)
+        For i As Integer = 0 To Values.Count - 1
+            Pairs.Add("P" & (i + 1)) : Pairs.Add(Values(i))
+        Next
+        Dim Ds = GetProcedure(Pro_ProcedureName, Pairs.ToArray)
+        Dim Rows As New List(Of DataGridViewRow)
+        For Each r As DataRow In Ds.Tables(0).Rows
+            Dim Row As New DataGridViewRow
+            Row.CreateCells(DGV, r.ItemArray.Take(DGV.ColumnCount).Select(Function(v) If(IsDBNull(v), Nothing, v)).ToArray)
+            Rows.Add(Row)
+        Next
+        DGV.Rows.Clear()
+        DGV.Rows.AddRange(Rows.ToArray)
+        Dim Info As DataRow = Ds.Tables(1).Rows(0)
+        T_Page.Text = Info(1)
+        L_Page.Text = If(Rows.Count = 0, "No record in page " & Info(1), Info(0) & " record(s), page " & Info(1) & " of " & Info(2))
+    End Sub
 
     ''' <summary>
     ''' Builds the grid's columns from the layout stored under Key and Caption in dorvolio_sys_grid.
@@ -257,6 +426,24 @@ Public Module CustomModule
             Return Nothing
         End Try
     End Function
+
+    ''' <summary>
+    ''' Shows on Item how many files are attached to Key ("MODULE\code", a folder under AttachFolder).
+    ''' Status is the record's status where it has one.
+    ''' </summary>
+    Public Sub MyAttachFile(ByVal Key As String, ByVal Status As String, ByVal Item As ToolStripItem)
+        Dim Folder As String = IO.Path.Combine(AttachFolder, Key.Replace("\", IO.Path.DirectorySeparatorChar))
+        Dim Count As Integer = If(IO.Directory.Exists(Folder), IO.Directory.GetFiles(Folder).Length, 0)
+        Item.Text = Text.RegularExpressions.Regex.Replace(Item.Text, " \(\d+\)$", "") & If(Count > 0, " (" & Count & ")", "")
+    End Sub
+
+    ''' <summary>Items that don't fit on the menu go to its overflow button.</summary>
+    Public Sub MyOverFlowMenuStrip(ByVal Menu As ToolStrip)
+        Menu.CanOverflow = True
+        For Each Item As ToolStripItem In Menu.Items
+            Item.Overflow = ToolStripItemOverflow.AsNeeded
+        Next
+    End Sub
 
     ''' <summary>Gives Form the main window's icon.</summary>
     Public Sub MyIcon(ByVal Form As Form)
