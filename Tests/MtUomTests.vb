@@ -12,15 +12,16 @@ Public Class MtUomTests
 
     ''' <summary>
     ''' Clicks Item and works the windows it opens: messages get Answer (else OK), file dialogs
-    ''' get File, the import/export window gets OK once and then Close. Returns the messages.
+    ''' get File, the import/export window gets Update ticked, OK once and then Close. Returns the messages.
     ''' </summary>
-    Private Shared Function Act(ByVal Item As ToolStripItem, Optional ByVal Answer As String = "OK", Optional ByVal File As String = Nothing) As List(Of String)
+    Private Shared Function Act(ByVal Item As ToolStripItem, Optional ByVal Answer As String = "OK", Optional ByVal File As String = Nothing, Optional ByVal Update As Boolean = False) As List(Of String)
         Dim Messages As New List(Of String), Started As Boolean
         Dim Timer = Answering(Sub(Box)
                                   If MessageText(Box) IsNot Nothing Then
                                       Messages.Add(MessageText(Box))
                                       Click(Box, If(Box.Controls.OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = Answer), Answer, "OK"))
                                   ElseIf Not ChooseFile(Box, File) AndAlso TypeOf Box Is IE.SYS_IE AndAlso Application.OpenForms.Count = 3 Then
+                                      DirectCast(Box, IE.SYS_IE).R_1.Checked = Update
                                       Click(Box, If(Started, "Close", "OK")) : Started = True
                                   End If
                               End Sub)
@@ -149,6 +150,8 @@ Public Class MtUomTests
                    Assert.Equal({"The import is completed."}, Act(Form.M_IMPORT, File:=File))
                    Assert.Equal({"BOX", "KG", "PCS"}, Codes(Form))
                    Assert.Equal({"Box", "Kilogram", "Piece"}, Query("SELECT var_name FROM dorvolio_mt_uom ORDER BY var_id").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray)
+                   Act(Form.M_IMPORT, File:=File, Update:=True)
+                   Assert.Equal({"Box", "Kilo", "Piece"}, Query("SELECT var_name FROM dorvolio_mt_uom ORDER BY var_id").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray)
                End Sub)
     End Sub
 
