@@ -6,6 +6,11 @@ Public Class FRM_MAIN
 
     Public WithEvents MAIN As New MenuStrip
     Public WithEvents M_MT_UOM As New ToolStripMenuItem("Unit of Measure")
+    Public WithEvents M_MT_POS As New ToolStripMenuItem("Position")
+    Public WithEvents M_MT_PRI_COD As New ToolStripMenuItem("Price Code")
+    Public WithEvents M_MT_PMT_METH As New ToolStripMenuItem("Payment Method")
+    Public WithEvents M_MT_LOC As New ToolStripMenuItem("Location")
+    Public WithEvents M_MT_PMT_TERM As New ToolStripMenuItem("Payment Term")
     Public WithEvents M_POS_CUR_NOTE As New ToolStripMenuItem("POS Currency Notes")
     Public WithEvents M_LICENSE As New ToolStripMenuItem("License")
 
@@ -14,7 +19,7 @@ Public Class FRM_MAIN
         IsMdiContainer = True
         Size = New Size(1000, 680)
         WindowState = FormWindowState.Maximized
-        MAIN.Items.Add(New ToolStripMenuItem("Master Tables", Nothing, M_MT_UOM))
+        MAIN.Items.Add(New ToolStripMenuItem("Master Tables", Nothing, M_MT_UOM, M_MT_POS, M_MT_PRI_COD, M_MT_PMT_METH, M_MT_LOC, M_MT_PMT_TERM))
         MAIN.Items.Add(New ToolStripMenuItem("POS", Nothing, M_POS_CUR_NOTE))
         MAIN.Items.Add(New ToolStripMenuItem("Help", Nothing, M_LICENSE))
         Controls.Add(MAIN)
@@ -29,8 +34,20 @@ Public Class FRM_MAIN
         Child.BringToFront()
     End Sub
 
-    Private Sub M_MT_UOM_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_MT_UOM.Click
-        ShowChild(New MT.MT_UOM)
+    Private Sub M_MT_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_MT_UOM.Click, M_MT_POS.Click, M_MT_PRI_COD.Click, M_MT_PMT_METH.Click, M_MT_LOC.Click, M_MT_PMT_TERM.Click
+        If sender Is M_MT_UOM Then
+            ShowChild(New MT.MT_UOM)
+        ElseIf sender Is M_MT_POS Then
+            ShowChild(New MT.MT_POS)
+        ElseIf sender Is M_MT_PRI_COD Then
+            ShowChild(New MT.MT_PRI_COD)
+        ElseIf sender Is M_MT_PMT_METH Then
+            ShowChild(New MT.MT_PMT_METH)
+        ElseIf sender Is M_MT_LOC Then
+            ShowChild(New MT.MT_LOC)
+        Else
+            ShowChild(New MT.MT_PMT_TERM)
+        End If
     End Sub
 
     Private Sub M_POS_CUR_NOTE_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_POS_CUR_NOTE.Click

@@ -50,3 +50,33 @@ CREATE TABLE dorvolio_sys_log (
   var_user VARCHAR(50),
   dat_log DATETIME NOT NULL DEFAULT CURRENT_TIMESTAMP
 );
+
+-- Settings of the system, a value by id (FUN_CUR: the functional currency).
+CREATE TABLE dorvolio_sys_config (
+  var_id VARCHAR(50) NOT NULL PRIMARY KEY,
+  var_name VARCHAR(250)
+);
+
+INSERT INTO dorvolio_sys_config VALUES ('FUN_CUR', 'USD');
+
+DELIMITER //
+-- A page of a list (Pagination_GridView): columns C of table T (code var_id, flag tin_inactive)
+-- whose code holds P1, only the active ones when P2 is 'TRUE', page P3 (past the last gives the
+-- last) of P4 rows by code; then the record count, the page shown and the page count.
+CREATE PROCEDURE DORVOLIO_PRO_PAGE(IN T VARCHAR(64), IN C VARCHAR(1000), IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
+BEGIN
+  SET @w = CONCAT(' FROM ', T, ' WHERE var_id LIKE CONCAT(''%'', ?, ''%'') AND (? <> ''TRUE'' OR tin_inactive = 0)');
+  SET @p1 = COALESCE(P1, ''), @p2 = COALESCE(P2, '');
+  SET @s = CONCAT('SELECT COUNT(*) INTO @total', @w);
+  PREPARE st FROM @s;
+  EXECUTE st USING @p1, @p2;
+  SET @pages = GREATEST(CEIL(@total / P4), 1);
+  SET @page = LEAST(GREATEST(P3, 1), @pages);
+  SET @skip = (@page - 1) * P4, @rows = P4;
+  SET @s = CONCAT('SELECT ', C, @w, ' ORDER BY var_id LIMIT ?, ?');
+  PREPARE st FROM @s;
+  EXECUTE st USING @p1, @p2, @skip, @rows;
+  DEALLOCATE PREPARE st;
+  SELECT @total, @page, @pages;
+END //
+DELIMITER ;

@@ -28,29 +28,72 @@ Public Module CustomModule
         End Get
     End Property
 
-    ''' <summary>Kind of message; CON asks Yes or No.</summary>
+    ''' <summary>Kind of message, under each form's spelling; CON asks Yes or No.</summary>
     Public Enum MSG_TYPE
         [Error] = 0
         Info = 1
         Warning = 3
         CON = 4
         ERR = [Error]
+        _Error_ = [Error]
+        Critical = [Error]
+        System = [Error]
         COL = Info
+        Success = Info
+        Saved = Info
+        SUC = Info
+        Information = Info
+        _Information_ = Info
         WAR = Warning
+        Warn = Warning
+        _Warning_ = Warning
+        INS = Warning
+        Question = CON
+        _Question_ = CON
+        Warning_Delete = CON
     End Enum
 
+    ''' <summary>A message, under each form's spelling (16 is a raw value in MT_POS); DELETE asks Yes or No.</summary>
     Public Enum MSG_KEY
-        Message
-        NoData
-        NotFind
-        Add_Save
-        Exception
-        INFORMATION_REQUIRED
-        SAVED
-        UPDATED
-        [ERROR]
-        DELETE
-        DELETED
+        Message = 0
+        NoData = 1
+        NotFind = 2
+        Add_Save = 3
+        Exception = 4
+        SAVED = 5
+        UPDATED = 6
+        [ERROR] = 7
+        DELETE = 8
+        DELETED = 9
+        INFORMATION_REQUIRED = 16
+        NIS1 = NotFind
+        InsertSuccess = SAVED
+        Save = SAVED
+        _K000 = SAVED
+        Sys_Added = SAVED
+        UpdateSuccess = UPDATED
+        Update = UPDATED
+        _K002 = UPDATED
+        Sys_Edited = UPDATED
+        ErrorSaving = [ERROR]
+        Critical_Msg = [ERROR]
+        NOA2 = [ERROR]
+        _V009 = [ERROR]
+        Sys_Message = [ERROR]
+        DeleteQuestion = DELETE
+        Delete_Field = DELETE
+        DELE3 = DELETE
+        _K005 = DELETE
+        Sys_DeleteConfirm = DELETE
+        DeleteSuccess = DELETED
+        Delete_Msg = DELETED
+        DELE1 = DELETED
+        _K001 = DELETED
+        Sys_Deleted = DELETED
+        Mandatory_Field = INFORMATION_REQUIRED
+        NOS2 = INFORMATION_REQUIRED
+        _M016 = INFORMATION_REQUIRED
+        Sys_Required = INFORMATION_REQUIRED
     End Enum
 
     ''' <summary>Form or report: which permission table MyPermission reads.</summary>
@@ -58,6 +101,10 @@ Public Module CustomModule
         Frm = 0
         POS_CUR_NOTE = Frm
         APP_MASTERTABLE_UOM = Frm
+        MT_POS = Frm
+        Normal = Frm
+        NONE = Frm
+        FALSE_ = Frm
     End Enum
 
     ''' <summary>A right n is the column tin_per{n} of the role's row in dorvolio_user_per_frm.</summary>
@@ -68,23 +115,40 @@ Public Module CustomModule
         Save = 5
         IMPORT = 8
         EXPORT = 9
+        ImportExcel = IMPORT
+        ExportToExcel = EXPORT
     End Enum
 
     ''' <summary>Module and action of a line of the log (dorvolio_sys_log).</summary>
     Public Enum ModuleType
         MT_UOM
+        Pos
+        Price_Code
+        PMT_METH
+        _MT_LOC_
+        MT_PMT_TERM
     End Enum
 
     Public Enum ActionType
         ADD
         EDIT
         DEL
+        INS = ADD
+        _INSERT_ = ADD
+        UPD = EDIT
+        _EDIT_ = EDIT
+        Delete = DEL
+        _DELETE_ = DEL
     End Enum
 
-    ''' <summary>Kind of a GridHeader column; CBX is a check box.</summary>
+    ''' <summary>Kind of a GridHeader column; CBX (under each form's spelling) is a check box.</summary>
     Public Enum ColumnType
         TXT
         CBX
+        Check = CBX
+        Bit = CBX
+        CheckBox = CBX
+        CheckBoxColumn = CBX
     End Enum
 
     Private ReadOnly Messages As New Dictionary(Of MSG_KEY, String) From {
@@ -114,9 +178,9 @@ Public Module CustomModule
         Select Case Type
             Case MSG_TYPE.Error : Style = MsgBoxStyle.Critical
             Case MSG_TYPE.Warning : Style = MsgBoxStyle.Exclamation
-            Case MSG_TYPE.CON : Style = MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2
             Case Else : Style = MsgBoxStyle.Information
         End Select
+        If Type = MSG_TYPE.CON OrElse Key = MSG_KEY.DELETE Then Style = MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2
         Return MsgBox(Text, Style, AppMsg) = MsgBoxResult.Yes
     End Function
 
@@ -252,15 +316,19 @@ Public Module CustomModule
 
     ''' <summary>A line of the log: who did Action on record Id of Kind, and when.</summary>
     Public Sub MyLog(ByVal Kind As ModuleType, ByVal Action As ActionType, ByVal Id As String)
-        InsertTable("dorvolio_sys_log", "var_modid", Kind.ToString, "var_action", Action.ToString, "var_num", Id, "var_user", UID)
+        ' The action under its first name (ADD, EDIT, DEL), whichever spelling the form used.
+        Dim Name As String = GetType(ActionType).GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static).First(Function(f) f.GetValue(Nothing).Equals(Action)).Name
+        InsertTable("dorvolio_sys_log", "var_modid", Kind.ToString, "var_action", Name, "var_num", Id, "var_user", UID)
     End Sub
 
     ''' <summary>The tables and columns that refer to a record of each list.</summary>
     Private ReadOnly References As New Dictionary(Of String, String()()) From {
-        {"MT_UOM", {New String() {"dorvolio_mt_ite_pri", "var_uomid"}}}}
+        {"MT_UOM", {New String() {"dorvolio_mt_ite_pri", "var_uomid"}}},
+        {"MT_PRI_COD", {New String() {"dorvolio_mt_ite_pri", "var_pricecode"}}}}
 
     ''' <summary>True (after a message) when another table refers to record Id of list Key.</summary>
     Public Function SysInUsed(ByVal Key As String, ByVal Id As String) As Boolean
+        If Not References.ContainsKey(Key) Then Return False
         For Each Ref In References(Key)
             If GetTable(Ref(0), Ref(1), Nothing, {Ref(1), "=", Id}).Rows.Count > 0 Then
                 MsgBox("The code '" & Id & "' is in use in " & Ref(0) & ". It can't be deleted.", MsgBoxStyle.Exclamation, AppMsg)
@@ -268,6 +336,21 @@ Public Module CustomModule
             End If
         Next
         Return False
+    End Function
+
+    ''' <summary>Enables or disables the controls.</summary>
+    Public Sub EnableCtrl(ByVal Value As Boolean, ByVal ParamArray Ctrls() As Control)
+        For Each C In Ctrls
+            C.Enabled = Value
+        Next
+    End Sub
+
+    ''' <summary>True (after a message, with the cursor in it) when nothing of the list is chosen in Box; Args(0) names it.</summary>
+    Public Function InvalidComboBox(ByVal Box As ComboBox, ByVal Args() As String) As Boolean
+        If Box.SelectedIndex >= 0 Then Return False
+        MsgBox("Please select the " & Args(0) & ".", MsgBoxStyle.Exclamation, AppMsg)
+        Box.Focus()
+        Return True
     End Function
 
     ''' <summary>Empties text boxes, unticks check boxes, unselects combo boxes; Focus puts the cursor in the first.</summary>

@@ -2,7 +2,8 @@
 ''' Lookup list shown inside a form (TopLevel False) under the box or cell it serves. It runs
 ''' Pro_ProcedureName with Pro_Param as P1, P2, ... and lists the rows in DGV (named "dgv"). Keys
 ''' typed in the list go to Pro_TextBox and filter the list through P1; Escape closes it. The
-''' caller handles DGV's CellDoubleClick and KeyDown to take the selected row.
+''' caller handles DGV's CellDoubleClick and KeyDown to take the selected row. A fixed list is
+''' given in Pro_DT instead; Pro_ProcedureName then holds the current value, whose row is selected.
 ''' </summary>
 Public Class SHOW
     Inherits Form
@@ -11,6 +12,7 @@ Public Class SHOW
     Public Pro_ProcedureName As String
     Public Pro_Param As New List(Of Object)
     Public Pro_TextBox As TextBox
+    Public Pro_DT As DataTable
 
     Public Sub New()
         Name = "SHOW"
@@ -22,7 +24,10 @@ Public Class SHOW
 
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         MyBase.OnLoad(e)
-        FillLookup(DGV, Pro_ProcedureName, Pro_Param)
+        If Pro_DT Is Nothing Then FillLookup(DGV, Pro_ProcedureName, Pro_Param) : Return
+        DGV.DataSource = Pro_DT
+        Dim Current = DGV.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) NullOK(r.Cells(0).Value) = Pro_ProcedureName)
+        If Current IsNot Nothing Then DGV.CurrentCell = Current.Cells(0) : Current.Selected = True
     End Sub
 
     Private Sub DGV_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles DGV.KeyDown

@@ -6,6 +6,22 @@ BEGIN
   IF P1 = 'MT_UOM' THEN
     SELECT var_id AS `UOM Code`, var_name AS `UOM Name`, var_desc AS `Remark`, tin_inactive AS `Inactive`
     FROM dorvolio_mt_uom ORDER BY var_id;
+  ELSEIF P1 = 'MT_POS' THEN
+    SELECT var_id AS `Position Code`, var_name AS `Position Name`, var_addr AS `Position Name (S.L)`, var_desc AS `Remark`, tin_inactive AS `Inactive`
+    FROM dorvolio_mt_pos ORDER BY var_id;
+  ELSEIF P1 = 'Price_Code' THEN
+    SELECT var_id AS `Price Code`, var_name AS `Description`, var_desc AS `Remark`, tin_reportprice AS `Comparative Price`, tin_inactive AS `Inactive`
+    FROM dorvolio_mt_pri_cod ORDER BY var_id;
+  ELSEIF P1 = 'MT_PMT_METH' THEN
+    SELECT var_id AS `Payment Method Code`, var_name AS `Description`, var_desc AS `Remark`, tin_inactive AS `Inactive`
+    FROM dorvolio_mt_pmt_meth ORDER BY var_id;
+  ELSEIF P1 = 'L_Location' THEN
+    SELECT var_id AS `Location Code`, var_name AS `Location Name`, var_addr AS `Address`, var_desc AS `Remark`, tin_posloc AS `POS Location`, tin_inactive AS `Inactive`
+    FROM dorvolio_mt_loc ORDER BY var_id;
+  ELSEIF P1 = 'MT_PMT_TERM' THEN
+    SELECT var_id AS `Payment Term Code`, var_name AS `Description`, var_type AS `Type`, int_daydue AS `Net Due Days`, dou_disc AS `Discount %`,
+      int_daydisc AS `Discount Days`, int_dayminpay AS `Min Days to Pay`, tin_inactive AS `Inactive`
+    FROM dorvolio_mt_pmt_term ORDER BY var_id;
   END IF;
 END //
 DELIMITER ;

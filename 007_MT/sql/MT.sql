@@ -3,10 +3,11 @@
 CREATE TABLE dorvolio_mt_cur (
   var_id VARCHAR(10) NOT NULL PRIMARY KEY,
   var_name VARCHAR(100),
-  tin_inactive TINYINT NOT NULL DEFAULT 0
+  tin_inactive TINYINT NOT NULL DEFAULT 0,
+  int_per INT NOT NULL DEFAULT 2
 );
 
-INSERT INTO dorvolio_mt_cur VALUES ('USD', 'US Dollar', 0), ('EUR', 'Euro', 0), ('KHR', 'Cambodian Riel', 0), ('THB', 'Thai Baht', 1);
+INSERT INTO dorvolio_mt_cur (var_id, var_name, tin_inactive) VALUES ('USD', 'US Dollar', 0), ('EUR', 'Euro', 0), ('KHR', 'Cambodian Riel', 0), ('THB', 'Thai Baht', 1);
 
 DELIMITER //
 -- Currency lookup: P1 a part of the code or name, P2 'TRUE' for active currencies only.
@@ -53,22 +54,79 @@ CREATE TABLE dorvolio_mt_uom (
 INSERT INTO dorvolio_user_per_frm VALUES (1, 'MT_UOM', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1);
 
 DELIMITER //
--- Unit of measure list: P1 a part of the code, P2 'TRUE' for active units only, P3 the page
--- (past the last gives the last), P4 rows a page. Then: record count, page shown, page count.
+-- The list procedures (Pagination_GridView): P1 a part of the code, P2 'TRUE' for active records
+-- only, P3 the page, P4 rows a page; see DORVOLIO_PRO_PAGE.
 CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_UOM(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
-BEGIN
-  DECLARE total INT;
-  DECLARE pages INT;
-  DECLARE skip INT;
-  SELECT COUNT(*) INTO total FROM dorvolio_mt_uom
-  WHERE var_id LIKE CONCAT('%', COALESCE(P1, ''), '%') AND (COALESCE(P2, '') <> 'TRUE' OR tin_inactive = 0);
-  SET pages = GREATEST(CEIL(total / P4), 1);
-  SET P3 = LEAST(GREATEST(P3, 1), pages);
-  SET skip = (P3 - 1) * P4;
-  SELECT var_id AS `UOM Code`, var_name AS `UOM Name`, var_desc AS `Remark`, tin_inactive AS `Inactive`
-  FROM dorvolio_mt_uom
-  WHERE var_id LIKE CONCAT('%', COALESCE(P1, ''), '%') AND (COALESCE(P2, '') <> 'TRUE' OR tin_inactive = 0)
-  ORDER BY var_id LIMIT skip, P4;
-  SELECT total, P3, pages;
-END //
+  CALL DORVOLIO_PRO_PAGE('dorvolio_mt_uom', 'var_id AS `UOM Code`, var_name AS `UOM Name`, var_desc AS `Remark`, tin_inactive AS `Inactive`', P1, P2, P3, P4) //
+CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_POS(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
+  CALL DORVOLIO_PRO_PAGE('dorvolio_mt_pos', 'var_id AS `Position Code`, var_name AS `Position Name`, var_addr AS `Position Name (S.L)`, var_desc AS `Remark`, tin_inactive AS `Inactive`', P1, P2, P3, P4) //
+CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_PRI_COD(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
+  CALL DORVOLIO_PRO_PAGE('dorvolio_mt_pri_cod', 'var_id AS `Price Code`, var_name AS `Description`, var_desc AS `Remark`, tin_reportprice AS `Comparative Price`, tin_inactive AS `Inactive`', P1, P2, P3, P4) //
+CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_PMT_METH(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
+  CALL DORVOLIO_PRO_PAGE('dorvolio_mt_pmt_meth', 'var_id AS `Payment Method Code`, var_name AS `Description`, var_desc AS `Remark`, tin_inactive AS `Inactive`', P1, P2, P3, P4) //
+CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_LOC(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
+  CALL DORVOLIO_PRO_PAGE('dorvolio_mt_loc', 'var_id AS `Location Code`, var_name AS `Location Name`, var_addr AS `Address`, var_desc AS `Remark`, tin_posloc AS `POS Location`, tin_inactive AS `Inactive`', P1, P2, P3, P4) //
+CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_PMT_TERM(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
+  CALL DORVOLIO_PRO_PAGE('dorvolio_mt_pmt_term', 'var_id AS `Payment Term Code`, var_name AS `Description`, var_type AS `Type`, int_daydue AS `Net Due Days`, dou_disc AS `Discount %`, int_daydisc AS `Discount Days`, int_dayminpay AS `Min Days to Pay`, tin_inactive AS `Inactive`', P1, P2, P3, P4) //
+
+-- Decimals of percentages: of the functional currency (P1 'DEC_FUN'), else of currency P2.
+CREATE PROCEDURE DORVOLIO_PRO_LOAD_CUR_RATE_DEC(IN P1 VARCHAR(20), IN P2 VARCHAR(10))
+  SELECT int_per FROM dorvolio_mt_cur
+  WHERE var_id = IF(P1 = 'DEC_FUN', (SELECT var_name FROM dorvolio_sys_config WHERE var_id = 'FUN_CUR'), P2) //
 DELIMITER ;
+
+-- Positions, price codes, payment methods, locations and payment terms, in the order of their grids.
+CREATE TABLE dorvolio_mt_pos (
+  var_id VARCHAR(100) NOT NULL PRIMARY KEY,
+  var_name VARCHAR(250),
+  var_addr VARCHAR(2000),
+  var_desc VARCHAR(2000),
+  tin_inactive TINYINT(1) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE dorvolio_mt_pri_cod (
+  var_id VARCHAR(50) NOT NULL PRIMARY KEY,
+  var_name VARCHAR(250),
+  var_desc VARCHAR(2000),
+  tin_reportprice TINYINT(1) NOT NULL DEFAULT 0,
+  tin_inactive TINYINT(1) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE dorvolio_mt_pmt_meth (
+  var_id VARCHAR(100) NOT NULL PRIMARY KEY,
+  var_name VARCHAR(250),
+  var_desc VARCHAR(2000),
+  tin_inactive TINYINT(1) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE dorvolio_mt_loc (
+  var_id VARCHAR(100) NOT NULL PRIMARY KEY,
+  var_name VARCHAR(250),
+  var_addr VARCHAR(2000),
+  var_desc VARCHAR(2000),
+  tin_posloc TINYINT(1) NOT NULL DEFAULT 0,
+  tin_inactive TINYINT(1) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE dorvolio_mt_pmt_term (
+  var_id VARCHAR(100) NOT NULL PRIMARY KEY,
+  var_name VARCHAR(250),
+  var_type VARCHAR(20) NOT NULL DEFAULT 'Standard',
+  int_daydue INT NOT NULL DEFAULT 0,
+  dou_disc DOUBLE NOT NULL DEFAULT 0,
+  int_daydisc INT NOT NULL DEFAULT 0,
+  int_dayminpay INT NOT NULL DEFAULT 0,
+  tin_inactive TINYINT(1) NOT NULL DEFAULT 0
+);
+
+-- Leasing instalments of a payment term (MT_PMT_TERM_SD).
+CREATE TABLE dorvolio_mt_pmt_term_sd (
+  var_id VARCHAR(100) NOT NULL,
+  int_line INT NOT NULL,
+  int_daydue INT NOT NULL DEFAULT 0,
+  dou_per DOUBLE NOT NULL DEFAULT 0,
+  PRIMARY KEY (var_id, int_line)
+);
+
+INSERT INTO dorvolio_user_per_frm VALUES (1, 'MT_POS', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1), (1, 'MT_PRI_COD', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1),
+  (1, 'MT_PMT_METH', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1), (1, 'MT_LOC', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1), (1, 'MT_PMT_TERM', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1);

@@ -26,7 +26,7 @@ Public Class MT_LOC
         ' cannot be edited in the grid.
         Call GridCellReadOnly(True, DGV, New String() {"Location Code"})
 
-        Da = MySqlDataAdapter(New String() {"dorvolio_mt_loc"},
+        Da = CustomClass.CustomModule.MySqlDataAdapter(New String() {"dorvolio_mt_loc"},
                               "MT_LOC",
                               New String() {"var_id = @var_id"},
                               Ds
@@ -231,10 +231,10 @@ Public Class MT_LOC
                 Dim ID As String = DGV.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value).FirstOrDefault
                 ' The deletion is abandoned when SysInUsed returns True for this code.
                 If SysInUsed("MT_LOC", ID) Then Exit Sub
-                If Loading_Message(MSG_TYPE._Question_, MSG_KEY._K005, New String() {"locaiton", ID}) Then
+                If Loading_Message(MSG_TYPE._Question_, MSG_KEY._K005, New String() {"location", ID}) Then
                     DeleteTable("dorvolio_mt_loc", "var_id", "=", ID)
                     Call MyLog(ModuleType._MT_LOC_, ActionType._DELETE_, ID)
-                    Call Loading_Message(MSG_TYPE._Information_, MSG_KEY._K001, New String() {"locaiton", ID})
+                    Call Loading_Message(MSG_TYPE._Information_, MSG_KEY._K001, New String() {"location", ID})
 
                     DGV.SelectedRows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) DGV.Rows.Remove(r))
                     Call ClearCtrl(New Control() {T_ID, T_NAME, T_ADDR, T_DESC, K_INA}, True)

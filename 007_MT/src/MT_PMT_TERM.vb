@@ -48,7 +48,7 @@ Public Class MT_PMT_TERM
             DGV.IsNumberDoubleFormatIndex = {"N" & P_DEC_PER_FUN} 'Format Number to Double
             DGV.IsNumberDoubleIndex = {4} ' Cell Index of Double Number Format
             ' Da and Ds hold the table adapter used only by the grid-edit save path.
-            Da = MySqlDataAdapter({"dorvolio_mt_pmt_term"}, "MT_PMT_TERM", {"var_id = @var_id"}, Ds)
+            Da = CustomClass.CustomModule.MySqlDataAdapter({"dorvolio_mt_pmt_term"}, "MT_PMT_TERM", {"var_id = @var_id"}, Ds)
             Loading()
         Catch ex As Exception
             Loading_Message(MSG_TYPE.ERR, MSG_KEY.NOA2, ex.Message)

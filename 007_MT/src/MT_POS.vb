@@ -24,7 +24,7 @@ Public Class MT_POS
 
         ' The code is the key that grid saves match on, so it cannot be edited in place.
         GridCellReadOnly(True, DGV, {"Position Code"})
-        Da = MySqlDataAdapter({"dorvolio_mt_pos"}, "MT_POS", {"var_id = @var_id"}, Ds)
+        Da = CustomClass.CustomModule.MySqlDataAdapter({"dorvolio_mt_pos"}, "MT_POS", {"var_id = @var_id"}, Ds)
 
         Me.Loading()
 

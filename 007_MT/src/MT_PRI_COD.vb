@@ -101,7 +101,7 @@ Public Class MT_PRI_COD
         If T_ID.Text.Trim <> "" Then
           Call InsertTable("dorvolio_mt_pri_cod", {"var_id", T_ID.Text.Trim, "var_name", T_NAME.Text.Trim, "var_desc", T_DESC.Text.Trim, "tin_reportprice", If(K_DEF.Checked = True, 1, 0), "tin_inactive", If(K_INA.Checked = True, 1, 0)})
           Call MyLog(ModuleType.Price_Code, ActionType.Add, T_ID.Text.Trim)
-          Call Loading_Message(MSG_TYPE.Saved, MSG_KEY.Save, {"pricecode", T_ID.Text.Trim})
+          Call Loading_Message(MSG_TYPE.Saved, MSG_KEY.Save, {"price code", T_ID.Text.Trim})
           ' The new row is appended and scrolled into view instead of reloading the page.
           DGV.Rows.Add(T_ID.Text.Trim, T_NAME.Text.Trim, T_DESC.Text.Trim, K_DEF.Checked, K_INA.Checked)
           DGV.CurrentCell = DGV.Rows(DGV.RowCount - 1).Cells(0)

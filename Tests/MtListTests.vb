@@ -1,0 +1,235 @@
+Imports System.Reflection
+Imports OfficeOpenXml
+
+''' <summary>
+''' The master lists built on one pattern (position, price code, payment method, location, payment
+''' term), each opened from the main window's menu; a row of data names the menu item, the table
+''' and the noun of the form's messages.
+''' </summary>
+Public Class MtListTests
+    Private Shared Function Open(ByVal Item As String) As Form
+        Dim Main As New DORVOLIO.FRM_MAIN
+        Main.Show()
+        DirectCast(CallByName(Main, Item, CallType.Get), ToolStripItem).PerformClick()
+        Return Main.ActiveMdiChild
+    End Function
+
+    Private Shared Function Ctl(Of T As Control)(ByVal Form As Form, ByVal Name As String) As T
+        Return DirectCast(Form.Controls.Find(Name, True)(0), T)
+    End Function
+
+    ''' <summary>An item of the form's menu or pager.</summary>
+    Private Shared Function Menu(ByVal Form As Form, ByVal Name As String) As ToolStripItem
+        Return {"MAIN", "MAIN_1"}.SelectMany(Function(m) Ctl(Of ToolStrip)(Form, m).Items.Cast(Of ToolStripItem)).First(Function(i) i.Name = Name)
+    End Function
+
+    Private Shared Function Grid(ByVal Form As Form) As DataGridView
+        Return Ctl(Of DataGridView)(Form, "DGV")
+    End Function
+
+    Private Shared Function Codes(ByVal Form As Form) As String()
+        Return Grid(Form).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray
+    End Function
+
+    ''' <summary>Raises a protected On... event method of a control, as a key or click would.</summary>
+    Private Shared Sub Raise(ByVal Target As Control, ByVal Method As String, ByVal Args As EventArgs)
+        Target.GetType.GetMethod(Method, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {Args.GetType}, Nothing).Invoke(Target, {Args})
+    End Sub
+
+    ''' <summary>
+    ''' Clicks Item and works the windows it opens: messages get Answer (else OK), file dialogs get
+    ''' File, the import/export window gets OK once and then Close. Returns the messages.
+    ''' </summary>
+    Private Shared Function Act(ByVal Item As ToolStripItem, Optional ByVal Answer As String = "OK", Optional ByVal File As String = Nothing) As List(Of String)
+        Dim Messages As New List(Of String), Started As Boolean
+        Dim Timer = Answering(Sub(Box)
+                                  If MessageText(Box) IsNot Nothing Then
+                                      Messages.Add(MessageText(Box))
+                                      Click(Box, If(Box.Controls.OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = Answer), Answer, "OK"))
+                                  ElseIf Not ChooseFile(Box, File) AndAlso TypeOf Box Is IE.SYS_IE AndAlso Application.OpenForms.Count = 3 Then
+                                      Click(Box, If(Started, "Close", "OK")) : Started = True
+                                  End If
+                              End Sub)
+        Item.PerformClick()
+        Timer.Stop()
+        Return Messages
+    End Function
+
+    Private Shared Function Add(ByVal Form As Form, ByVal Code As String, ByVal Name As String) As List(Of String)
+        Ctl(Of TextBox)(Form, "T_ID").Text = Code : Ctl(Of TextBox)(Form, "T_NAME").Text = Name
+        Dim Type = Form.Controls.Find("C_TYPE", True)
+        If Type.Length > 0 Then DirectCast(Type(0), ComboBox).SelectedIndex = 0
+        Return Act(Menu(Form, "M_SAVE"))
+    End Function
+
+    <Theory>
+    <InlineData("M_MT_POS", "dorvolio_mt_pos", "position")>
+    <InlineData("M_MT_PRI_COD", "dorvolio_mt_pri_cod", "price code")>
+    <InlineData("M_MT_PMT_METH", "dorvolio_mt_pmt_meth", "payment method")>
+    <InlineData("M_MT_LOC", "dorvolio_mt_loc", "location")>
+    <InlineData("M_MT_PMT_TERM", "dorvolio_mt_pmt_term", "payment term")>
+    Public Sub RecordsAreAddedAndAnEmptyNameOrAnExistingCodeIsRefused(ByVal Item As String, ByVal Table As String, ByVal Noun As String)
+        Ui.Run(Sub()
+                   Query("DELETE FROM " & Table)
+                   Dim Form = Open(Item)
+                   Assert.Equal({"The " & Noun & ": 'A1' is saved successfully."}, Add(Form, "A1", "Alpha"))
+                   Add(Form, "B1", "Beta")
+                   Assert.Equal({"A1", "B1"}, Codes(Form))
+                   Assert.Equal({"Please fill in the required information."}, Add(Form, "C1", ""))
+                   Dim Messages = Add(Form, "A1", "Other")
+                   Assert.EndsWith(": 'A1' is already existed.", Assert.Single(Messages))
+                   Assert.Equal({"A1 Alpha", "B1 Beta"}, Query("SELECT CONCAT(var_id, ' ', var_name) FROM " & Table & " ORDER BY var_id").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray)
+               End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData("M_MT_POS", "dorvolio_mt_pos", "position")>
+    <InlineData("M_MT_PRI_COD", "dorvolio_mt_pri_cod", "price code")>
+    <InlineData("M_MT_PMT_METH", "dorvolio_mt_pmt_meth", "payment method")>
+    <InlineData("M_MT_LOC", "dorvolio_mt_loc", "location")>
+    <InlineData("M_MT_PMT_TERM", "dorvolio_mt_pmt_term", "payment term")>
+    Public Sub ANameEditedInTheGridIsSavedAndARowIsDuplicated(ByVal Item As String, ByVal Table As String, ByVal Noun As String)
+        Ui.Run(Sub()
+                   Query("DELETE FROM " & Table & "; INSERT INTO " & Table & " (var_id, var_name) VALUES ('A1', 'Alpha'), ('B1', 'Beta')")
+                   Dim Form = Open(Item)
+                   Grid(Form).Rows(1).Cells(1).Value = "Bravo"
+                   Assert.Equal({"The " & Noun & ": 'B1' is updated successfully."}, Act(Menu(Form, "M_SAVE")))
+                   Assert.Equal("Bravo", Query("SELECT var_name FROM " & Table & " WHERE var_id = 'B1'").Rows(0)(0))
+                   Grid(Form).CurrentCell = Grid(Form).Rows(0).Cells(1)
+                   Act(Menu(Form, "M_DUP"))
+                   Assert.Equal({"A1", "Alpha"}, {Ctl(Of TextBox)(Form, "T_ID").Text, Ctl(Of TextBox)(Form, "T_NAME").Text})
+               End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData("M_MT_POS", "dorvolio_mt_pos", True)>
+    <InlineData("M_MT_PRI_COD", "dorvolio_mt_pri_cod", True)>
+    <InlineData("M_MT_PMT_METH", "dorvolio_mt_pmt_meth", True)>
+    <InlineData("M_MT_LOC", "dorvolio_mt_loc", True)>
+    <InlineData("M_MT_PMT_TERM", "dorvolio_mt_pmt_term", False)>
+    Public Sub ThePagerMovesThroughThePagesAndEnterInTheCodeBoxSearches(ByVal Item As String, ByVal Table As String, ByVal Searches As Boolean)
+        Ui.Run(Sub()
+                   Query("DELETE FROM " & Table & "; INSERT INTO " & Table & " (var_id, var_name) SELECT CONCAT('U', LPAD(seq, 3, '0')), 'Unit' FROM seq_1_to_120")
+                   Dim Form = Open(Item)
+                   Dim Page = Menu(Form, "T_Page")
+                   Assert.Equal({"1", "50"}, {Page.Text, CStr(Grid(Form).RowCount)})
+                   Menu(Form, "B_N").PerformClick()
+                   Assert.Equal({"2", "U051"}, {Page.Text, Codes(Form)(0)})
+                   Menu(Form, "B_L").PerformClick()
+                   Assert.Equal({"3", "20"}, {Page.Text, CStr(Grid(Form).RowCount)})
+                   Menu(Form, "B_P").PerformClick()
+                   Menu(Form, "B_F").PerformClick()
+                   Assert.Equal({"1", "U001"}, {Page.Text, Codes(Form)(0)})
+                   If Searches Then
+                       Ctl(Of TextBox)(Form, "T_ID").Text = "U11"
+                       Raise(Ctl(Of TextBox)(Form, "T_ID"), "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
+                       Assert.Equal(10, Grid(Form).RowCount)
+                       Assert.All(Codes(Form), Sub(c) Assert.StartsWith("U11", c))
+                   End If
+               End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData("M_MT_POS", "dorvolio_mt_pos", "position")>
+    <InlineData("M_MT_PRI_COD", "dorvolio_mt_pri_cod", "price code")>
+    <InlineData("M_MT_PMT_METH", "dorvolio_mt_pmt_meth", "payment method")>
+    <InlineData("M_MT_LOC", "dorvolio_mt_loc", "location")>
+    <InlineData("M_MT_PMT_TERM", "dorvolio_mt_pmt_term", "payment term")>
+    Public Sub ARecordIsDeletedAfterTheConfirmationAndAFileIsAttached(ByVal Item As String, ByVal Table As String, ByVal Noun As String)
+        Ui.Run(Sub()
+                   Query("DELETE FROM " & Table & "; INSERT INTO " & Table & " (var_id, var_name) VALUES ('A1', 'Alpha'), ('B1', 'Beta')")
+                   Dim Form = Open(Item)
+                   Grid(Form).CurrentCell = Grid(Form).Rows(1).Cells(1)
+                   Dim Question = "Do you want to delete the " & Noun & ": 'B1'?"
+                   Assert.Equal({Question}, Act(Menu(Form, "M_DELETE"), "No"))
+                   Assert.Equal({Question, "The " & Noun & ": 'B1' is deleted successfully."}, Act(Menu(Form, "M_DELETE"), "Yes"))
+                   Assert.Equal({"A1"}, Codes(Form))
+                   Assert.Equal(1, Query("SELECT * FROM " & Table).Rows.Count)
+
+                   Dim Folder = IO.Path.Combine(CustomClass.CustomModule.AttachFolder, Form.Name, "A1")
+                   If IO.Directory.Exists(Folder) Then IO.Directory.Delete(Folder, True)
+                   Dim File = IO.Path.Combine(IO.Path.GetTempPath, "terms.txt")
+                   IO.File.WriteAllText(File, "signed")
+                   Grid(Form).CurrentCell = Grid(Form).Rows(0).Cells(1)
+                   Dim Timer = Answering(Sub(W)
+                                             Dim Upload = TryCast(W, MT.MT_UPLOAD)
+                                             If ChooseFile(W, File) OrElse Upload Is Nothing OrElse Application.OpenForms.Count > 3 Then Exit Sub
+                                             If Upload.L_FILE.Items.Count = 0 Then Upload.B_ADD.PerformClick() Else Upload.B_CLOSE.PerformClick()
+                                         End Sub)
+                   Menu(Form, "M_ATTACH").PerformClick()
+                   Timer.Stop()
+                   Assert.Equal("Attachments (1)", Menu(Form, "M_ATTACH").Text)
+                   Assert.True(IO.File.Exists(IO.Path.Combine(Folder, "terms.txt")))
+               End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData("M_MT_POS", "dorvolio_mt_pos")>
+    <InlineData("M_MT_PRI_COD", "dorvolio_mt_pri_cod")>
+    <InlineData("M_MT_PMT_METH", "dorvolio_mt_pmt_meth")>
+    <InlineData("M_MT_LOC", "dorvolio_mt_loc")>
+    <InlineData("M_MT_PMT_TERM", "dorvolio_mt_pmt_term")>
+    Public Sub RecordsExportedToAnExcelFileAreImportedBack(ByVal Item As String, ByVal Table As String)
+        Ui.Run(Sub()
+                   Query("DELETE FROM " & Table & "; INSERT INTO " & Table & " (var_id, var_name) VALUES ('A1', 'Alpha'), ('B1', 'Beta')")
+                   Dim Form = Open(Item)
+                   Dim File = IO.Path.Combine(IO.Path.GetTempPath, Guid.NewGuid.ToString & ".xlsx")
+                   Assert.Equal({"The export is completed."}, Act(Menu(Form, "M_EXPORT"), File:=File))
+                   Using P As New ExcelPackage(New IO.FileInfo(File))
+                       Dim Ws = P.Workbook.Worksheets(1)
+                       Assert.Equal(Grid(Form).Columns(0).HeaderText, Ws.Cells(1, 1).Value)
+                       Assert.Equal({"A1", "Alpha", "B1", "Beta"}, {Ws.Cells(2, 1).Value, Ws.Cells(2, 2).Value, Ws.Cells(3, 1).Value, Ws.Cells(3, 2).Value})
+                       For c As Integer = 1 To Ws.Dimension.End.Column
+                           Ws.Cells(4, c).Value = Ws.Cells(3, c).Value
+                       Next
+                       Ws.Cells(4, 1).Value = "C1" : Ws.Cells(4, 2).Value = "Gamma"
+                       P.Save()
+                   End Using
+                   Assert.Equal({"The import is completed."}, Act(Menu(Form, "M_IMPORT"), File:=File))
+                   Assert.Equal({"A1", "B1", "C1"}, Codes(Form))
+                   Assert.Equal("Gamma", Query("SELECT var_name FROM " & Table & " WHERE var_id = 'C1'").Rows(0)(0))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub APaymentTermsTypeEnablesItsFieldsAndItsDaysAndLeasingAreStored()
+        Ui.Run(Sub()
+                   Query("DELETE FROM dorvolio_mt_pmt_term; DELETE FROM dorvolio_mt_pmt_term_sd")
+                   Dim Form = Open("M_MT_PMT_TERM")
+                   Dim Type = Ctl(Of ComboBox)(Form, "C_TYPE")
+                   Type.SelectedIndex = 1
+                   Assert.Equal({False, True, True}, {Ctl(Of TextBox)(Form, "T_DAY_DUE1").Enabled, Ctl(Of TextBox)(Form, "T_DAY_DUE2").Enabled, Ctl(Of TextBox)(Form, "T_MIN_PAY").Enabled})
+                   Type.SelectedIndex = 0
+                   Assert.Equal({True, False}, {Ctl(Of TextBox)(Form, "T_DAY_DUE1").Enabled, Ctl(Of TextBox)(Form, "T_DAY_DUE2").Enabled})
+                   Ctl(Of TextBox)(Form, "T_ID").Text = "N30" : Ctl(Of TextBox)(Form, "T_NAME").Text = "Net 30"
+                   Ctl(Of TextBox)(Form, "T_DAY_DUE1").Text = "30" : Ctl(Of TextBox)(Form, "T_DISC1").Text = "2.5" : Ctl(Of TextBox)(Form, "T_DAY_DISC1").Text = "10"
+                   Act(Menu(Form, "M_SAVE"))
+                   Assert.Equal("Standard 30 2.5 10", Query("SELECT CONCAT_WS(' ', var_type, int_daydue, dou_disc, int_daydisc) FROM dorvolio_mt_pmt_term").Rows(0)(0))
+
+                   Dim DGV = Grid(Form)
+                   DGV.CurrentCell = DGV.Rows(0).Cells("Type")
+                   Raise(DGV, "OnKeyDown", New KeyEventArgs(Keys.F5))
+                   Dim List = Form.Controls.OfType(Of CustomClass.SHOW).Single
+                   List.DGV.CurrentCell = List.DGV.Rows(2).Cells(0)
+                   Raise(List.DGV, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                   Assert.Equal("Leasing", DGV.Rows(0).Cells("Type").Value)
+                   Act(Menu(Form, "M_SAVE"))
+                   Assert.Equal("Leasing", Query("SELECT var_type FROM dorvolio_mt_pmt_term").Rows(0)(0))
+
+                   DGV.CurrentCell = DGV.Rows(0).Cells(1)
+                   Dim Timer = Answering(Sub(W)
+                                             Dim Leasing = TryCast(W, MT.MT_PMT_TERM_SD)
+                                             If Leasing Is Nothing OrElse Application.OpenForms.Count > 3 Then
+                                                 If MessageText(W) IsNot Nothing Then Click(W, "OK")
+                                             ElseIf Leasing.DGV.RowCount = 1 Then
+                                                 Leasing.DGV.Rows.Add(30, 50) : Leasing.DGV.Rows.Add(60, 50) : Leasing.B_SAVE.PerformClick()
+                                             Else
+                                                 Leasing.B_CLOSE.PerformClick()
+                                             End If
+                                         End Sub)
+                   Menu(Form, "M_PS").PerformClick()
+                   Timer.Stop()
+                   Assert.Equal({"1 30 50", "2 60 50"}, Query("SELECT CONCAT_WS(' ', int_line, int_daydue, dou_per) FROM dorvolio_mt_pmt_term_sd WHERE var_id = 'N30' ORDER BY int_line").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray)
+               End Sub)
+    End Sub
+End Class
