@@ -36,25 +36,6 @@ Public Class MtListTests
         Target.GetType.GetMethod(Method, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {Args.GetType}, Nothing).Invoke(Target, {Args})
     End Sub
 
-    ''' <summary>
-    ''' Clicks Item and works the windows it opens: messages get Answer (else OK), file dialogs get
-    ''' File, the import/export window gets OK once and then Close. Returns the messages.
-    ''' </summary>
-    Private Shared Function Act(ByVal Item As ToolStripItem, Optional ByVal Answer As String = "OK", Optional ByVal File As String = Nothing) As List(Of String)
-        Dim Messages As New List(Of String), Started As Boolean
-        Dim Timer = Answering(Sub(Box)
-                                  If MessageText(Box) IsNot Nothing Then
-                                      Messages.Add(MessageText(Box))
-                                      Click(Box, If(Box.Controls.OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = Answer), Answer, "OK"))
-                                  ElseIf Not ChooseFile(Box, File) AndAlso TypeOf Box Is IE.SYS_IE AndAlso Application.OpenForms.Count = 3 Then
-                                      Click(Box, If(Started, "Close", "OK")) : Started = True
-                                  End If
-                              End Sub)
-        Item.PerformClick()
-        Timer.Stop()
-        Return Messages
-    End Function
-
     Private Shared Function Add(ByVal Form As Form, ByVal Code As String, ByVal Name As String) As List(Of String)
         Ctl(Of TextBox)(Form, "T_ID").Text = Code : Ctl(Of TextBox)(Form, "T_NAME").Text = Name
         Dim Type = Form.Controls.Find("C_TYPE", True)

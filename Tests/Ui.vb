@@ -69,6 +69,26 @@ Public Module Ui
         Return True
     End Function
 
+    ''' <summary>
+    ''' Clicks Item and works the windows it opens: messages get Answer (else OK), file dialogs
+    ''' get File, the import/export window gets Update ticked, OK once and then Close. Returns the messages.
+    ''' </summary>
+    Public Function Act(ByVal Item As ToolStripItem, Optional ByVal Answer As String = "OK", Optional ByVal File As String = Nothing, Optional ByVal Update As Boolean = False) As List(Of String)
+        Dim Messages As New List(Of String), Started As Boolean
+        Dim Timer = Answering(Sub(Box)
+                                  If MessageText(Box) IsNot Nothing Then
+                                      Messages.Add(MessageText(Box))
+                                      Click(Box, If(Box.Controls.OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = Answer), Answer, "OK"))
+                                  ElseIf Not ChooseFile(Box, File) AndAlso TypeOf Box Is IE.SYS_IE AndAlso Application.OpenForms.Count = 3 Then
+                                      DirectCast(Box, IE.SYS_IE).R_1.Checked = Update
+                                      Click(Box, If(Started, "Close", "OK")) : Started = True
+                                  End If
+                              End Sub)
+        Item.PerformClick()
+        Timer.Stop()
+        Return Messages
+    End Function
+
     ''' <summary>Lets queued window messages and timers run for Milliseconds.</summary>
     Public Sub Pump(Optional ByVal Milliseconds As Integer = 300)
         Dim Until = Now.AddMilliseconds(Milliseconds)
