@@ -11,6 +11,11 @@ Public Class FRM_MAIN
     Public WithEvents M_MT_PMT_METH As New ToolStripMenuItem("Payment Method")
     Public WithEvents M_MT_LOC As New ToolStripMenuItem("Location")
     Public WithEvents M_MT_PMT_TERM As New ToolStripMenuItem("Payment Term")
+    Public WithEvents M_MT_OPT As New ToolStripMenuItem("Optional Field")
+    Public WithEvents M_MT_PREFIX As New ToolStripMenuItem("Number Prefix")
+    Public WithEvents M_ROLE_NEW As New ToolStripMenuItem("New Role")
+    Public WithEvents M_ROLE_EDIT As New ToolStripMenuItem("Edit Role")
+    Public WithEvents M_ROLE_COPY As New ToolStripMenuItem("Copy Role")
     Public WithEvents M_POS_CUR_NOTE As New ToolStripMenuItem("POS Currency Notes")
     Public WithEvents M_LICENSE As New ToolStripMenuItem("License")
 
@@ -19,7 +24,8 @@ Public Class FRM_MAIN
         IsMdiContainer = True
         Size = New Size(1000, 680)
         WindowState = FormWindowState.Maximized
-        MAIN.Items.Add(New ToolStripMenuItem("Master Tables", Nothing, M_MT_UOM, M_MT_POS, M_MT_PRI_COD, M_MT_PMT_METH, M_MT_LOC, M_MT_PMT_TERM))
+        MAIN.Items.Add(New ToolStripMenuItem("Master Tables", Nothing, M_MT_UOM, M_MT_POS, M_MT_PRI_COD, M_MT_PMT_METH, M_MT_LOC, M_MT_PMT_TERM, M_MT_OPT, M_MT_PREFIX))
+        MAIN.Items.Add(New ToolStripMenuItem("System", Nothing, M_ROLE_NEW, M_ROLE_EDIT, M_ROLE_COPY))
         MAIN.Items.Add(New ToolStripMenuItem("POS", Nothing, M_POS_CUR_NOTE))
         MAIN.Items.Add(New ToolStripMenuItem("Help", Nothing, M_LICENSE))
         Controls.Add(MAIN)
@@ -34,7 +40,7 @@ Public Class FRM_MAIN
         Child.BringToFront()
     End Sub
 
-    Private Sub M_MT_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_MT_UOM.Click, M_MT_POS.Click, M_MT_PRI_COD.Click, M_MT_PMT_METH.Click, M_MT_LOC.Click, M_MT_PMT_TERM.Click
+    Private Sub M_MT_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_MT_UOM.Click, M_MT_POS.Click, M_MT_PRI_COD.Click, M_MT_PMT_METH.Click, M_MT_LOC.Click, M_MT_PMT_TERM.Click, M_MT_OPT.Click, M_MT_PREFIX.Click
         If sender Is M_MT_UOM Then
             ShowChild(New MT.MT_UOM)
         ElseIf sender Is M_MT_POS Then
@@ -45,6 +51,10 @@ Public Class FRM_MAIN
             ShowChild(New MT.MT_PMT_METH)
         ElseIf sender Is M_MT_LOC Then
             ShowChild(New MT.MT_LOC)
+        ElseIf sender Is M_MT_OPT Then
+            ShowChild(New MT.MT_OPT)
+        ElseIf sender Is M_MT_PREFIX Then
+            ShowChild(New MT.MT_PREFIX)
         Else
             ShowChild(New MT.MT_PMT_TERM)
         End If
@@ -52,6 +62,24 @@ Public Class FRM_MAIN
 
     Private Sub M_POS_CUR_NOTE_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_POS_CUR_NOTE.Click
         ShowChild(New POS.POS_CUR_NOTE)
+    End Sub
+
+    ''' <summary>Opens the role editor: for a new role, or for the role picked from the list, to edit it or to save a copy under another name.</summary>
+    Private Sub M_ROLE_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_ROLE_NEW.Click, M_ROLE_EDIT.Click, M_ROLE_COPY.Click
+        Using Role As New MT.FL_USER_PER With {.Action = MT.FL_USER_PER.Mode.ADD}
+            Role.T_NAME.Tag = 0
+            If sender IsNot M_ROLE_NEW Then
+                Using Pick As New DIALOG With {.Text = "Role", .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_SYS_ROLE"}
+                    Pick.Pro_Param.Add("") : Pick.Pro_Param.Add("FALSE")
+                    If Pick.ShowDialog(Me) <> DialogResult.OK Then Return
+                    Dim R As DataGridViewRow = Pick.dgv.SelectedRows(0)
+                    Role.T_NAME.Tag = R.Cells(0).Value
+                    Role.T_NAME.Text = NullOK(R.Cells(1).Value) : Role.T_DESC.Text = NullOK(R.Cells(2).Value) : Role.K_INA.Checked = ToBoolean(R.Cells(3).Value)
+                    Role.Action = If(sender Is M_ROLE_EDIT, MT.FL_USER_PER.Mode.EDIT, MT.FL_USER_PER.Mode.DUP)
+                End Using
+            End If
+            Role.ShowDialog(Me)
+        End Using
     End Sub
 
     ''' <summary>Shows the licence held, and lets a new serial be entered.</summary>

@@ -38,6 +38,53 @@ CREATE TABLE dorvolio_user_per_frm (
   PRIMARY KEY (int_id, var_modid)
 );
 
+-- Rights of a role on a report and on the other actions (FL_USER_PER).
+CREATE TABLE dorvolio_user_per_rep (
+  int_id INT NOT NULL,
+  var_repid VARCHAR(50) NOT NULL,
+  tin_per TINYINT NOT NULL DEFAULT 0,
+  PRIMARY KEY (int_id, var_repid)
+);
+
+CREATE TABLE dorvolio_user_per_oth (
+  int_id INT NOT NULL,
+  var_othid VARCHAR(50) NOT NULL,
+  tin_per TINYINT NOT NULL DEFAULT 0,
+  PRIMARY KEY (int_id, var_othid)
+);
+
+-- What the role editor lists: the forms (each part adds its own; tin_per<n> 1 where right n
+-- applies), the reports and the other actions. var_client names a client's own module.
+CREATE TABLE dorvolio_sys_module (
+  var_modid VARCHAR(50) NOT NULL PRIMARY KEY,
+  int_sort INT NOT NULL DEFAULT 0,
+  var_group VARCHAR(50),
+  var_name VARCHAR(100),
+  var_client VARCHAR(50) NOT NULL DEFAULT '',
+  tin_per1 TINYINT NOT NULL DEFAULT 0, tin_per2 TINYINT NOT NULL DEFAULT 0,
+  tin_per3 TINYINT NOT NULL DEFAULT 0, tin_per4 TINYINT NOT NULL DEFAULT 0,
+  tin_per5 TINYINT NOT NULL DEFAULT 0, tin_per6 TINYINT NOT NULL DEFAULT 0,
+  tin_per7 TINYINT NOT NULL DEFAULT 0, tin_per8 TINYINT NOT NULL DEFAULT 0,
+  tin_per9 TINYINT NOT NULL DEFAULT 0, tin_per10 TINYINT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE dorvolio_sys_report (
+  var_repid VARCHAR(50) NOT NULL PRIMARY KEY,
+  int_sort INT NOT NULL DEFAULT 0,
+  var_group VARCHAR(50),
+  var_name VARCHAR(100)
+);
+
+INSERT INTO dorvolio_sys_report VALUES ('REP_CUS_STATEMENT', 1, 'Sales', 'Customer Statement'), ('REP_JOB', 2, 'Job', 'Job Card'),
+  ('REP_PMT_VOUCHER', 3, 'Purchase', 'Payment Voucher'), ('REP_SHIPMENT', 4, 'Sales', 'Shipment');
+
+CREATE TABLE dorvolio_sys_other (
+  var_othid VARCHAR(50) NOT NULL PRIMARY KEY,
+  var_name VARCHAR(100)
+);
+
+INSERT INTO dorvolio_sys_other VALUES ('HIDE_COST', 'Hide the cost on purchase documents'), ('BACK_DATE', 'Enter documents with an earlier date');
+
 INSERT INTO dorvolio_sys_role VALUES (1, 'Administrator', 'Allowed everything', 0);
 INSERT INTO dorvolio_sys_user VALUES ('ADMIN', 'Administrator', 1);
 
@@ -78,5 +125,80 @@ BEGIN
   EXECUTE st USING @p1, @p2, @skip, @rows;
   DEALLOCATE PREPARE st;
   SELECT @total, @page, @pages;
+END //
+DELIMITER ;
+
+DELIMITER //
+-- The rights of role P1 (0: none yet) for the role editor: forms (ten rights), reports, other
+-- actions, then which rights apply to each form. P2 the client, whose own modules are listed too.
+CREATE PROCEDURE DORVOLIO_PRO_LOAD_FL_USER_PER(IN P1 INT, IN P2 VARCHAR(50))
+BEGIN
+  SELECT m.var_modid, m.int_sort AS `No`, m.var_group AS `Module`, m.var_name AS `Form`,
+    COALESCE(p.tin_per1, 0) AS `Add`, COALESCE(p.tin_per2, 0) AS `Edit`, COALESCE(p.tin_per3, 0) AS `Delete`,
+    COALESCE(p.tin_per4, 0) AS `Print`, COALESCE(p.tin_per5, 0) AS `Save`, COALESCE(p.tin_per6, 0) AS `Void`,
+    COALESCE(p.tin_per7, 0) AS `Post/Unpost`, COALESCE(p.tin_per8, 0) AS `Import`, COALESCE(p.tin_per9, 0) AS `Export`,
+    COALESCE(p.tin_per10, 0) AS `Preview`
+  FROM dorvolio_sys_module m LEFT JOIN dorvolio_user_per_frm p ON p.var_modid = m.var_modid AND p.int_id = P1
+  WHERE m.var_client IN ('', COALESCE(P2, '')) ORDER BY m.int_sort, m.var_modid;
+  SELECT r.var_repid, r.int_sort AS `No`, r.var_group AS `Module`, r.var_name AS `Report`, COALESCE(p.tin_per, 0) AS `Allow`
+  FROM dorvolio_sys_report r LEFT JOIN dorvolio_user_per_rep p ON p.var_repid = r.var_repid AND p.int_id = P1
+  ORDER BY r.int_sort;
+  SELECT o.var_othid, o.var_name AS `Permission`, COALESCE(p.tin_per, 0) AS `Allow`
+  FROM dorvolio_sys_other o LEFT JOIN dorvolio_user_per_oth p ON p.var_othid = o.var_othid AND p.int_id = P1
+  ORDER BY o.var_othid;
+  SELECT var_modid, tin_per1, tin_per2, tin_per3, tin_per4, tin_per5, tin_per6, tin_per7, tin_per8, tin_per9, tin_per10
+  FROM dorvolio_sys_module WHERE var_client IN ('', COALESCE(P2, ''));
+END //
+
+-- Role lookup: P1 a part of the name, P2 'TRUE' for active roles only.
+CREATE PROCEDURE DORVOLIO_PRO_DIALOG_SYS_ROLE(IN P1 VARCHAR(100), IN P2 VARCHAR(10))
+  SELECT int_id AS `Role ID`, var_name AS `Role Name`, var_desc AS `Description`, tin_inactive AS `Inactive`
+  FROM dorvolio_sys_role
+  WHERE var_name LIKE CONCAT('%', COALESCE(P1, ''), '%') AND (COALESCE(P2, '') <> 'TRUE' OR tin_inactive = 0)
+  ORDER BY int_id //
+DELIMITER ;
+
+-- Number prefixes (MT_PREFIX): one a module (General), and the prefixes of each document type
+-- (var_type), DEFAULT among them.
+CREATE TABLE dorvolio_sys_prefix (
+  var_modid VARCHAR(50) NOT NULL PRIMARY KEY,
+  var_name VARCHAR(100),
+  var_prefix VARCHAR(20),
+  int_len INT NOT NULL DEFAULT 5,
+  int_next INT NOT NULL DEFAULT 1
+);
+
+CREATE TABLE dorvolio_sys_prefix_custom (
+  var_modid VARCHAR(50) NOT NULL,
+  var_name VARCHAR(100),
+  var_prefix VARCHAR(20),
+  int_len INT NOT NULL DEFAULT 5,
+  int_next INT NOT NULL DEFAULT 1,
+  var_type VARCHAR(20) NOT NULL,
+  PRIMARY KEY (var_modid, var_type)
+);
+
+INSERT INTO dorvolio_sys_prefix VALUES ('AP-IN', 'Purchase / Receive Inventory', 'PI', 5, 1), ('AP-PR', 'Purchase Request', 'PR', 5, 1),
+  ('AP-RF', 'AP Refund', 'RF', 5, 1), ('JC-JOB', 'Job Card', 'JOB', 5, 1);
+INSERT INTO dorvolio_sys_prefix_custom VALUES ('DEFAULT', 'Invoice', 'INV', 5, 1, 'AR-IN'), ('DEFAULT', 'Payment', 'PY', 5, 1, 'AP-PY'),
+  ('DEFAULT', 'Receipt', 'RC', 5, 1, 'AR-PY'), ('DEFAULT', 'Journal', 'JE', 5, 1, 'GL-JE'), ('DEFAULT', 'POS Invoice', 'POS', 5, 1, 'AR-POS'),
+  ('DEFAULT', 'Item', 'ITE', 5, 1, 'MT-ITE'), ('DEFAULT', 'POS Card', 'CARD', 5, 1, 'POS-CARD'), ('DEFAULT', 'POS Card Transaction', 'CT', 5, 1, 'POS-CARD-TRAN');
+
+-- Documents, as far as the prefix check reads them: a prefix is in use while an open document has it.
+CREATE TABLE dorvolio_ar_in (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20));
+CREATE TABLE dorvolio_ap_py (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20));
+CREATE TABLE dorvolio_ar_py (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20));
+CREATE TABLE dorvolio_gl_je (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20));
+
+DELIMITER //
+-- The prefixes: General, then those of each document type; Number Format is the next number's look.
+CREATE PROCEDURE DORVOLIO_PRO_LOAD_MT_PREFIX()
+BEGIN
+  SELECT var_modid AS `Prefix ID`, var_name AS `Description`, var_prefix AS `Prefix`, int_len AS `Digit Length`,
+    int_next AS `Next Number`, CONCAT(COALESCE(var_prefix, ''), LPAD(int_next, int_len, '0')) AS `Number Format`
+  FROM dorvolio_sys_prefix ORDER BY var_modid;
+  SELECT var_modid AS `Prefix ID`, var_name AS `Description`, var_prefix AS `Prefix`, int_len AS `Digit Length`,
+    int_next AS `Next Number`, CONCAT(COALESCE(var_prefix, ''), LPAD(int_next, int_len, '0')) AS `Number Format`, var_type AS `Prefix Type`
+  FROM dorvolio_sys_prefix_custom ORDER BY var_type, var_modid <> 'DEFAULT', var_modid;
 END //
 DELIMITER ;

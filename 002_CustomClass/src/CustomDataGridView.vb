@@ -16,7 +16,28 @@ Public Class CustomDataGridView
     Public Property IsNumberDoubleFormatIndex As String() = {}
     Public Property IsNumberIntegerIndex As Integer() = {}
     Public Property IsNumberIntegerFormatIndex As String() = {}
-    Public Property ShowButtonIndex As Integer() = {}
+    Private ButtonIndex As Integer() = {}
+    Private ButtonShown As Boolean = True
+
+    ''' <summary>The columns that show the in-cell button.</summary>
+    Public Property ShowButtonIndex As Integer()
+        Get
+            Return ButtonIndex
+        End Get
+        Set(ByVal value As Integer())
+            ButtonIndex = value : PlaceButton()
+        End Set
+    End Property
+
+    ''' <summary>False hides the in-cell button in every column.</summary>
+    Public Property ShowButton As Boolean
+        Get
+            Return ButtonShown
+        End Get
+        Set(ByVal value As Boolean)
+            ButtonShown = value : PlaceButton()
+        End Set
+    End Property
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property ShowButtonImage As Image
@@ -34,7 +55,7 @@ Public Class CustomDataGridView
 
     ''' <summary>Shows the button at the right edge of the current cell when its column has one.</summary>
     Private Sub PlaceButton()
-        If CurrentCell Is Nothing OrElse Not ShowButtonIndex.Contains(CurrentCell.ColumnIndex) Then
+        If CurrentCell Is Nothing OrElse Not ShowButton OrElse Not ShowButtonIndex.Contains(CurrentCell.ColumnIndex) Then
             att_Button.Visible = False
             Return
         End If
@@ -67,6 +88,33 @@ Public Class CustomDataGridView
         If DataSource Is Nothing AndAlso Cell IsNot Nothing AndAlso Cell.DataGridView Is Me AndAlso CurrentCell IsNot Cell Then CurrentCell = Cell
     End Sub
 
+    ''' <summary>True while Rows.Add puts a new row's values in: .NET raises no CellValueChanged for them, Mono does.</summary>
+    Private Adding As Boolean
+
+    Protected Overrides Function CreateRowsInstance() As DataGridViewRowCollection
+        Return New RowCollection(Me)
+    End Function
+
+    Private Class RowCollection
+        Inherits DataGridViewRowCollection
+
+        Private ReadOnly Grid As CustomDataGridView
+
+        Public Sub New(ByVal Grid As CustomDataGridView)
+            MyBase.New(Grid)
+            Me.Grid = Grid
+        End Sub
+
+        Public Overrides Function Add(ByVal ParamArray Values() As Object) As Integer
+            Grid.Adding = True
+            Try
+                Return MyBase.Add(Values)
+            Finally
+                Grid.Adding = False
+            End Try
+        End Function
+    End Class
+
     ''' <summary>Cells whose CellValueChanged is running.</summary>
     Private ReadOnly Raising As New HashSet(Of DataGridViewCell)
 
@@ -75,6 +123,7 @@ Public Class CustomDataGridView
     ''' one for every set, .NET only for another value, and the list forms set the edited row again.
     ''' </summary>
     Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
+        If Adding Then Return
         Dim Cell = If(e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0, Rows(e.RowIndex).Cells(e.ColumnIndex), Nothing)
         If Cell IsNot Nothing AndAlso Not Raising.Add(Cell) Then Return
         Try

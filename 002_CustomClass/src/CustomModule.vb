@@ -14,6 +14,8 @@ Public Module CustomModule
     Public P_DEC_PER_SYS As Integer = 2
     ''' <summary>The main MDI window; forms opened from others use it as MdiParent.</summary>
     Public F As Form
+    ''' <summary>The client whose own modules the role editor lists besides the common ones; none here.</summary>
+    Public Custom_Client As String = ""
     ''' <summary>Folder of the attached files (setting "AttachFolder", relative to the program folder).</summary>
     Public AttachFolder As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, If(ConfigurationManager.AppSettings("AttachFolder"), "Attachments"))
     ''' <summary>Rows in a page of Pagination_GridView.</summary>
@@ -35,6 +37,7 @@ Public Module CustomModule
         Warning = 3
         CON = 4
         ERR = [Error]
+        Error_Message = [Error]
         _Error_ = [Error]
         Critical = [Error]
         System = [Error]
@@ -65,8 +68,20 @@ Public Module CustomModule
         [ERROR] = 7
         DELETE = 8
         DELETED = 9
+        Pls_Select = 10
+        Illegal = 12
         INFORMATION_REQUIRED = 16
         NIS1 = NotFind
+        Not_Found = NotFind
+        Customize = Message
+        SAVE_SUCCESS = SAVED
+        Successfully_Saved = SAVED
+        UPDATE_SUCCESS = UPDATED
+        Successfully_Updated = UPDATED
+        ERROR_OCCURED = [ERROR]
+        IGP = [ERROR]
+        Successfully_Deleted = DELETED
+        Invalid_Input = INFORMATION_REQUIRED
         InsertSuccess = SAVED
         Save = SAVED
         _K000 = SAVED
@@ -115,6 +130,7 @@ Public Module CustomModule
         Save = 5
         IMPORT = 8
         EXPORT = 9
+        W = ADD
         ImportExcel = IMPORT
         ExportToExcel = EXPORT
     End Enum
@@ -127,6 +143,8 @@ Public Module CustomModule
         PMT_METH
         _MT_LOC_
         MT_PMT_TERM
+        MT_OPT
+        FL_USER_PER
     End Enum
 
     Public Enum ActionType
@@ -134,8 +152,10 @@ Public Module CustomModule
         EDIT
         DEL
         INS = ADD
+        _ADD = ADD
         _INSERT_ = ADD
         UPD = EDIT
+        _EDIT = EDIT
         _EDIT_ = EDIT
         Delete = DEL
         _DELETE_ = DEL
@@ -162,7 +182,9 @@ Public Module CustomModule
         {MSG_KEY.UPDATED, "The {0}: '{1}' is updated successfully."},
         {MSG_KEY.ERROR, "Error: {0}"},
         {MSG_KEY.DELETE, "Do you want to delete the {0}: '{1}'?"},
-        {MSG_KEY.DELETED, "The {0}: '{1}' is deleted successfully."}}
+        {MSG_KEY.DELETED, "The {0}: '{1}' is deleted successfully."},
+        {MSG_KEY.Pls_Select, "Please select the {0}."},
+        {MSG_KEY.Illegal, "The {0} is in use. It can't be deleted."}}
 
     ''' <summary>A new connection from the setting "DORVOLIO" (connectionStrings).</summary>
     Public Function Connection() As MySqlConnection
@@ -173,6 +195,8 @@ Public Module CustomModule
     ''' Shows the message of Key formatted with Args. Returns True when a question is answered Yes.
     ''' </summary>
     Public Function Loading_Message(ByVal Type As MSG_TYPE, ByVal Key As MSG_KEY, ByVal ParamArray Args() As String) As Boolean
+        ' Saved without naming the record, as the prefixes are.
+        If Key = MSG_KEY.SAVED AndAlso (Args Is Nothing OrElse Args.Length = 0) Then Key = MSG_KEY.Add_Save
         Dim Text As String = String.Format(Messages(Key), If(Args, New String() {}).Cast(Of Object).Concat(Enumerable.Repeat(CObj(""), 3)).ToArray)
         Dim Style As MsgBoxStyle
         Select Case Type
@@ -221,10 +245,11 @@ Public Module CustomModule
         Return Sql.ToString
     End Function
 
-    ''' <summary>SELECT Fields FROM Table [WHERE Cond] [ORDER BY OrderBy].</summary>
-    Public Function GetTable(ByVal Table As String, ByVal Fields As String, Optional ByVal OrderBy As String = Nothing, Optional ByVal Cond() As Object = Nothing) As DataTable
+    ''' <summary>SELECT Fields FROM Table [WHERE Cond] [GROUP BY GroupBy] [ORDER BY OrderBy] [LIMIT Limit].</summary>
+    Public Function GetTable(ByVal Table As String, ByVal Fields As String, Optional ByVal OrderBy As String = Nothing, Optional ByVal Cond() As Object = Nothing, Optional ByVal GroupBy As String = Nothing, Optional ByVal Limit As Object = Nothing) As DataTable
         Using Cn = Connection(), Cmd As New MySqlCommand("", Cn)
-            Cmd.CommandText = "SELECT " & Fields & " FROM " & Table & Where(Cond, Cmd) & If(String.IsNullOrEmpty(OrderBy), "", " ORDER BY " & OrderBy)
+            Cmd.CommandText = "SELECT " & Fields & " FROM " & Table & Where(Cond, Cmd) & If(String.IsNullOrEmpty(GroupBy), "", " GROUP BY " & GroupBy) &
+                If(String.IsNullOrEmpty(OrderBy), "", " ORDER BY " & OrderBy) & If(Limit Is Nothing, "", " LIMIT " & CInt(Limit))
             Dim Dt As New DataTable
             Using Da As New MySql.Data.MySqlClient.MySqlDataAdapter(Cmd)
                 Da.Fill(Dt)
@@ -307,6 +332,21 @@ Public Module CustomModule
         End Using
     End Sub
 
+    ''' <summary>UPDATE Table SET the pairs {"col", value, ...} WHERE Cond.</summary>
+    Public Sub UpdateTable(ByVal Table As String, ByVal Cond() As Object, ByVal ParamArray Pairs() As Object)
+        Pairs = Flat(Pairs)
+        Using Cn = Connection(), Cmd As New MySqlCommand("", Cn)
+            Dim Sets As New List(Of String)
+            For i As Integer = 0 To Pairs.Length - 2 Step 2
+                Sets.Add(CStr(Pairs(i)) & " = @u" & Sets.Count)
+                Cmd.Parameters.AddWithValue("@u" & (Sets.Count - 1), If(Pairs(i + 1), DBNull.Value))
+            Next
+            Cmd.CommandText = "UPDATE " & Table & " SET " & String.Join(", ", Sets) & Where(Cond, Cmd)
+            Cn.Open()
+            Cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
     ''' <summary>True when Table has a row for Cond; with ShowMessage it says that Args(0) Args(1) already exists.</summary>
     Public Function Exist(ByVal Table As String, ByVal Field As String, ByVal Cond() As Object, ByVal Args() As String, Optional ByVal ShowMessage As Boolean = True) As Boolean
         If GetTable(Table, Field, Nothing, Cond).Rows.Count = 0 Then Return False
@@ -314,17 +354,21 @@ Public Module CustomModule
         Return True
     End Function
 
+    ''' <summary>The first declared name of Value (ADD, not INS or W), whichever spelling the form used.</summary>
+    Private Function FirstName(ByVal Value As [Enum]) As String
+        Return Value.GetType.GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static).First(Function(f) f.GetValue(Nothing).Equals(Value)).Name
+    End Function
+
     ''' <summary>A line of the log: who did Action on record Id of Kind, and when.</summary>
     Public Sub MyLog(ByVal Kind As ModuleType, ByVal Action As ActionType, ByVal Id As String)
-        ' The action under its first name (ADD, EDIT, DEL), whichever spelling the form used.
-        Dim Name As String = GetType(ActionType).GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static).First(Function(f) f.GetValue(Nothing).Equals(Action)).Name
-        InsertTable("dorvolio_sys_log", "var_modid", Kind.ToString, "var_action", Name, "var_num", Id, "var_user", UID)
+        InsertTable("dorvolio_sys_log", "var_modid", Kind.ToString, "var_action", FirstName(Action), "var_num", Id, "var_user", UID)
     End Sub
 
     ''' <summary>The tables and columns that refer to a record of each list.</summary>
     Private ReadOnly References As New Dictionary(Of String, String()()) From {
         {"MT_UOM", {New String() {"dorvolio_mt_ite_pri", "var_uomid"}}},
-        {"MT_PRI_COD", {New String() {"dorvolio_mt_ite_pri", "var_pricecode"}}}}
+        {"MT_PRI_COD", {New String() {"dorvolio_mt_ite_pri", "var_pricecode"}}},
+        {"MT_OPT", {New String() {"dorvolio_mt_of_value", "int_id"}}}}
 
     ''' <summary>True (after a message) when another table refers to record Id of list Key.</summary>
     Public Function SysInUsed(ByVal Key As String, ByVal Id As String) As Boolean
@@ -385,7 +429,7 @@ Public Module CustomModule
     End Sub
 
     ''' <summary>Makes the named columns read-only (or editable).</summary>
-    Public Sub GridCellReadOnly(ByVal Value As Boolean, ByVal DGV As DataGridView, ByVal Names() As String)
+    Public Sub GridCellReadOnly(ByVal Value As Boolean, ByVal DGV As DataGridView, ByVal ParamArray Names() As String)
         For Each Name In Names
             DGV.Columns(Name).ReadOnly = Value
         Next
@@ -464,7 +508,7 @@ Public Module CustomModule
     Public Function MyPermission(ByVal Kind As FrmRep, ByVal Right As Permission, ByVal FormName As String) As Boolean
         Dim Dt = GetTable("dorvolio_sys_user T1 INNER JOIN dorvolio_user_per_frm T2 ON T2.int_id = T1.int_roleid", "T2.tin_per" & CInt(Right), Nothing, {"T1.var_id", "=", UID, "AND", "T2.var_modid", "=", FormName})
         If Dt.Rows.Count > 0 AndAlso ToBoolean(Dt.Rows(0)(0)) Then Return False
-        MsgBox("You have no permission to " & Right.ToString & " in " & FormName & ".", MsgBoxStyle.Exclamation, AppMsg)
+        MsgBox("You have no permission to " & FirstName(Right) & " in " & FormName & ".", MsgBoxStyle.Exclamation, AppMsg)
         Return True
     End Function
 
@@ -474,8 +518,8 @@ Public Module CustomModule
         Return CStr(Value)
     End Function
 
-    ''' <summary>A number from any cell or text value, rounded to Decimals; blank or bad input gives 0.</summary>
-    Public Function ToDouble(ByVal Value As Object, ByVal Decimals As Integer) As Double
+    ''' <summary>A number from any cell or text value, rounded to Decimals (by default as it is); blank or bad input gives 0.</summary>
+    Public Function ToDouble(ByVal Value As Object, Optional ByVal Decimals As Integer = 15) As Double
         Dim Result As Double
         If Value Is Nothing OrElse IsDBNull(Value) OrElse Not Double.TryParse(CStr(Value), Result) Then Return 0
         Return Math.Round(Result, Decimals, MidpointRounding.AwayFromZero)
@@ -485,6 +529,12 @@ Public Module CustomModule
     Public Function ToDoubleFormat(ByVal Value As Object, ByVal Decimals As Integer) As String
         Return ToDouble(Value, Decimals).ToString("N" & Decimals)
     End Function
+
+    ''' <summary>Lets only digits, one decimal point and editing keys into the box Sender.</summary>
+    Public Sub DoubleInput(ByVal e As KeyPressEventArgs, ByVal Sender As Object)
+        If Char.IsControl(e.KeyChar) OrElse Char.IsDigit(e.KeyChar) Then Return
+        e.Handled = e.KeyChar <> "."c OrElse CStr(Sender.Text).Contains(".")
+    End Sub
 
     ''' <summary>A formatted number back to plain digits, as "1,234.50" to "1234.50".</summary>
     Public Function ToDFNum(ByVal Text As String) As String

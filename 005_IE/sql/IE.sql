@@ -22,6 +22,11 @@ BEGIN
     SELECT var_id AS `Payment Term Code`, var_name AS `Description`, var_type AS `Type`, int_daydue AS `Net Due Days`, dou_disc AS `Discount %`,
       int_daydisc AS `Discount Days`, int_dayminpay AS `Min Days to Pay`, tin_inactive AS `Inactive`
     FROM dorvolio_mt_pmt_term ORDER BY var_id;
+  ELSEIF P1 = 'MT_OPT' THEN
+    SELECT int_id AS `Field ID`, var_name AS `Field Name`, var_type AS `Type`, var_par_type AS `Parent Type`, var_desc AS `Description`,
+      int_sort AS `Sort Order`, tin_item AS `Item`, tin_emp AS `Employee`, tin_cus AS `Customer`, tin_ven AS `Vendor`,
+      tin_req AS `Required`, tin_inactive AS `Inactive`
+    FROM dorvolio_mt_of ORDER BY int_id;
   END IF;
 END //
 DELIMITER ;

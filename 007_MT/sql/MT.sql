@@ -27,6 +27,7 @@ CREATE TABLE dorvolio_mt_ite (
   var_name VARCHAR(250),
   var_groupid VARCHAR(50),
   var_img VARCHAR(250),
+  var_prefix VARCHAR(50),
   tin_no_disc TINYINT NOT NULL DEFAULT 0,
   tin_vat TINYINT NOT NULL DEFAULT 0,
   tin_sct TINYINT NOT NULL DEFAULT 0,
@@ -52,6 +53,55 @@ CREATE TABLE dorvolio_mt_uom (
 );
 
 INSERT INTO dorvolio_user_per_frm VALUES (1, 'MT_UOM', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1);
+INSERT INTO dorvolio_sys_module (var_modid, int_sort, var_group, var_name, tin_per1, tin_per2, tin_per3, tin_per8, tin_per9) VALUES
+  ('MT_UOM', 10, 'Master Tables', 'Unit of Measure', 1, 1, 1, 1, 1), ('MT_POS', 11, 'Master Tables', 'Position', 1, 1, 1, 1, 1),
+  ('MT_PRI_COD', 12, 'Master Tables', 'Price Code', 1, 1, 1, 1, 1), ('MT_PMT_METH', 13, 'Master Tables', 'Payment Method', 1, 1, 1, 1, 1),
+  ('MT_LOC', 14, 'Master Tables', 'Location', 1, 1, 1, 1, 1), ('MT_PMT_TERM', 15, 'Master Tables', 'Payment Term', 1, 1, 1, 1, 1),
+  ('MT_OPT', 16, 'Master Tables', 'Optional Field', 1, 0, 1, 1, 1), ('MT_PREFIX', 17, 'Master Tables', 'Number Prefix', 0, 1, 0, 0, 0);
+INSERT INTO dorvolio_user_per_frm VALUES (1, 'MT_OPT', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1), (1, 'MT_PREFIX', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1);
+
+-- Optional fields (MT_OPT), the values of a LIST field (MT_OPT_VAL), and a field's value on a record
+-- of a module (var_modid MT_ITE, MT_EMP, ...).
+CREATE TABLE dorvolio_mt_of (
+  int_id INT NOT NULL PRIMARY KEY,
+  var_name VARCHAR(250),
+  var_type VARCHAR(20),
+  var_par_type VARCHAR(20),
+  var_desc VARCHAR(2000),
+  int_sort INT NOT NULL DEFAULT 0,
+  tin_item TINYINT(1) NOT NULL DEFAULT 0,
+  tin_emp TINYINT(1) NOT NULL DEFAULT 0,
+  tin_cus TINYINT(1) NOT NULL DEFAULT 0,
+  tin_ven TINYINT(1) NOT NULL DEFAULT 0,
+  tin_req TINYINT(1) NOT NULL DEFAULT 0,
+  tin_inactive TINYINT(1) NOT NULL DEFAULT 0
+);
+
+CREATE TABLE dorvolio_mt_of_list (
+  int_id INT NOT NULL,
+  int_line INT NOT NULL,
+  var_name VARCHAR(250),
+  PRIMARY KEY (int_id, int_line)
+);
+
+CREATE TABLE dorvolio_mt_of_value (
+  int_id INT NOT NULL,
+  var_modid VARCHAR(20) NOT NULL,
+  var_num VARCHAR(100) NOT NULL,
+  var_value VARCHAR(2000),
+  PRIMARY KEY (int_id, var_modid, var_num)
+);
+
+DELIMITER //
+-- The optional fields of the list P1 (MT_OPT all; MT_OPT_ITE, _EMP, _CUS, _VEN those of items,
+-- employees, customers, vendors), in the grid's order.
+CREATE PROCEDURE DORVOLIO_PRO_LOAD_MT_OF_1(IN P1 VARCHAR(20))
+  SELECT int_id, var_name, var_type, var_par_type, var_desc, int_sort, tin_item, tin_emp, tin_cus, tin_ven, tin_req, tin_inactive
+  FROM dorvolio_mt_of
+  WHERE CASE P1 WHEN 'MT_OPT_ITE' THEN tin_item = 1 WHEN 'MT_OPT_EMP' THEN tin_emp = 1 WHEN 'MT_OPT_CUS' THEN tin_cus = 1
+    WHEN 'MT_OPT_VEN' THEN tin_ven = 1 ELSE TRUE END
+  ORDER BY int_sort, int_id //
+DELIMITER ;
 
 DELIMITER //
 -- The list procedures (Pagination_GridView): P1 a part of the code, P2 'TRUE' for active records

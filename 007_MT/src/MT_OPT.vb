@@ -65,7 +65,7 @@ Public Class MT_OPT
             C_TYPE.Focus() : Permission_Save = True : Exit Function
         ElseIf C_TYPE.SelectedItem = "PARENT LIST" AndAlso C_P_TYPE.SelectedIndex < 0 Then
             Loading_Message(MSG_TYPE.Information, MSG_KEY.Pls_Select, "Parent Type") : C_P_TYPE.Focus() : Permission_Save = True : Exit Function
-        ElseIf Exist("dorvolio_mt_of", "int_id", {"var_name", "=", T_NAME.Text.Trim()}, {"Field Name", T_NAME.Text.Trim()}) Then
+        ElseIf Exist("dorvolio_mt_of", "int_id", {"var_name", "=", T_NAME.Text.Trim()}, {"Field Name", T_NAME.Text.Trim()}, False) Then
             If MsgBox("The Field Name: '" & T_NAME.Text.Trim() & "' is already existed." & vbNewLine & "Do you want to continue to save this Name?", vbYesNo + vbQuestion + vbDefaultButton2, AppMsg) = vbNo Then T_NAME.Focus() : Permission_Save = True : Exit Function
         End If
     End Function
@@ -305,17 +305,17 @@ Public Class MT_OPT
             Dim Value As String = DGV.Rows(e.RowIndex).Cells(2).Value
             If Value = "LIST" Then
                 ' The image is loaded from the File\IMG folder under the application startup path.
-                DGV.ShowButtonImage = Image.FromFile(Application.StartupPath & "\File\IMG\ADD.PNG")
+                DGV.ShowButtonImage = Image.FromFile(IO.Path.Combine(Application.StartupPath, "File", "IMG", "ADD.PNG"))
                 DGV.ShowButton = True : DGV.ShowButtonIndex = {1}
             Else : DGV.ShowButton = False
             End If
         ElseIf e.RowIndex >= 0 And e.ColumnIndex = 2 Then
-            DGV.ShowButtonImage = Image.FromFile(Application.StartupPath & "\File\IMG\Search.PNG")
+            DGV.ShowButtonImage = Image.FromFile(IO.Path.Combine(Application.StartupPath, "File", "IMG", "Search.PNG"))
             DGV.ShowButton = True : DGV.ShowButtonIndex = {2}
         ElseIf e.RowIndex >= 0 And e.ColumnIndex = 3 Then
             Dim Value As String = DGV.Rows(e.RowIndex).Cells(2).Value
             If Value = "PARENT LIST" Then
-                DGV.ShowButtonImage = Image.FromFile(Application.StartupPath & "\File\IMG\Search.PNG")
+                DGV.ShowButtonImage = Image.FromFile(IO.Path.Combine(Application.StartupPath, "File", "IMG", "Search.PNG"))
                 DGV.ShowButton = True : DGV.ShowButtonIndex = {3}
             Else : DGV.ShowButton = False
             End If

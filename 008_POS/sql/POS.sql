@@ -17,6 +17,12 @@ INSERT INTO dorvolio_sys_grid (var_key, var_caption, int_line, var_name, var_typ
   ('POS_CUR_NOTE', '', 5, 'Inactive', 'CHECK', 60, 0, 0, 0);
 
 INSERT INTO dorvolio_user_per_frm VALUES (1, 'POS_CUR_NOTE', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1);
+INSERT INTO dorvolio_sys_module (var_modid, int_sort, var_group, var_name, tin_per5) VALUES ('POS_CUR_NOTE', 90, 'POS', 'POS Currency Notes', 1);
+
+-- POS documents and cards, as far as the prefix check reads them.
+CREATE TABLE pos_ar_in (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20));
+CREATE TABLE pos_card (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50));
+CREATE TABLE pos_card_tran (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20));
 
 -- Tile layouts of the POS menus (var_id OTL_GRO, OTL, ITE, TAKE_AWAY) and the folder of the item pictures.
 CREATE TABLE pos_menu_layout (
