@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports OfficeOpenXml
 
 ''' <summary>
@@ -30,11 +29,6 @@ Public Class MtListTests
     Private Shared Function Codes(ByVal Form As Form) As String()
         Return Grid(Form).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray
     End Function
-
-    ''' <summary>Raises a protected On... event method of a control, as a key or click would.</summary>
-    Private Shared Sub Raise(ByVal Target As Control, ByVal Method As String, ByVal Args As EventArgs)
-        Target.GetType.GetMethod(Method, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {Args.GetType}, Nothing).Invoke(Target, {Args})
-    End Sub
 
     Private Shared Function Add(ByVal Form As Form, ByVal Code As String, ByVal Name As String) As List(Of String)
         Ctl(Of TextBox)(Form, "T_ID").Text = Code : Ctl(Of TextBox)(Form, "T_NAME").Text = Name

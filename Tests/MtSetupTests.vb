@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports MT
 Imports OfficeOpenXml
 
@@ -10,10 +9,6 @@ Public Class MtSetupTests
         Item(Main).PerformClick()
         Return Main.MdiChildren.OfType(Of T).Last
     End Function
-
-    Private Shared Sub Raise(ByVal Target As Control, ByVal Method As String, ByVal Args As EventArgs)
-        Target.GetType.GetMethod(Method, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {Args.GetType}, Nothing).Invoke(Target, {Args})
-    End Sub
 
     Private Shared Function Rows(ByVal Sql As String) As String()
         Return Query(Sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)).ToArray

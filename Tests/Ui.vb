@@ -89,6 +89,11 @@ Public Module Ui
         Return Messages
     End Function
 
+    ''' <summary>Raises a protected On... event method of a control, as a key or click would.</summary>
+    Public Sub Raise(ByVal Target As Control, ByVal Method As String, ByVal Args As EventArgs)
+        Target.GetType.GetMethod(Method, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {Args.GetType}, Nothing).Invoke(Target, {Args})
+    End Sub
+
     ''' <summary>Lets queued window messages and timers run for Milliseconds.</summary>
     Public Sub Pump(Optional ByVal Milliseconds As Integer = 300)
         Dim Until = Now.AddMilliseconds(Milliseconds)
