@@ -6,27 +6,27 @@ Imports OfficeOpenXml
 ''' and the noun of the form's messages.
 ''' </summary>
 Public Class MtListTests
-    Private Shared Function Open(ByVal Item As String) As Form
+    Friend Shared Function Open(ByVal Item As String) As Form
         Dim Main As New DORVOLIO.FRM_MAIN
         Main.Show()
         DirectCast(CallByName(Main, Item, CallType.Get), ToolStripItem).PerformClick()
         Return Main.ActiveMdiChild
     End Function
 
-    Private Shared Function Ctl(Of T As Control)(ByVal Form As Form, ByVal Name As String) As T
+    Friend Shared Function Ctl(Of T As Control)(ByVal Form As Form, ByVal Name As String) As T
         Return DirectCast(Form.Controls.Find(Name, True)(0), T)
     End Function
 
     ''' <summary>An item of the form's menu or pager.</summary>
-    Private Shared Function Menu(ByVal Form As Form, ByVal Name As String) As ToolStripItem
+    Friend Shared Function Menu(ByVal Form As Form, ByVal Name As String) As ToolStripItem
         Return {"MAIN", "MAIN_1"}.SelectMany(Function(m) Ctl(Of ToolStrip)(Form, m).Items.Cast(Of ToolStripItem)).First(Function(i) i.Name = Name)
     End Function
 
-    Private Shared Function Grid(ByVal Form As Form) As DataGridView
+    Friend Shared Function Grid(ByVal Form As Form) As DataGridView
         Return Ctl(Of DataGridView)(Form, "DGV")
     End Function
 
-    Private Shared Function Codes(ByVal Form As Form) As String()
+    Friend Shared Function Codes(ByVal Form As Form) As String()
         Return Grid(Form).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray
     End Function
 

@@ -75,7 +75,7 @@ Public Class MtUomTests
     Public Sub AUnitIsDeletedAfterTheConfirmationUnlessAnItemPriceUsesIt()
         Ui.Run(Sub()
                    Query("DELETE FROM dorvolio_mt_uom; DELETE FROM dorvolio_mt_ite_pri; INSERT INTO dorvolio_mt_uom VALUES ('BOX', 'Box', '', 0), ('KG', 'Kilogram', '', 0);
-                          INSERT INTO dorvolio_mt_ite_pri VALUES ('I1', 'RETAIL', 'BOX', 'USD', 1)")
+                          INSERT INTO dorvolio_mt_ite_pri (var_id, var_pricecode, var_uomid, var_cur, dou_price) VALUES ('I1', 'RETAIL', 'BOX', 'USD', 1)")
                    Dim Form = Open()
                    Form.DGV.CurrentCell = Form.DGV.Rows(0).Cells(1)
                    Assert.Equal({"The code 'BOX' is in use in dorvolio_mt_ite_pri. It can't be deleted."}, Act(Form.M_DELETE, "Yes"))

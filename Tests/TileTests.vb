@@ -55,7 +55,7 @@ Public Class TileTests
         Ui.Run(Sub()
                    Query("DELETE FROM dorvolio_mt_ite; DELETE FROM dorvolio_mt_ite_pri;
                           INSERT INTO dorvolio_mt_ite (var_id, var_name, var_groupid, tin_vat, tin_no_disc) VALUES ('I1','Coffee','DRINK',1,0),('I2','Tea','DRINK',0,1),('I3','Rice','FOOD',0,0);
-                          INSERT INTO dorvolio_mt_ite_pri VALUES ('I1','RETAIL','CUP','USD',1.5),('I1','RETAIL','CUP','KHR',6000),('I2','RETAIL','CUP','USD',1)")
+                          INSERT INTO dorvolio_mt_ite_pri (var_id, var_pricecode, var_uomid, var_cur, dou_price) VALUES ('I1','RETAIL','CUP','USD',1.5),('I1','RETAIL','CUP','KHR',6000),('I2','RETAIL','CUP','USD',1)")
                    Dim Items As New CTR_ITE
                    Host(Items)
                    Items.LOAD_DATA("DRINK")

@@ -13,6 +13,13 @@ Public Class FRM_MAIN
     Public WithEvents M_MT_PMT_TERM As New ToolStripMenuItem("Payment Term")
     Public WithEvents M_MT_OPT As New ToolStripMenuItem("Optional Field")
     Public WithEvents M_MT_PREFIX As New ToolStripMenuItem("Number Prefix")
+    Public WithEvents M_SCH_CLASS As New ToolStripMenuItem("Classroom")
+    Public WithEvents M_SCH_GRADE As New ToolStripMenuItem("Grade")
+    Public WithEvents M_SCH_PROG_TYPE As New ToolStripMenuItem("Program Type")
+    Public WithEvents M_SCH_SESSION As New ToolStripMenuItem("Session")
+    Public WithEvents M_SCH_TERM As New ToolStripMenuItem("School Term")
+    Public WithEvents M_SCH_TERM_TYPE As New ToolStripMenuItem("Term Type")
+    Public WithEvents M_SCH_ITE_PRI As New ToolStripMenuItem("Item Pricing")
     Public WithEvents M_ROLE_NEW As New ToolStripMenuItem("New Role")
     Public WithEvents M_ROLE_EDIT As New ToolStripMenuItem("Edit Role")
     Public WithEvents M_ROLE_COPY As New ToolStripMenuItem("Copy Role")
@@ -25,6 +32,7 @@ Public Class FRM_MAIN
         Size = New Size(1000, 680)
         WindowState = FormWindowState.Maximized
         MAIN.Items.Add(New ToolStripMenuItem("Master Tables", Nothing, M_MT_UOM, M_MT_POS, M_MT_PRI_COD, M_MT_PMT_METH, M_MT_LOC, M_MT_PMT_TERM, M_MT_OPT, M_MT_PREFIX))
+        MAIN.Items.Add(New ToolStripMenuItem("School", Nothing, M_SCH_CLASS, M_SCH_GRADE, M_SCH_PROG_TYPE, M_SCH_SESSION, M_SCH_TERM, M_SCH_TERM_TYPE, M_SCH_ITE_PRI))
         MAIN.Items.Add(New ToolStripMenuItem("System", Nothing, M_ROLE_NEW, M_ROLE_EDIT, M_ROLE_COPY))
         MAIN.Items.Add(New ToolStripMenuItem("POS", Nothing, M_POS_CUR_NOTE))
         MAIN.Items.Add(New ToolStripMenuItem("Help", Nothing, M_LICENSE))
@@ -62,6 +70,24 @@ Public Class FRM_MAIN
 
     Private Sub M_POS_CUR_NOTE_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_POS_CUR_NOTE.Click
         ShowChild(New POS.POS_CUR_NOTE)
+    End Sub
+
+    Private Sub M_SCH_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_SCH_CLASS.Click, M_SCH_GRADE.Click, M_SCH_PROG_TYPE.Click, M_SCH_SESSION.Click, M_SCH_TERM.Click, M_SCH_TERM_TYPE.Click, M_SCH_ITE_PRI.Click
+        If sender Is M_SCH_CLASS Then
+            ShowChild(New SCHOOL.SCH_CLASS)
+        ElseIf sender Is M_SCH_GRADE Then
+            ShowChild(New SCHOOL.SCH_GRADE)
+        ElseIf sender Is M_SCH_PROG_TYPE Then
+            ShowChild(New SCHOOL.SCH_PROG_TYPE)
+        ElseIf sender Is M_SCH_SESSION Then
+            ShowChild(New SCHOOL.SCH_SESSION)
+        ElseIf sender Is M_SCH_TERM Then
+            ShowChild(New SCHOOL.SCH_TERM)
+        ElseIf sender Is M_SCH_TERM_TYPE Then
+            ShowChild(New SCHOOL.SCH_TERM_TYPE)
+        Else
+            ShowChild(New SCHOOL.SCH_ITE_PRI)
+        End If
     End Sub
 
     ''' <summary>Opens the role editor: for a new role, or for the role picked from the list, to edit it or to save a copy under another name.</summary>

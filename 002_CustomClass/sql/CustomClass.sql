@@ -98,6 +98,15 @@ CREATE TABLE dorvolio_sys_log (
   dat_log DATETIME NOT NULL DEFAULT CURRENT_TIMESTAMP
 );
 
+-- The values of a form's lists (LoadSysType): var_type of the form var_modid, in int_sort order.
+CREATE TABLE dorvolio_sys_type (
+  var_modid VARCHAR(50) NOT NULL,
+  var_type VARCHAR(50) NOT NULL,
+  int_sort INT NOT NULL DEFAULT 0,
+  var_name VARCHAR(100) NOT NULL,
+  PRIMARY KEY (var_modid, var_type, var_name)
+);
+
 -- Settings of the system, a value by id (FUN_CUR: the functional currency).
 CREATE TABLE dorvolio_sys_config (
   var_id VARCHAR(50) NOT NULL PRIMARY KEY,
@@ -109,7 +118,8 @@ INSERT INTO dorvolio_sys_config VALUES ('FUN_CUR', 'USD');
 DELIMITER //
 -- A page of a list (Pagination_GridView): columns C of table T (code var_id, flag tin_inactive)
 -- whose code holds P1, only the active ones when P2 is 'TRUE', page P3 (past the last gives the
--- last) of P4 rows by code; then the record count, the page shown and the page count.
+-- last) of P4 rows by code, every row when P4 is NULL (a lookup); then the record count, the page
+-- shown and the page count.
 CREATE PROCEDURE DORVOLIO_PRO_PAGE(IN T VARCHAR(64), IN C VARCHAR(1000), IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
 BEGIN
   SET @w = CONCAT(' FROM ', T, ' WHERE var_id LIKE CONCAT(''%'', ?, ''%'') AND (? <> ''TRUE'' OR tin_inactive = 0)');
@@ -117,9 +127,10 @@ BEGIN
   SET @s = CONCAT('SELECT COUNT(*) INTO @total', @w);
   PREPARE st FROM @s;
   EXECUTE st USING @p1, @p2;
-  SET @pages = GREATEST(CEIL(@total / P4), 1);
-  SET @page = LEAST(GREATEST(P3, 1), @pages);
-  SET @skip = (@page - 1) * P4, @rows = P4;
+  SET @rows = COALESCE(P4, 2147483647);
+  SET @pages = GREATEST(CEIL(@total / @rows), 1);
+  SET @page = LEAST(GREATEST(COALESCE(P3, 1), 1), @pages);
+  SET @skip = (@page - 1) * @rows;
   SET @s = CONCAT('SELECT ', C, @w, ' ORDER BY var_id LIMIT ?, ?');
   PREPARE st FROM @s;
   EXECUTE st USING @p1, @p2, @skip, @rows;

@@ -54,6 +54,21 @@ Public Module CustomModule
         Question = CON
         _Question_ = CON
         Warning_Delete = CON
+        ErrorSave = [Error]
+        MSG_Error = [Error]
+        Stop_Error = [Error]
+        ERROR_ = [Error]
+        Save = Info
+        MSG_Succeed = Info
+        Complete = Info
+        Obligatory = Warning
+        MSG_Information = Warning
+        Req = Warning
+        AskDelete = CON
+        MSG_Question = CON
+        Confirmation = CON
+        Cfm = CON
+        CONFIRM_DELETE = CON
     End Enum
 
     ''' <summary>A message, under each form's spelling (16 is a raw value in MT_POS); DELETE asks Yes or No.</summary>
@@ -70,6 +85,7 @@ Public Module CustomModule
         DELETED = 9
         Pls_Select = 10
         Illegal = 12
+        INVALID = 13
         INFORMATION_REQUIRED = 16
         NIS1 = NotFind
         Not_Found = NotFind
@@ -109,6 +125,44 @@ Public Module CustomModule
         NOS2 = INFORMATION_REQUIRED
         _M016 = INFORMATION_REQUIRED
         Sys_Required = INFORMATION_REQUIRED
+        nameM = INFORMATION_REQUIRED
+        Msg_36 = INFORMATION_REQUIRED
+        Required = INFORMATION_REQUIRED
+        Populate = INFORMATION_REQUIRED
+        K0016 = INFORMATION_REQUIRED
+        EMPTY_NAME = INFORMATION_REQUIRED
+        ValidM = INVALID
+        Msg_40 = INVALID
+        K0011 = INVALID
+        Msg_52 = SAVED
+        K0000 = SAVED
+        SMS_SAVE = SAVED
+        Data_Saved = SAVED
+        Msg_56 = UPDATED
+        K0002 = UPDATED
+        SMS_EDIT = UPDATED
+        deleteM = DELETE
+        Msg_31 = DELETE
+        ConfirmDelete = DELETE
+        K0005 = DELETE
+        ITEM_SELECTED = DELETE
+        Confirm_Deleted = DELETE
+        Msg_51 = DELETED
+        K0001 = DELETED
+        SMS_DELETE = DELETED
+        errSave = [ERROR]
+        Msg_29 = [ERROR]
+        Message_Box = [ERROR]
+        ErrSys = [ERROR]
+        None = [ERROR]
+        K0009 = [ERROR]
+        ERROR_MESSAGE = [ERROR]
+        NoRecordM = NotFind
+        Msg_28 = NotFind
+        Lookup_No_Record = NotFind
+        Empty = NotFind
+        K0012 = NotFind
+        NO_RECORD = NotFind
     End Enum
 
     ''' <summary>Form or report: which permission table MyPermission reads.</summary>
@@ -120,6 +174,10 @@ Public Module CustomModule
         Normal = Frm
         NONE = Frm
         FALSE_ = Frm
+        frmSearch = Frm
+        SCH_GRADE = Frm
+        No_Rep = Frm
+        SYS_TERM_TYPE = Frm
     End Enum
 
     ''' <summary>A right n is the column tin_per{n} of the role's row in dorvolio_user_per_frm.</summary>
@@ -131,6 +189,13 @@ Public Module CustomModule
         IMPORT = 8
         EXPORT = 9
         W = ADD
+        AddP = ADD
+        Write = ADD
+        EditP = EDIT
+        Update = EDIT
+        DeleteP = DELETE
+        Del = DELETE
+        Void = DELETE
         ImportExcel = IMPORT
         ExportToExcel = EXPORT
     End Enum
@@ -145,6 +210,13 @@ Public Module CustomModule
         MT_PMT_TERM
         MT_OPT
         FL_USER_PER
+        frmSearch
+        Sch_Grade
+        marketing
+        School_Program_Type
+        SCH_SESSION
+        School_Term
+        SYS_TERM_TYPE
     End Enum
 
     Public Enum ActionType
@@ -153,9 +225,14 @@ Public Module CustomModule
         DEL
         INS = ADD
         _ADD = ADD
+        Insert = ADD
+        Create = ADD
+        SAVE = ADD
         _INSERT_ = ADD
         UPD = EDIT
         _EDIT = EDIT
+        Update = EDIT
+        Modified = EDIT
         _EDIT_ = EDIT
         Delete = DEL
         _DELETE_ = DEL
@@ -169,6 +246,8 @@ Public Module CustomModule
         Bit = CBX
         CheckBox = CBX
         CheckBoxColumn = CBX
+        CheckColumn = CBX
+        [DateTime] = 2
     End Enum
 
     Private ReadOnly Messages As New Dictionary(Of MSG_KEY, String) From {
@@ -184,7 +263,8 @@ Public Module CustomModule
         {MSG_KEY.DELETE, "Do you want to delete the {0}: '{1}'?"},
         {MSG_KEY.DELETED, "The {0}: '{1}' is deleted successfully."},
         {MSG_KEY.Pls_Select, "Please select the {0}."},
-        {MSG_KEY.Illegal, "The {0} is in use. It can't be deleted."}}
+        {MSG_KEY.Illegal, "The {0} is in use. It can't be deleted."},
+        {MSG_KEY.INVALID, "The {0} is not valid."}}
 
     ''' <summary>A new connection from the setting "DORVOLIO" (connectionStrings).</summary>
     Public Function Connection() As MySqlConnection
@@ -194,9 +274,12 @@ Public Module CustomModule
     ''' <summary>
     ''' Shows the message of Key formatted with Args. Returns True when a question is answered Yes.
     ''' </summary>
+    <Runtime.CompilerServices.Extension>
     Public Function Loading_Message(ByVal Type As MSG_TYPE, ByVal Key As MSG_KEY, ByVal ParamArray Args() As String) As Boolean
         ' Saved without naming the record, as the prefixes are.
         If Key = MSG_KEY.SAVED AndAlso (Args Is Nothing OrElse Args.Length = 0) Then Key = MSG_KEY.Add_Save
+        ' Some forms name the deleted message as the delete question: a success type tells it.
+        If Key = MSG_KEY.DELETE AndAlso Type = MSG_TYPE.Info Then Key = MSG_KEY.DELETED
         Dim Text As String = String.Format(Messages(Key), If(Args, New String() {}).Cast(Of Object).Concat(Enumerable.Repeat(CObj(""), 3)).ToArray)
         Dim Style As MsgBoxStyle
         Select Case Type
@@ -267,6 +350,9 @@ Public Module CustomModule
         End Using
     End Sub
 
+    ''' <summary>How many parameters each procedure takes.</summary>
+    Private ReadOnly ParamCounts As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
+
     ''' <summary>CALL Name(@P1, @P2, ...) with Pairs {"P1", v1, "P2", v2, ...}; every result set is a table.</summary>
     Public Function GetProcedure(ByVal Name As String, ByVal ParamArray Pairs() As Object) As DataSet
         Pairs = Flat(Pairs)
@@ -276,6 +362,17 @@ Public Module CustomModule
                 Names.Add("@" & CStr(Pairs(i)))
                 Cmd.Parameters.AddWithValue(Names.Last, If(Pairs(i + 1), DBNull.Value))
             Next
+            ' Values not given are NULL: a paged list procedure called as a lookup lists every row.
+            If Not ParamCounts.ContainsKey(Name) Then
+                Using Count As New MySqlCommand("SELECT COUNT(*) FROM information_schema.PARAMETERS WHERE SPECIFIC_SCHEMA = DATABASE() AND SPECIFIC_NAME = @n AND ROUTINE_TYPE = 'PROCEDURE'", Cn)
+                    Count.Parameters.AddWithValue("@n", Name)
+                    Cn.Open()
+                    ParamCounts(Name) = CInt(Count.ExecuteScalar)
+                End Using
+            End If
+            While Names.Count < ParamCounts(Name)
+                Names.Add("NULL")
+            End While
             Cmd.CommandText = "CALL " & Name & "(" & String.Join(",", Names) & ")"
             Dim Ds As New DataSet
             Using Da As New MySql.Data.MySqlClient.MySqlDataAdapter(Cmd)
@@ -296,15 +393,21 @@ Public Module CustomModule
     End Sub
 
     ''' <summary>
-    ''' One adapter per table. Ds gets each table's empty schema, in the table's column order (a table
-    ''' named twice is filled under its name and index). Keys(i) ("var_id = @var_id") is the WHERE of
+    ''' One adapter per table. Ds gets each table's empty schema, in the table's column order but for
+    ''' the audit columns var_create and dat_create that only inserts write (a table named twice is
+    ''' filled under its name and index). Keys(i) ("var_id = @var_id") is the WHERE of
     ''' table i's UPDATE, which sets every column from the row; command builders add INSERT.
     ''' </summary>
     Public Function MySqlDataAdapter(ByVal Tables() As String, ByVal Key As String, ByVal Keys() As String, ByRef Ds As DataSet) As MySql.Data.MySqlClient.MySqlDataAdapter()
         Ds = New DataSet(Key)
         Dim Result As New List(Of MySql.Data.MySqlClient.MySqlDataAdapter)
         For i As Integer = 0 To Tables.Length - 1
-            Dim Da As New MySql.Data.MySqlClient.MySqlDataAdapter("SELECT * FROM " & Tables(i) & " WHERE 1 = 0", Connection())
+            Dim All As New DataTable
+            Using Probe As New MySql.Data.MySqlClient.MySqlDataAdapter("SELECT * FROM " & Tables(i) & " WHERE 1 = 0", Connection())
+                Probe.Fill(All)
+            End Using
+            Dim Fields = All.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).Where(Function(c) c <> "var_create" AndAlso c <> "dat_create")
+            Dim Da As New MySql.Data.MySqlClient.MySqlDataAdapter("SELECT " & String.Join(", ", Fields) & " FROM " & Tables(i) & " WHERE 1 = 0", Connection())
             Dim Name As String = If(Ds.Tables.Contains(Tables(i)), Tables(i) & i, Tables(i))
             Da.Fill(Ds, Name)
             If Keys IsNot Nothing AndAlso i < Keys.Length Then
@@ -368,7 +471,11 @@ Public Module CustomModule
     Private ReadOnly References As New Dictionary(Of String, String()()) From {
         {"MT_UOM", {New String() {"dorvolio_mt_ite_pri", "var_uomid"}}},
         {"MT_PRI_COD", {New String() {"dorvolio_mt_ite_pri", "var_pricecode"}}},
-        {"MT_OPT", {New String() {"dorvolio_mt_of_value", "int_id"}}}}
+        {"MT_OPT", {New String() {"dorvolio_mt_of_value", "int_id"}}},
+        {"SCH_PROG_TYPE", {New String() {"sch_grade", "var_prog_type"}, New String() {"sch_class", "var_prog_type"}, New String() {"dorvolio_mt_ite_pri", "var_prog_type"}}},
+        {"SCH_GRADE", {New String() {"sch_class", "var_grade"}, New String() {"dorvolio_mt_ite_pri", "var_grade"}}},
+        {"SCH_SESSION", {New String() {"sch_class", "var_sess"}, New String() {"dorvolio_mt_ite_pri", "var_sess"}}},
+        {"SCH_TERM_TYPE", {New String() {"sch_prog_type", "var_term_type"}, New String() {"sch_term", "var_term_type"}}}}
 
     ''' <summary>True (after a message) when another table refers to record Id of list Key.</summary>
     Public Function SysInUsed(ByVal Key As String, ByVal Id As String) As Boolean
@@ -381,6 +488,27 @@ Public Module CustomModule
         Next
         Return False
     End Function
+
+    ''' <summary>
+    ''' True (after a message, with the cursor in it) when Box is empty or names no row of Table
+    ''' for Cond; Args(0) names the field.
+    ''' </summary>
+    Public Function InvalidTextBoxDatabase(ByVal Box As TextBox, ByVal Args() As String, ByVal Table As String, ByVal Field As String, ByVal Cond() As Object) As Boolean
+        If Box.Text.Trim <> "" AndAlso GetTable(Table, Field, Nothing, Cond).Rows.Count > 0 Then Return False
+        Loading_Message(MSG_TYPE.Warning, MSG_KEY.INVALID, Args)
+        Box.Focus()
+        Return True
+    End Function
+
+    ''' <summary>Fills Boxes(i) with the names of the system type Types(i) of the form Key (dorvolio_sys_type).</summary>
+    Public Sub LoadSysType(ByVal Key As String, ByVal Boxes() As ComboBox, ByVal Types() As String)
+        For i As Integer = 0 To Boxes.Length - 1
+            Boxes(i).Items.Clear()
+            For Each r As DataRow In GetTable("dorvolio_sys_type", "var_name", "int_sort", {"var_modid", "=", Key, "AND", "var_type", "=", Types(i)}).Rows
+                Boxes(i).Items.Add(r(0))
+            Next
+        Next
+    End Sub
 
     ''' <summary>Enables or disables the controls.</summary>
     Public Sub EnableCtrl(ByVal Value As Boolean, ByVal ParamArray Ctrls() As Control)
@@ -397,11 +525,15 @@ Public Module CustomModule
         Return True
     End Function
 
-    ''' <summary>Empties text boxes, unticks check boxes, unselects combo boxes; Focus puts the cursor in the first.</summary>
+    ''' <summary>Empties text boxes and grids, unticks check boxes, unselects combo boxes, sets dates to today; Focus puts the cursor in the first.</summary>
     Public Sub ClearCtrl(ByVal Ctrls() As Control, ByVal Focus As Boolean)
         For Each C In Ctrls
             If TypeOf C Is CheckBox Then
                 DirectCast(C, CheckBox).Checked = False
+            ElseIf TypeOf C Is DateTimePicker Then
+                DirectCast(C, DateTimePicker).Value = Today
+            ElseIf TypeOf C Is DataGridView Then
+                DirectCast(C, DataGridView).Rows.Clear()
             ElseIf TypeOf C Is ComboBox Then
                 DirectCast(C, ComboBox).SelectedIndex = -1
             Else
@@ -415,13 +547,16 @@ Public Module CustomModule
     ''' Unbound grid columns, named and headed Names, sized by the weights Widths; the columns named
     ''' in Special take the kind in Types. Rows are selected whole.
     ''' </summary>
-    Public Sub GridHeader(ByVal DGV As DataGridView, ByVal Names() As String, ByVal Widths() As Integer, ByVal Special() As String, ByVal Types() As ColumnType, Optional ByVal Format() As String = Nothing)
+    <Runtime.CompilerServices.Extension>
+    Public Sub GridHeader(ByVal DGV As DataGridView, ByVal Names() As String, ByVal Widths() As Integer, Optional ByVal Special() As String = Nothing, Optional ByVal Types() As ColumnType = Nothing, Optional ByVal Format() As String = Nothing)
         DGV.Columns.Clear()
         DGV.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
         DGV.SelectionMode = DataGridViewSelectionMode.FullRowSelect
         For i As Integer = 0 To Names.Length - 1
             Dim k As Integer = If(Special Is Nothing, -1, Array.IndexOf(Special, Names(i)))
-            Dim Col As DataGridViewColumn = If(k >= 0 AndAlso Types(k) = ColumnType.CBX, New DataGridViewCheckBoxColumn, CType(New DataGridViewTextBoxColumn, DataGridViewColumn))
+            Dim Col As DataGridViewColumn = New DataGridViewTextBoxColumn
+            If k >= 0 AndAlso Types(k) = ColumnType.CBX Then Col = New DataGridViewCheckBoxColumn
+            If k >= 0 AndAlso Types(k) = ColumnType.DateTime Then Col = New CalendarColumn With {.ValueType = GetType(DateTime)}
             Col.Name = Names(i) : Col.HeaderText = Names(i) : Col.FillWeight = Widths(i)
             Col.SortMode = DataGridViewColumnSortMode.NotSortable
             DGV.Columns.Add(Col)
@@ -512,9 +647,10 @@ Public Module CustomModule
         Return True
     End Function
 
-    ''' <summary>"" for Nothing and DBNull, otherwise the value as text.</summary>
+    ''' <summary>"" for Nothing and DBNull, otherwise the value as text; a date as the program shows dates (dd-MMM-yyyy).</summary>
     Public Function NullOK(ByVal Value As Object) As String
         If Value Is Nothing OrElse IsDBNull(Value) Then Return ""
+        If TypeOf Value Is DateTime Then Return CDate(Value).ToString(If(CDate(Value).TimeOfDay = TimeSpan.Zero, "dd-MMM-yyyy", "dd-MMM-yyyy HH:mm:ss"))
         Return CStr(Value)
     End Function
 
@@ -534,6 +670,11 @@ Public Module CustomModule
     Public Sub DoubleInput(ByVal e As KeyPressEventArgs, ByVal Sender As Object)
         If Char.IsControl(e.KeyChar) OrElse Char.IsDigit(e.KeyChar) Then Return
         e.Handled = e.KeyChar <> "."c OrElse CStr(Sender.Text).Contains(".")
+    End Sub
+
+    ''' <summary>Lets only digits and editing keys into a box.</summary>
+    Public Sub IntegerInput(ByVal e As KeyPressEventArgs, ByVal Sender As Object)
+        e.Handled = Not (Char.IsControl(e.KeyChar) OrElse Char.IsDigit(e.KeyChar))
     End Sub
 
     ''' <summary>A formatted number back to plain digits, as "1,234.50" to "1234.50".</summary>
@@ -564,7 +705,7 @@ Public Module CustomModule
     ''' Shows on Item how many files are attached to Key ("MODULE\code", a folder under AttachFolder).
     ''' Status is the record's status where it has one.
     ''' </summary>
-    Public Sub MyAttachFile(ByVal Key As String, ByVal Status As String, ByVal Item As ToolStripItem)
+    Public Sub MyAttachFile(ByVal Key As String, Optional ByVal Status As String = "", Optional ByVal Item As ToolStripItem = Nothing)
         Dim Folder As String = IO.Path.Combine(AttachFolder, Key.Replace("\", IO.Path.DirectorySeparatorChar))
         Dim Count As Integer = If(IO.Directory.Exists(Folder), IO.Directory.GetFiles(Folder).Length, 0)
         Item.Text = Text.RegularExpressions.Regex.Replace(Item.Text, " \(\d+\)$", "") & If(Count > 0, " (" & Count & ")", "")

@@ -593,7 +593,7 @@ Public Class SCH_CLASS
         End Try
     End Sub
 
-    Public Sub TextBox_KeyPress(ByVal sender As Object, e As KeyPressEventArgs) Handles T_SESSION.KeyPress, T_PROG_TYPE.KeyPress, T_GRADE.KeyPress, T_ID.KeyPress
+    Public Sub TextBox_KeyPress(ByVal sender As Object, e As KeyPressEventArgs) Handles T_SESSION.KeyPress, T_PROG_TYPE.KeyPress, T_GRADE.KeyPress
         Try
             If AscW(e.KeyChar) = Keys.Enter Then
                 If sender Is T_ID Then

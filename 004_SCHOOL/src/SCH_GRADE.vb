@@ -38,7 +38,7 @@ Public Class SCH_GRADE
                    {"Grade Code", "Grade Name", "Description", "Program Type Code", "Inactive"},
                    {12, 25, 25, 12, 6},
                    {"Inactive"},
-                   {ColumnType.COL_STRING},
+                   {ColumnType.CheckBox},
                    Nothing)
         ' The code is the key that Ls matching and the UPDATE rely on, so it cannot be edited in
         ' the grid.
@@ -47,7 +47,7 @@ Public Class SCH_GRADE
         DGV.ShowButtonIndex = {3}
         ' Da(0) and Ds(0) back the batch update in Save. The table must keep the grid's
         ' five-column order.
-        Da = MySqlDataAdapter({"sch_grade"}, "SCH_GRADE", {"var_id = @var_id"}, Ds)
+        Da = CustomModule.MySqlDataAdapter({"sch_grade"}, "SCH_GRADE", {"var_id = @var_id"}, Ds)
         Loading()
         Ls = New List(Of DataGridViewRow)
     End Sub
@@ -370,7 +370,7 @@ Public Class SCH_GRADE
         End If
     End Sub
 
-    Public Sub TextBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_TERM_TYPE.KeyPress, T_ID.KeyPress
+    Public Sub TextBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_TERM_TYPE.KeyPress
         Try
             If e.KeyChar = ChrW(Keys.Enter) Then
                 If sender Is T_ID Then

@@ -290,7 +290,7 @@ Public Class SCH_PROG_TYPE
         If sender.Focused Then Edited = True
     End Sub
 
-    Sub TextBox_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles T_TERM_TYPE.KeyPress, T_ID.KeyPress
+    Sub TextBox_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles T_TERM_TYPE.KeyPress
         Try
             If e.KeyChar = ChrW(13) Then
                 If sender Is T_ID Then

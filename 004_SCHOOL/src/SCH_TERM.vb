@@ -572,7 +572,7 @@ Public Class SCH_TERM
     ''' Enter in Term Type Code opens a lookup embedded under the box, stretched to the grid's right
     ''' edge. No rows closes it with a message, and one row is picked at once.
     ''' </summary>
-    Public Sub TextBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_ID.KeyPress, T_TERM_TYPE.KeyPress
+    Public Sub TextBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_TERM_TYPE.KeyPress
         Try
             If e.KeyChar = ChrW(Keys.Enter) Then
                 If sender Is T_ID Then

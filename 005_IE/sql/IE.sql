@@ -27,6 +27,27 @@ BEGIN
       int_sort AS `Sort Order`, tin_item AS `Item`, tin_emp AS `Employee`, tin_cus AS `Customer`, tin_ven AS `Vendor`,
       tin_req AS `Required`, tin_inactive AS `Inactive`
     FROM dorvolio_mt_of ORDER BY int_id;
+  ELSEIF P1 = 'SCH_TERM_TYPE' THEN
+    SELECT var_id AS `Term Type Code`, var_name AS `Term Type Name`, var_desc AS `Description`, tin_inactive AS `Inactive`,
+      int_day AS `Number of Day`, int_term AS `Number of Term`, var_period AS `Accrue Method`
+    FROM sch_term_type ORDER BY var_id;
+  ELSEIF P1 = 'Program_Type' THEN
+    SELECT var_id AS `Program Type Code`, var_name AS `Program Type Name`, var_desc AS `Description`, var_term_type AS `Term Type Code`, tin_inactive AS `Inactive`
+    FROM sch_prog_type ORDER BY var_id;
+  ELSEIF P1 = 'SCH_GRADE' THEN
+    SELECT var_id AS `Grade Code`, var_name AS `Grade Name`, var_desc AS `Description`, var_prog_type AS `Program Type Code`, tin_inactive AS `Inactive`
+    FROM sch_grade ORDER BY var_id;
+  ELSEIF P1 = 'Session' THEN
+    SELECT var_id AS `Session Code`, var_name AS `Session Name`, var_desc AS `Description`, tin_inactive AS `Inactive`
+    FROM sch_sess ORDER BY var_id;
+  ELSEIF P1 = 'Sch_Classroom' THEN
+    SELECT var_id AS `Classroom Code`, var_name AS `Classroom Name`, var_desc AS `Description`, var_prog_type AS `Program Type Code`,
+      var_grade AS `Grade Code`, var_sess AS `Session Code`, tin_inactive AS `Inactive`
+    FROM sch_class ORDER BY var_id;
+  ELSEIF P1 = 'School_Term' THEN
+    SELECT var_id AS `Term Code`, var_name AS `Term Name`, var_desc AS `Description`, var_term_type AS `Term Type Code`, dat_start AS `Start Date`,
+      dat_end AS `End Date`, dat_acc_start AS `Accounting Start Date`, dat_acc_end AS `Accounting End Date`, int_order AS `Sequence`, tin_inactive AS `Inactive`
+    FROM sch_term ORDER BY var_id;
   END IF;
 END //
 DELIMITER ;

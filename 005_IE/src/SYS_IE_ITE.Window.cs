@@ -87,7 +87,13 @@ namespace IE
                 for (int r = 2; r <= ws.Dimension.End.Row; r++)
                 {
                     object[] values = new object[dt.Columns.Count];
-                    for (int c = 1; c <= values.Length; c++) values[c - 1] = ws.Cells[r, c].Value ?? DBNull.Value;
+                    for (int c = 1; c <= values.Length; c++)
+                    {
+                        // A number under a date format is a date.
+                        object v = ws.Cells[r, c].Value;
+                        string format = ws.Cells[r, c].Style.Numberformat.Format ?? "";
+                        values[c - 1] = v is double d && (format.Contains("yy") || format.Contains("mmm")) ? DateTime.FromOADate(d) : v ?? DBNull.Value;
+                    }
                     if (values.Any(v => CustomModule.NullOK(v).Trim() != "")) dt.Rows.Add(values);
                 }
             }

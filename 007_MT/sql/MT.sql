@@ -35,13 +35,20 @@ CREATE TABLE dorvolio_mt_ite (
   tin_inactive TINYINT NOT NULL DEFAULT 0
 );
 
+-- Item prices: a price of an item and unit by price code and currency; the school prices add the
+-- program type, grade, session and term. int_line orders them.
 CREATE TABLE dorvolio_mt_ite_pri (
   var_id VARCHAR(50) NOT NULL,
   var_pricecode VARCHAR(50) NOT NULL,
   var_uomid VARCHAR(100) NOT NULL,
   var_cur VARCHAR(10) NOT NULL,
+  int_line INT NOT NULL DEFAULT 1,
   dou_price DOUBLE,
-  PRIMARY KEY (var_id, var_pricecode, var_uomid, var_cur)
+  var_prog_type VARCHAR(100),
+  var_grade VARCHAR(100),
+  var_sess VARCHAR(100),
+  int_term INT,
+  KEY (var_id, var_pricecode, var_uomid, var_cur)
 );
 
 -- Units of measure (MT_UOM).
