@@ -181,4 +181,47 @@ Public Class SchoolTests
                    Assert.Equal({"G1", "S1"}, {Ctl(Of TextBox)(Form, "T_GRADE").Text, Ctl(Of TextBox)(Form, "T_SESSION").Text})
                End Sub)
     End Sub
+
+    ''' <summary>Clicks Button and picks the row of Code in the list it opens.</summary>
+    Private Shared Sub PickWith(ByVal Button As Control, ByVal Code As String)
+        Dim Pick = Answering(Sub(W)
+                                 Dim List = TryCast(W, CustomClass.DIALOG)
+                                 If List Is Nothing OrElse List.dgv.RowCount = 0 Then Exit Sub
+                                 List.dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = Code).Selected = True
+                                 List.B_OK.PerformClick()
+                             End Sub)
+        If TypeOf Button Is Button Then DirectCast(Button, Button).PerformClick() Else Raise(Button, "OnKeyDown", New KeyEventArgs(Keys.F5))
+        Pick.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub ItemPricesAreEnteredPerTermSavedAndLoadedBack()
+        Ui.Run(Sub()
+                   Seed("sch_class", "", "")
+                   Query("DELETE FROM dorvolio_mt_ite_pri; DELETE FROM dorvolio_mt_ite; DELETE FROM dorvolio_mt_ite_uom; DELETE FROM dorvolio_mt_pri_cod;
+                          INSERT INTO dorvolio_mt_pri_cod (var_id, var_name) VALUES ('RETAIL', 'Retail');
+                          INSERT INTO dorvolio_mt_ite (var_id, var_name, tin_sch_item) VALUES ('FEE', 'Tuition fee', 1), ('BOOK', 'Book', 1);
+                          INSERT INTO dorvolio_mt_ite_uom (var_id, var_uomid, tin_def) VALUES ('FEE', 'MONTH', 1), ('BOOK', 'PCS', 1)")
+                   Dim Form = DirectCast(MtListTests.Open("M_SCH_ITE_PRI"), SCHOOL.SCH_ITE_PRI)
+                   Assert.Equal("USD", Form.T_CUR.Text)
+                   PickWith(Form.B_PRI_CODE, "RETAIL")
+                   PickWith(Form.B_PRO_TYPE, "PT")
+                   Assert.Equal({"Item ID", "Item Name", "UOM Code", "Grade", "Session", "1Term", "2Term", "3Term"}, Form.DGV.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.Name).ToArray)
+                   For Each Item In {"FEE", "BOOK"}
+                       Form.DGV.CurrentCell = Form.DGV.Rows(Form.DGV.Rows.Add()).Cells(0)
+                       PickWith(Form.DGV, Item)
+                   Next
+                   Assert.Equal({"FEE Tuition fee MONTH", "BOOK Book PCS"}, Form.DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells(0).Value & " " & r.Cells(1).Value & " " & r.Cells(2).Value).ToArray)
+                   Form.DGV.Rows(0).Cells("Grade").Value = "G1"
+                   For t As Integer = 1 To 3
+                       Form.DGV.Rows(0).Cells(t & "Term").Value = 100 * t : Form.DGV.Rows(1).Cells(t & "Term").Value = 5
+                   Next
+                   Assert.Equal({"The item pricing: 'Item Pricing: USD, RETAIL, PT' is saved successfully."}, Act(Form.M_SAVE))
+                   Assert.Equal(6, Query("SELECT * FROM dorvolio_mt_ite_pri WHERE var_cur = 'USD' AND var_pricecode = 'RETAIL' AND var_prog_type = 'PT'").Rows.Count)
+                   Assert.Equal("300", CStr(Query("SELECT dou_price FROM dorvolio_mt_ite_pri WHERE var_id = 'FEE' AND int_term = 3 AND var_grade = 'G1'").Rows(0)(0)))
+                   Form.DGV.Rows.Clear()
+                   PickWith(Form.B_PRO_TYPE, "PT")
+                   Assert.Equal({"FEE MONTH G1 100 200 300", "BOOK PCS  5 5 5"}, Form.DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) String.Join(" ", r.Cells(0).Value, r.Cells(2).Value, r.Cells(3).Value, r.Cells(5).Value, r.Cells(6).Value, r.Cells(7).Value)).ToArray)
+               End Sub)
+    End Sub
 End Class

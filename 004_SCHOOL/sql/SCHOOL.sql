@@ -100,3 +100,26 @@ CREATE PROCEDURE DORVOLIO_PRO_SCH_GRADE_PROG_TYPE(IN P1 VARCHAR(100), IN P2 VARC
   WHERE var_id LIKE CONCAT('%', COALESCE(P1, ''), '%') AND (COALESCE(P2, '') <> 'TRUE' OR tin_inactive = 0) AND var_prog_type = P3
   ORDER BY var_id //
 DELIMITER ;
+
+DELIMITER //
+-- The school prices of currency P1, price code P2 and program type P3: a line an item, unit, grade
+-- and session, with a price column a term of the program type's term type.
+CREATE PROCEDURE SCH_PRO_LOAD_ITE_PRI(IN P1 VARCHAR(10), IN P2 VARCHAR(50), IN P3 VARCHAR(100))
+BEGIN
+  DECLARE terms INT DEFAULT 0;
+  DECLARE i INT DEFAULT 1;
+  SET @c = '';
+  SELECT COALESCE(MAX(T2.int_term), 0) INTO terms FROM sch_prog_type T1 LEFT JOIN sch_term_type T2 ON T2.var_id = T1.var_term_type WHERE T1.var_id = P3;
+  WHILE i <= terms DO
+    SET @c = CONCAT(@c, ', MAX(IF(P.int_term = ', i, ', P.dou_price, NULL)) AS `', i, 'Term`');
+    SET i = i + 1;
+  END WHILE;
+  SET @s = CONCAT('SELECT P.var_id AS `Item ID`, I.var_name AS `Item Name`, P.var_uomid AS `UOM Code`, P.var_grade AS `Grade`, P.var_sess AS `Session`', @c,
+    ' FROM dorvolio_mt_ite_pri P LEFT JOIN dorvolio_mt_ite I ON I.var_id = P.var_id WHERE P.var_cur = ? AND P.var_pricecode = ? AND P.var_prog_type = ?',
+    ' GROUP BY P.var_id, I.var_name, P.var_uomid, P.var_grade, P.var_sess ORDER BY MIN(P.int_line)');
+  SET @p1 = P1, @p2 = P2, @p3 = P3;
+  PREPARE st FROM @s;
+  EXECUTE st USING @p1, @p2, @p3;
+  DEALLOCATE PREPARE st;
+END //
+DELIMITER ;

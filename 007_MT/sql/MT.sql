@@ -4,10 +4,12 @@ CREATE TABLE dorvolio_mt_cur (
   var_id VARCHAR(10) NOT NULL PRIMARY KEY,
   var_name VARCHAR(100),
   tin_inactive TINYINT NOT NULL DEFAULT 0,
-  int_per INT NOT NULL DEFAULT 2
+  int_per INT NOT NULL DEFAULT 2,
+  tin_default TINYINT NOT NULL DEFAULT 0
 );
 
-INSERT INTO dorvolio_mt_cur (var_id, var_name, tin_inactive) VALUES ('USD', 'US Dollar', 0), ('EUR', 'Euro', 0), ('KHR', 'Cambodian Riel', 0), ('THB', 'Thai Baht', 1);
+INSERT INTO dorvolio_mt_cur (var_id, var_name, tin_inactive, tin_default) VALUES ('USD', 'US Dollar', 0, 1);
+INSERT INTO dorvolio_mt_cur (var_id, var_name, tin_inactive) VALUES ('EUR', 'Euro', 0), ('KHR', 'Cambodian Riel', 0), ('THB', 'Thai Baht', 1);
 
 DELIMITER //
 -- Currency lookup: P1 a part of the code or name, P2 'TRUE' for active currencies only.
@@ -32,7 +34,20 @@ CREATE TABLE dorvolio_mt_ite (
   tin_vat TINYINT NOT NULL DEFAULT 0,
   tin_sct TINYINT NOT NULL DEFAULT 0,
   tin_svc TINYINT NOT NULL DEFAULT 0,
-  tin_inactive TINYINT NOT NULL DEFAULT 0
+  tin_inactive TINYINT NOT NULL DEFAULT 0,
+  tin_sch_item TINYINT NOT NULL DEFAULT 0
+);
+
+-- The units of an item: conversion to the base unit, the default, and where it is used.
+CREATE TABLE dorvolio_mt_ite_uom (
+  var_id VARCHAR(50) NOT NULL,
+  var_uomid VARCHAR(100) NOT NULL,
+  dou_conv DOUBLE NOT NULL DEFAULT 1,
+  tin_def TINYINT NOT NULL DEFAULT 0,
+  tin_sale TINYINT NOT NULL DEFAULT 1,
+  tin_pur TINYINT NOT NULL DEFAULT 1,
+  tin_inv TINYINT NOT NULL DEFAULT 1,
+  PRIMARY KEY (var_id, var_uomid)
 );
 
 -- Item prices: a price of an item and unit by price code and currency; the school prices add the
@@ -50,6 +65,34 @@ CREATE TABLE dorvolio_mt_ite_pri (
   int_term INT,
   KEY (var_id, var_pricecode, var_uomid, var_cur)
 );
+
+-- Every price saved, with its time (int_line numbers them).
+CREATE TABLE dorvolio_mt_ite_pri_his (
+  var_id VARCHAR(50) NOT NULL,
+  var_pricecode VARCHAR(50) NOT NULL,
+  var_uomid VARCHAR(100) NOT NULL,
+  var_cur VARCHAR(10) NOT NULL,
+  dat_change DATETIME,
+  dou_price DOUBLE,
+  var_prog_type VARCHAR(100),
+  var_grade VARCHAR(100),
+  var_sess VARCHAR(100),
+  int_term INT,
+  int_line INT NOT NULL AUTO_INCREMENT PRIMARY KEY
+);
+
+DELIMITER //
+-- Item lookup: P1 a part of the code, P2 'TRUE' for active items only (paged as a list).
+CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_ITE(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
+  CALL DORVOLIO_PRO_PAGE('dorvolio_mt_ite', 'var_id AS `Item ID`, var_name AS `Item Name`, var_groupid AS `Item Group`', P1, P2, P3, P4) //
+-- The units of item P2 whose code holds P1.
+CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_ITE_UOM(IN P1 VARCHAR(100), IN P2 VARCHAR(50))
+  SELECT T1.var_uomid AS `UOM Code`, T2.var_name AS `UOM Name` FROM dorvolio_mt_ite_uom T1 LEFT JOIN dorvolio_mt_uom T2 ON T2.var_id = T1.var_uomid
+  WHERE T1.var_id = P2 AND T1.var_uomid LIKE CONCAT('%', COALESCE(P1, ''), '%') ORDER BY T1.tin_def DESC, T1.var_uomid //
+-- The default unit of item P3 (P1 the document, P2 the party, P4 the date, P5 the price code, P6 the currency).
+CREATE PROCEDURE DORVOLIO_PRO_LOAD_DEF_UOM(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50), IN P4 VARCHAR(20), IN P5 VARCHAR(50), IN P6 VARCHAR(10))
+  SELECT var_uomid AS DEF_UOM FROM dorvolio_mt_ite_uom WHERE var_id = P3 AND tin_def = 1 //
+DELIMITER ;
 
 -- Units of measure (MT_UOM).
 CREATE TABLE dorvolio_mt_uom (
