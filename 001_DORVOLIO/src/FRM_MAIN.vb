@@ -20,6 +20,8 @@ Public Class FRM_MAIN
     Public WithEvents M_SCH_TERM As New ToolStripMenuItem("School Term")
     Public WithEvents M_SCH_TERM_TYPE As New ToolStripMenuItem("Term Type")
     Public WithEvents M_SCH_ITE_PRI As New ToolStripMenuItem("Item Pricing")
+    Public WithEvents M_RPT_SM As New ToolStripMenuItem("Shipment")
+    Public WithEvents M_RPT_SM_TEMPLATE As New ToolStripMenuItem("New Shipment Print Template")
     Public WithEvents M_ROLE_NEW As New ToolStripMenuItem("New Role")
     Public WithEvents M_ROLE_EDIT As New ToolStripMenuItem("Edit Role")
     Public WithEvents M_ROLE_COPY As New ToolStripMenuItem("Copy Role")
@@ -33,6 +35,7 @@ Public Class FRM_MAIN
         WindowState = FormWindowState.Maximized
         MAIN.Items.Add(New ToolStripMenuItem("Master Tables", Nothing, M_MT_UOM, M_MT_POS, M_MT_PRI_COD, M_MT_PMT_METH, M_MT_LOC, M_MT_PMT_TERM, M_MT_OPT, M_MT_PREFIX))
         MAIN.Items.Add(New ToolStripMenuItem("School", Nothing, M_SCH_CLASS, M_SCH_GRADE, M_SCH_PROG_TYPE, M_SCH_SESSION, M_SCH_TERM, M_SCH_TERM_TYPE, M_SCH_ITE_PRI))
+        MAIN.Items.Add(New ToolStripMenuItem("Reports", Nothing, M_RPT_SM, M_RPT_SM_TEMPLATE))
         MAIN.Items.Add(New ToolStripMenuItem("System", Nothing, M_ROLE_NEW, M_ROLE_EDIT, M_ROLE_COPY))
         MAIN.Items.Add(New ToolStripMenuItem("POS", Nothing, M_POS_CUR_NOTE))
         MAIN.Items.Add(New ToolStripMenuItem("Help", Nothing, M_LICENSE))
@@ -88,6 +91,22 @@ Public Class FRM_MAIN
         Else
             ShowChild(New SCHOOL.SCH_ITE_PRI)
         End If
+    End Sub
+
+    ''' <summary>The print options of a shipment picked from the list; or, for a new print template, the options in template-editing mode.</summary>
+    Private Sub M_RPT_SM_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_RPT_SM.Click, M_RPT_SM_TEMPLATE.Click
+        ' Not disposed here: after a preview the viewer calls back the options to put their signature lines back.
+        Dim Options As New Rep1.RPT_SM With {.Param = New List(Of Object), .RoleID = NullOK(GetTable("dorvolio_sys_user", "int_roleid", Nothing, {"var_id", "=", UID}).Rows(0)(0))}
+        If sender Is M_RPT_SM_TEMPLATE Then
+            Options.Tag = "ADD" : Options.C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple : Options.M_SAVE.Visible = True
+        Else
+            Using Pick As New DIALOG With {.Text = "Shipment", .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_AR_SM"}
+                Pick.Pro_Param.Add("") : Pick.Pro_Param.Add("FALSE")
+                If Pick.ShowDialog(Me) <> DialogResult.OK Then Return
+                Options.Param.Add(Pick.dgv.SelectedRows(0).Cells(0).Value)
+            End Using
+        End If
+        Options.ShowDialog(Me)
     End Sub
 
     ''' <summary>Opens the role editor: for a new role, or for the role picked from the list, to edit it or to save a copy under another name.</summary>

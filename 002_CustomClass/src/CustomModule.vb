@@ -38,6 +38,7 @@ Public Module CustomModule
         CON = 4
         ERR = [Error]
         Error_Message = [Error]
+        Value = [Error]
         _Error_ = [Error]
         Critical = [Error]
         System = [Error]
@@ -90,6 +91,7 @@ Public Module CustomModule
         NIS1 = NotFind
         Not_Found = NotFind
         Customize = Message
+        Custom = Message
         SAVE_SUCCESS = SAVED
         Successfully_Saved = SAVED
         UPDATE_SUCCESS = UPDATED
@@ -509,6 +511,45 @@ Public Module CustomModule
             Next
         Next
     End Sub
+
+    ''' <summary>Shows or hides the controls.</summary>
+    Public Sub VisibleCtrl(ByVal Value As Boolean, ByVal ParamArray Ctrls() As Control)
+        For Each C In Ctrls
+            C.Visible = Value
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Sets From and To to the dates of the range named in Range (the list DATE_RANGE of
+    ''' dorvolio_sys_type); another name leaves them for the user to set.
+    ''' </summary>
+    Public Sub LoadSysDateRange(ByVal Range As ComboBox, ByVal [From] As DateTimePicker, ByVal [To] As DateTimePicker)
+        Dim D As Date = Today, F As Date, T As Date
+        Select Case Range.Text
+            Case "Today" : F = D : T = D
+            Case "This Month" : F = New Date(D.Year, D.Month, 1) : T = F.AddMonths(1).AddDays(-1)
+            Case "Last Month" : F = New Date(D.Year, D.Month, 1).AddMonths(-1) : T = F.AddMonths(1).AddDays(-1)
+            Case "This Year" : F = New Date(D.Year, 1, 1) : T = New Date(D.Year, 12, 31)
+            Case "Last Year" : F = New Date(D.Year - 1, 1, 1) : T = New Date(D.Year - 1, 12, 31)
+            Case Else : Return
+        End Select
+        [From].Value = F : [To].Value = T
+    End Sub
+
+    Private ReadOnly KhmerDigits() As String = {"", "មួយ", "ពីរ", "បី", "បួន", "ប្រាំ", "ប្រាំមួយ", "ប្រាំពីរ", "ប្រាំបី", "ប្រាំបួន"}
+    Private ReadOnly KhmerTens() As String = {"", "ដប់", "ម្ភៃ", "សាមសិប", "សែសិប", "ហាសិប", "ហុកសិប", "ចិតសិប", "ប៉ែតសិប", "កៅសិប"}
+
+    ''' <summary>A whole amount in Khmer words, as 1,250 gives មួយពាន់ពីររយហាសិប.</summary>
+    Public Function ToKhmerWord(ByVal Amount As Double) As String
+        Dim N As Long = CLng(Math.Floor(Math.Abs(Amount)))
+        If N = 0 Then Return "សូន្យ"
+        Dim Words As New Text.StringBuilder
+        If N >= 1000000 Then Words.Append(ToKhmerWord(N \ 1000000) & "លាន") : N = N Mod 1000000
+        For Each Unit In {New With {.Size = 100000L, .Name = "សែន"}, New With {.Size = 10000L, .Name = "ម៉ឺន"}, New With {.Size = 1000L, .Name = "ពាន់"}, New With {.Size = 100L, .Name = "រយ"}}
+            If N >= Unit.Size Then Words.Append(KhmerDigits(CInt(N \ Unit.Size)) & Unit.Name) : N = N Mod Unit.Size
+        Next
+        Return Words.Append(KhmerTens(CInt(N \ 10)) & KhmerDigits(CInt(N Mod 10))).ToString
+    End Function
 
     ''' <summary>Enables or disables the controls.</summary>
     Public Sub EnableCtrl(ByVal Value As Boolean, ByVal ParamArray Ctrls() As Control)

@@ -12,6 +12,8 @@ Public Class DIALOG
     Public B_CANCEL As New Button With {.Text = "Cancel", .DialogResult = DialogResult.Cancel, .Dock = DockStyle.Right}
     Public Pro_ProcedureName As String
     Public Pro_Param As New List(Of Object)
+    ''' <summary>Set by callers that look up an employee linked to a user; the list is the same.</summary>
+    Public UserLinkEmployee As Boolean
     Private Loaded As Boolean
 
     Public Sub New()

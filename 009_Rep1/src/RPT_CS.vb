@@ -455,7 +455,7 @@ Public Class RPT_CS
         Dim I As Integer
         DTS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r) ToDouble(r(7), 0R) = ToDouble(C.Value, 0R)).ToList.ForEach(Sub(r)
                                                                                                                                                  I += 1
-                                                                                                                                                 Ds.Tables(0).Rows.Add(NullOK(Param(3)), ToDouble(C.Value, 0R), I, NullOK(r(1)), NullOK(r(2)), NullOK(r(3)), ToBoolean(r(0)), ToBoolean(r(4)), ToBoolean(r(5)), ToBoolean(r(6)))
+                                                                                                                                                 Ds.Tables(0).Rows.Add(NullOK(Param(2)), ToDouble(C.Value, 0R), I, NullOK(r(1)), NullOK(r(2)), NullOK(r(3)), ToBoolean(r(0)), ToBoolean(r(4)), ToBoolean(r(5)), ToBoolean(r(6)))
                                                                                                                                              End Sub)
 
         ' AcceptChanges followed by SetModified makes the adapter send UPDATEs, not INSERTs, so it

@@ -23,7 +23,7 @@ Public Class RPT_JC_JOB
         BTN_GRID = Me.DGV.att_Button
         Me.Param = New List(Of Object)
         ' Rows are matched on var_id, int_line and int_sortor, the same keys the cell edits use.
-        Me.Da = MySqlDataAdapter({"dorvolio_sys_sign"}, "FL_USER_PER_PRI", {"var_id = @var_id AND int_line = @int_line AND int_sortor = @int_sortor"}, Me.Ds)
+        Me.Da = CustomModule.MySqlDataAdapter({"dorvolio_sys_sign"}, "FL_USER_PER_PRI", {"var_id = @var_id AND int_line = @int_line AND int_sortor = @int_sortor"}, Me.Ds)
     End Sub
 
     Sub MyVisible()
@@ -371,14 +371,14 @@ Public Class RPT_JC_JOB
             Dim i As Integer
             ' The original lines are rebuilt from DTS, numbered 1, 2, 3 in order, to overwrite the
             ' live edits.
-            Call (From r1 In CType(Me.DTS.Tables(1).Rows, IList).Cast(Of DataRow) Where NullOK(r1("int_line")) = NullOK(Param(3))).ToList.ForEach(Sub(r1)
+            Call (From r1 In Me.DTS.Tables(1).Rows.Cast(Of DataRow) Where NullOK(r1("int_line")) = NullOK(ic.Value)).ToList.ForEach(Sub(r1)
                                                                                                                                                    i += 1
-                                                                                                                                                   Me.Ds.Tables(0).Rows.Add(NullOK(Me.Param(1)), ToDouble(Me.C_PRO_PRINT.SelectedValue, 0), i, NullOK(r1(1)), NullOK(r1(2)), NullOK(r1(3)), ToBoolean(r1(0)), ToBoolean(r1(4)), ToBoolean(r1(5)), ToBoolean(r1(6)))
+                                                                                                                                                   Me.Ds.Tables(0).Rows.Add(NullOK(Me.Param(1)), ToDouble(ic.Value, 0), i, NullOK(r1(1)), NullOK(r1(2)), NullOK(r1(3)), ToBoolean(r1(0)), ToBoolean(r1(4)), ToBoolean(r1(5)), ToBoolean(r1(6)))
                                                                                                                                                End Sub)
             ' Accepting the rows and then marking them modified makes Update run UPDATEs on
             ' existing rows instead of INSERTs.
             Me.Ds.Tables(0).AcceptChanges()
-            DirectCast(Me.Ds.Tables(0).Rows, IList).Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
+            Me.Ds.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetModified())
             Dim cb As New MySqlCommandBuilder(Me.Da(0))
             ' A row that fails to update does not stop the rest from being restored.
             Me.Da(0).ContinueUpdateOnError = True

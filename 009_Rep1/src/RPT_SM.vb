@@ -19,7 +19,7 @@ Public Class RPT_SM
 
         ' The key var_id, int_line and int_sortor identifies one signature line. The adapter's
         ' generated commands rely on it.
-        Da = MySqlDataAdapter({"dorvolio_sys_sign"}, "FL_USER_PER_PRI", {"var_id = @var_id AND int_line = @int_line AND int_sortor = @int_sortor"}, Ds)
+        Da = CustomClass.CustomModule.MySqlDataAdapter({"dorvolio_sys_sign"}, "FL_USER_PER_PRI", {"var_id = @var_id AND int_line = @int_line AND int_sortor = @int_sortor"}, Ds)
 
     End Sub
     Dim DTS As DataSet
@@ -456,7 +456,7 @@ Public Class RPT_SM
                 ' int_sortor from 1. Column 7 there is int_line.
                 Call (From r1 As DataRow In DTS.Tables(1).Rows Where ToDouble(r1(7), 0) = ToDouble(DGVC.Value, 0)).ToList.ForEach(Sub(r1)
                                                                                                                                     Num += 1
-                                                                                                                                    Ds.Tables(0).Rows.Add(NullOK(Param(3)), ToDouble(DGVC.Value, 0), Num, _
+                                                                                                                                    Ds.Tables(0).Rows.Add("AR-SM", ToDouble(DGVC.Value, 0), Num, _
                                                                                                                                                           NullOK(r1(1)), NullOK(r1(2)), NullOK(r1(3)), ToBoolean(r1(0)), ToBoolean(r1(4)), ToBoolean(r1(5)), ToBoolean(r1(6)))
 
 
