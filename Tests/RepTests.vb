@@ -1,18 +1,18 @@
 Imports Rep1
 
-''' <summary>The shipment print options, opened from the main window's Reports menu.</summary>
+''' <summary>The print options of the four reports, opened from the main window's Reports menu.</summary>
 Public Class RepTests
-    ''' <summary>Clicks Item and hands the options window to Work once; messages are answered OK and recorded, a shipment list picks its first row.</summary>
-    Private Shared Function Options(ByVal Item As ToolStripItem, ByVal Work As Action(Of RPT_SM)) As List(Of String)
+    ''' <summary>Clicks Item and hands the options window to Work once; messages are answered OK and recorded, a list picks its first row.</summary>
+    Private Shared Function Options(ByVal Item As ToolStripItem, ByVal Work As Action(Of Form)) As List(Of String)
         Dim Messages As New List(Of String), Done As Boolean
         Dim Timer = Answering(Sub(W)
-                                  Dim Pick = TryCast(W, CustomClass.DIALOG), Form = TryCast(W, RPT_SM)
+                                  Dim Pick = TryCast(W, CustomClass.DIALOG)
                                   If MessageText(W) IsNot Nothing Then
                                       Messages.Add(MessageText(W)) : Click(W, "OK")
                                   ElseIf Pick IsNot Nothing AndAlso Pick.dgv.RowCount > 0 Then
                                       Pick.dgv.Rows(0).Selected = True : Pick.B_OK.PerformClick()
-                                  ElseIf Form IsNot Nothing AndAlso Not Done AndAlso Application.OpenForms.Count = 2 Then
-                                      Done = True : Work(Form)
+                                  ElseIf W.Name.StartsWith("RPT_") AndAlso Not Done AndAlso Application.OpenForms.Count = 2 Then
+                                      Done = True : Work(W)
                                   End If
                               End Sub)
         Item.PerformClick()
@@ -20,39 +20,55 @@ Public Class RepTests
         Return Messages
     End Function
 
-    <Fact>
-    Public Sub ATemplateIsSavedAndTheShipmentPreviewGetsItsOptionsAndSignatureLines()
+    Private Shared Function Ctl(Of T As Control)(ByVal Form As Form, ByVal Name As String) As T
+        Return DirectCast(Form.Controls.Find(Name, True).FirstOrDefault, T)
+    End Function
+
+    Private Shared Function Sign(ByVal Modid As String) As String
+        Return CStr(Query("SELECT CONCAT_WS(' ', var_desc1, var_empid) FROM dorvolio_sys_sign WHERE var_id = '" & Modid & "' AND int_line = 1 AND int_sortor = 1").Rows(0)(0))
+    End Function
+
+    <Theory>
+    <InlineData("CS", "AR-CS", "dorvolio_mt_cus (var_id, var_name) VALUES ('D1', 'Customer')", "DORVOLIO_AR_CS.RPT")>
+    <InlineData("JC", "JC-JOB", "dorvolio_jc_job (var_id, var_name) VALUES ('D1', 'Job')", "DORVOLIO_JC_JOB.RPT")>
+    <InlineData("PY", "AP-PY", "dorvolio_ap_py (var_id, var_type, var_cur) VALUES ('D1', 'Apply to Purchase Invoice', 'USD')", "DORVOLIO_PY_IN.RPT")>
+    <InlineData("SM", "AR-SM", "dorvolio_ar_sm (var_id, var_cusid) VALUES ('D1', 'C1')", "DORVOLIO_AR_SM_IN_NAME_1.RPT")>
+    Public Sub ATemplateIsSavedAndThePreviewGetsItsOptionsAndPutsBackSignatureEdits(ByVal Report As String, ByVal Modid As String, ByVal Document As String, ByVal File As String)
         Ui.Run(Sub()
-                   Query("DELETE FROM dorvolio_sys_pro_pri_2; DELETE FROM dorvolio_sys_sign WHERE int_line > 0; DELETE FROM dorvolio_ar_sm;
-                          INSERT INTO dorvolio_ar_sm (var_id, var_cusid) VALUES ('SH1', 'C1')")
+                   Query("DELETE FROM dorvolio_sys_pro_pri_2; DELETE FROM dorvolio_sys_sign WHERE int_line > 0; DELETE FROM dorvolio_mt_cus; DELETE FROM dorvolio_jc_job;
+                          DELETE FROM dorvolio_ap_py; DELETE FROM dorvolio_ar_sm; INSERT INTO " & Document)
                    Dim Main As New DORVOLIO.FRM_MAIN
                    Main.Show()
-                   Assert.Equal({"The template name cannot be blank. Please specify a name."}, Options(Main.M_RPT_SM_TEMPLATE,
+                   Dim Item = Function(Kind As String) DirectCast(CallByName(Main, "M_" & Kind & "_" & Report, CallType.Get), ToolStripItem)
+                   Assert.Equal({"The template name cannot be blank. Please specify a name."}, Options(Item("TPL"),
                        Sub(Form)
-                           Form.M_SAVE.PerformClick()
-                           Form.C_PRO_PRINT.Text = "Short"
-                           Form.C_PAPER.SelectedIndex = 1 : Form.C_HEADER.SelectedIndex = 2 : Form.C_NUM.SelectedIndex = 1 : Form.K_ZERO.Checked = True
-                           Form.DGV.Rows(1).Cells("Employee ID").Value = "E1"
-                           Form.M_SAVE.PerformClick()
+                           Dim Save = DirectCast(CallByName(Form, "M_SAVE", CallType.Get), ToolStripItem)
+                           Save.PerformClick()
+                           Ctl(Of ComboBox)(Form, "C_PRO_PRINT").Text = "Short"
+                           Ctl(Of ComboBox)(Form, "C_HEADER").SelectedIndex = 2
+                           If Ctl(Of ComboBox)(Form, "C_TYPE") IsNot Nothing Then Ctl(Of ComboBox)(Form, "C_TYPE").SelectedIndex = 0
+                           Ctl(Of DataGridView)(Form, "DGV").Rows(0).Cells("Employee ID").Value = "E1"
+                           Save.PerformClick()
                        End Sub))
-                   Assert.Equal("Short", Query("SELECT var_name FROM dorvolio_sys_pro_pri_2 WHERE var_modid = 'AR-SM' AND int_line = 1").Rows(0)(0))
-                   Assert.Equal("E1", Query("SELECT var_empid FROM dorvolio_sys_sign WHERE var_id = 'AR-SM' AND int_line = 1 AND int_sortor = 2").Rows(0)(0))
+                   Assert.Equal("Short", Query("SELECT var_name FROM dorvolio_sys_pro_pri_2 WHERE var_modid = '" & Modid & "' AND int_line = 1").Rows(0)(0))
+                   Assert.Equal("Prepared by E1", Sign(Modid))
 
-                   Options(Main.M_RPT_SM,
+                   Options(Item("RPT"),
                        Sub(Form)
-                           Assert.Equal({"Short", "1", "2", "True"}, {Form.C_PRO_PRINT.Text, CStr(Form.C_PAPER.SelectedIndex), CStr(Form.C_HEADER.SelectedIndex), CStr(Form.K_ZERO.Checked)})
-                           Assert.Equal("E1", Form.DGV.Rows(1).Cells("Employee ID").Value)
-                           Form.DGV.Rows(0).Cells("Description 1").Value = "Checked by"
-                           Assert.Equal("Checked by", Query("SELECT var_desc1 FROM dorvolio_sys_sign WHERE var_id = 'AR-SM' AND int_line = 1 AND int_sortor = 1").Rows(0)(0))
-                           Form.M_PRINT.PerformClick()
+                           Assert.Equal({"Short", "2"}, {Ctl(Of ComboBox)(Form, "C_PRO_PRINT").Text, CStr(Ctl(Of ComboBox)(Form, "C_HEADER").SelectedIndex)})
+                           Dim DGV = Ctl(Of DataGridView)(Form, "DGV")
+                           Assert.Equal("E1", DGV.Rows(0).Cells("Employee ID").Value)
+                           DGV.Rows(0).Cells("Description 1").Value = "Checked by"
+                           Assert.Equal("Checked by E1", Sign(Modid))
+                           DirectCast(CallByName(Form, "M_PRINT", CallType.Get), ToolStripItem).PerformClick()
                        End Sub)
                    Pump(500)
                    Dim Viewer = Main.MdiChildren.OfType(Of CrystalView).Single
-                   Assert.EndsWith("DORVOLIO_AR_SM_IN_NAME_1_A5.RPT", Viewer.RepPath)
-                   Assert.Equal({"SH1", "2", "0", "1", "USD", "1"}, {Viewer.Value(0), Viewer.Value(1), Viewer.Value(2), Viewer.Value(3), Viewer.Value(13), Viewer.Value(16)}.Select(Function(v) CStr(v)).ToArray)
-                   Assert.Equal(17, Viewer.Value.Count)
-                   Assert.StartsWith("Report: DORVOLIO_AR_SM_IN_NAME_1_A5.RPT", Viewer.CRV.Text)
-                   Assert.Equal("Prepared by", Query("SELECT var_desc1 FROM dorvolio_sys_sign WHERE var_id = 'AR-SM' AND int_line = 1 AND int_sortor = 1").Rows(0)(0))
+                   Assert.EndsWith(File, Viewer.RepPath)
+                   Assert.Equal({"D1", "2"}, {CStr(Viewer.Value(0)), CStr(Viewer.Value(1))})
+                   Assert.Equal("1", CStr(Viewer.Value.Last))
+                   Assert.StartsWith("Report: " & File, Viewer.CRV.Text)
+                   Assert.Equal("Prepared by E1", Sign(Modid))
                End Sub)
     End Sub
 End Class

@@ -20,8 +20,14 @@ Public Class FRM_MAIN
     Public WithEvents M_SCH_TERM As New ToolStripMenuItem("School Term")
     Public WithEvents M_SCH_TERM_TYPE As New ToolStripMenuItem("Term Type")
     Public WithEvents M_SCH_ITE_PRI As New ToolStripMenuItem("Item Pricing")
+    Public WithEvents M_RPT_CS As New ToolStripMenuItem("Customer Statement")
+    Public WithEvents M_RPT_JC As New ToolStripMenuItem("Job")
+    Public WithEvents M_RPT_PY As New ToolStripMenuItem("Payment Voucher")
     Public WithEvents M_RPT_SM As New ToolStripMenuItem("Shipment")
-    Public WithEvents M_RPT_SM_TEMPLATE As New ToolStripMenuItem("New Shipment Print Template")
+    Public WithEvents M_TPL_CS As New ToolStripMenuItem("Customer Statement")
+    Public WithEvents M_TPL_JC As New ToolStripMenuItem("Job")
+    Public WithEvents M_TPL_PY As New ToolStripMenuItem("Payment Voucher")
+    Public WithEvents M_TPL_SM As New ToolStripMenuItem("Shipment")
     Public WithEvents M_ROLE_NEW As New ToolStripMenuItem("New Role")
     Public WithEvents M_ROLE_EDIT As New ToolStripMenuItem("Edit Role")
     Public WithEvents M_ROLE_COPY As New ToolStripMenuItem("Copy Role")
@@ -35,7 +41,8 @@ Public Class FRM_MAIN
         WindowState = FormWindowState.Maximized
         MAIN.Items.Add(New ToolStripMenuItem("Master Tables", Nothing, M_MT_UOM, M_MT_POS, M_MT_PRI_COD, M_MT_PMT_METH, M_MT_LOC, M_MT_PMT_TERM, M_MT_OPT, M_MT_PREFIX))
         MAIN.Items.Add(New ToolStripMenuItem("School", Nothing, M_SCH_CLASS, M_SCH_GRADE, M_SCH_PROG_TYPE, M_SCH_SESSION, M_SCH_TERM, M_SCH_TERM_TYPE, M_SCH_ITE_PRI))
-        MAIN.Items.Add(New ToolStripMenuItem("Reports", Nothing, M_RPT_SM, M_RPT_SM_TEMPLATE))
+        MAIN.Items.Add(New ToolStripMenuItem("Reports", Nothing, M_RPT_CS, M_RPT_JC, M_RPT_PY, M_RPT_SM,
+                                             New ToolStripMenuItem("New Print Template", Nothing, M_TPL_CS, M_TPL_JC, M_TPL_PY, M_TPL_SM)))
         MAIN.Items.Add(New ToolStripMenuItem("System", Nothing, M_ROLE_NEW, M_ROLE_EDIT, M_ROLE_COPY))
         MAIN.Items.Add(New ToolStripMenuItem("POS", Nothing, M_POS_CUR_NOTE))
         MAIN.Items.Add(New ToolStripMenuItem("Help", Nothing, M_LICENSE))
@@ -93,17 +100,34 @@ Public Class FRM_MAIN
         End If
     End Sub
 
-    ''' <summary>The print options of a shipment picked from the list; or, for a new print template, the options in template-editing mode.</summary>
-    Private Sub M_RPT_SM_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_RPT_SM.Click, M_RPT_SM_TEMPLATE.Click
+    ''' <summary>
+    ''' The print options of a customer, job, payment or shipment picked from its list; or, for a new
+    ''' print template of them, the options in template-editing mode.
+    ''' </summary>
+    Private Sub M_RPT_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_RPT_CS.Click, M_RPT_JC.Click, M_RPT_PY.Click, M_RPT_SM.Click, M_TPL_CS.Click, M_TPL_JC.Click, M_TPL_PY.Click, M_TPL_SM.Click
         ' Not disposed here: after a preview the viewer calls back the options to put their signature lines back.
-        Dim Options As New Rep1.RPT_SM With {.Param = New List(Of Object), .RoleID = NullOK(GetTable("dorvolio_sys_user", "int_roleid", Nothing, {"var_id", "=", UID}).Rows(0)(0))}
-        If sender Is M_RPT_SM_TEMPLATE Then
+        Dim Options As Object, Lookup As String, Param As List(Of Object)
+        If sender Is M_RPT_CS OrElse sender Is M_TPL_CS Then
+            Options = New Rep1.RPT_CS : Lookup = "DORVOLIO_PRO_DIALOG_MT_CUS" : Param = New List(Of Object) From {"", "", "AR-CS"}
+        ElseIf sender Is M_RPT_JC OrElse sender Is M_TPL_JC Then
+            Options = New Rep1.RPT_JC_JOB : Lookup = "DORVOLIO_PRO_DIALOG_JC_JOB" : Param = New List(Of Object) From {"", "JC-JOB"}
+        ElseIf sender Is M_RPT_PY OrElse sender Is M_TPL_PY Then
+            Options = New Rep1.RPT_PY : Lookup = "DORVOLIO_PRO_DIALOG_AP_PY" : Param = New List(Of Object) From {"", "", "", "AP-PY", "", P_DEC_PER_SYS}
+        Else
+            Options = New Rep1.RPT_SM : Lookup = "DORVOLIO_PRO_DIALOG_AR_SM" : Param = New List(Of Object) From {""}
+        End If
+        Options.Param = Param
+        Options.RoleID = NullOK(GetTable("dorvolio_sys_user", "int_roleid", Nothing, {"var_id", "=", UID}).Rows(0)(0))
+        If {M_TPL_CS, M_TPL_JC, M_TPL_PY, M_TPL_SM}.Contains(sender) Then
             Options.Tag = "ADD" : Options.C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple : Options.M_SAVE.Visible = True
         Else
-            Using Pick As New DIALOG With {.Text = "Shipment", .Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_AR_SM"}
+            Using Pick As New DIALOG With {.Text = CType(sender, ToolStripItem).Text, .Pro_ProcedureName = Lookup}
                 Pick.Pro_Param.Add("") : Pick.Pro_Param.Add("FALSE")
                 If Pick.ShowDialog(Me) <> DialogResult.OK Then Return
-                Options.Param.Add(Pick.dgv.SelectedRows(0).Cells(0).Value)
+                Dim R As DataGridViewRow = Pick.dgv.SelectedRows(0)
+                Param(0) = R.Cells(0).Value
+                ' A payment also gives what it applies to and its currency.
+                If sender Is M_RPT_PY Then Param(1) = R.Cells("Type").Value : Param(4) = R.Cells("Currency").Value
             End Using
         End If
         Options.ShowDialog(Me)

@@ -197,7 +197,8 @@ INSERT INTO dorvolio_sys_prefix_custom VALUES ('DEFAULT', 'Invoice', 'INV', 5, 1
 
 -- Documents, as far as the prefix check reads them: a prefix is in use while an open document has it.
 CREATE TABLE dorvolio_ar_in (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20));
-CREATE TABLE dorvolio_ap_py (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20));
+CREATE TABLE dorvolio_ap_py (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20), var_type VARCHAR(50), var_cur VARCHAR(10),
+  tin_inactive TINYINT(1) NOT NULL DEFAULT 0);
 CREATE TABLE dorvolio_ar_py (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20));
 CREATE TABLE dorvolio_gl_je (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20));
 

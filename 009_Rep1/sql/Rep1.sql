@@ -65,6 +65,13 @@ CREATE TABLE dorvolio_ar_sm (
   tin_inactive TINYINT(1) NOT NULL DEFAULT 0
 );
 
+-- Customers, as far as their statement reads them.
+CREATE TABLE dorvolio_mt_cus (
+  var_id VARCHAR(50) NOT NULL PRIMARY KEY,
+  var_name VARCHAR(250),
+  tin_inactive TINYINT(1) NOT NULL DEFAULT 0
+);
+
 DELIMITER //
 -- The print templates of module P1 (P2 the role, P3 the user, P4 the form's mode), each may be
 -- picked, tin_per2 whether its options may be changed, the first the default; then the signature
@@ -79,6 +86,10 @@ BEGIN
 END //
 CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_EMP(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
   CALL DORVOLIO_PRO_PAGE('dorvolio_mt_emp', 'var_id AS `Employee ID`, var_name AS `Employee Name`', P1, P2, P3, P4) //
+CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_CUS(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
+  CALL DORVOLIO_PRO_PAGE('dorvolio_mt_cus', 'var_id AS `Customer ID`, var_name AS `Customer Name`', P1, P2, P3, P4) //
+CREATE PROCEDURE DORVOLIO_PRO_DIALOG_AP_PY(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
+  CALL DORVOLIO_PRO_PAGE('dorvolio_ap_py', 'var_id AS `Payment No`, var_type AS `Type`, var_cur AS `Currency`, var_status AS `Status`', P1, P2, P3, P4) //
 CREATE PROCEDURE DORVOLIO_PRO_DIALOG_AR_SM(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
   CALL DORVOLIO_PRO_PAGE('dorvolio_ar_sm', 'var_id AS `Shipment No`, var_cusid AS `Customer ID`, dat_date AS `Date`, var_status AS `Status`', P1, P2, P3, P4) //
 DELIMITER ;
