@@ -151,13 +151,7 @@ Public Class SchoolTests
                    Dim Doc = IO.Path.Combine(IO.Path.GetTempPath, "plan.txt")
                    IO.File.WriteAllText(Doc, "plan")
                    MtListTests.Grid(Form).CurrentCell = MtListTests.Grid(Form).Rows(0).Cells(1)
-                   Dim Timer = Answering(Sub(W)
-                                             Dim Upload = TryCast(W, MT.MT_UPLOAD)
-                                             If ChooseFile(W, Doc) OrElse Upload Is Nothing OrElse Application.OpenForms.Count > 3 Then Exit Sub
-                                             If Upload.L_FILE.Items.Count = 0 Then Upload.B_ADD.PerformClick() Else Upload.B_CLOSE.PerformClick()
-                                         End Sub)
-                   MtListTests.Menu(Form, "M_ATTACH").PerformClick()
-                   Timer.Stop()
+                   Attach(MtListTests.Menu(Form, "M_ATTACH"), Doc)
                    Assert.Equal("Attachments (1)", MtListTests.Menu(Form, "M_ATTACH").Text)
                End Sub)
     End Sub

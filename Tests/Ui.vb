@@ -89,6 +89,17 @@ Public Module Ui
         Return Messages
     End Function
 
+    ''' <summary>Clicks the Attachments item and adds File in the attachments window, then closes it.</summary>
+    Public Sub Attach(ByVal Item As ToolStripItem, ByVal File As String)
+        Dim Timer = Answering(Sub(W)
+                                  Dim Upload = TryCast(W, MT.MT_UPLOAD)
+                                  If ChooseFile(W, File) OrElse Upload Is Nothing OrElse Application.OpenForms.Count > 3 Then Exit Sub
+                                  If Upload.L_FILE.Items.Count = 0 Then Upload.B_ADD.PerformClick() Else Upload.B_CLOSE.PerformClick()
+                              End Sub)
+        Item.PerformClick()
+        Timer.Stop()
+    End Sub
+
     ''' <summary>Raises a protected On... event method of a control, as a key or click would.</summary>
     Public Sub Raise(ByVal Target As Control, ByVal Method As String, ByVal Args As EventArgs)
         Target.GetType.GetMethod(Method, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {Args.GetType}, Nothing).Invoke(Target, {Args})
