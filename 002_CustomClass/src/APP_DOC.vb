@@ -182,8 +182,8 @@ Public Class APP_DOC
             Me.L_9.Text = ToDoubleFormat(ToDouble(Me.L_9.Text, Me.P_DEC_AMT_FOR) + ToDouble(RET, Me.P_DEC_AMT_FOR), Me.P_DEC_AMT_FOR)
         End If
         If Me.DGV.RowCount > 0 Then
-            Me.DGV.CurrentCell = Me.DGV.Item("", 0)
-            Me.DGV.FirstDisplayedScrollingColumnIndex = Me.DGV.Item("", 0).ColumnIndex
+            Me.DGV.CurrentCell = Me.DGV.Item("Applied Payment", 0)
+            Me.DGV.FirstDisplayedScrollingColumnIndex = Me.DGV.Item("Applied Payment", 0).ColumnIndex
         End If
     End Sub
     ''' <summary>

@@ -87,6 +87,10 @@ Public Module CustomModule
         Pls_Select = 10
         Illegal = 12
         INVALID = 13
+        WAR_PMT = 14
+        WAR_DAT = 15
+        DB = [ERROR]
+        WAR_NOT_FOU = NotFind
         INFORMATION_REQUIRED = 16
         NIS1 = NotFind
         Not_Found = NotFind
@@ -266,7 +270,9 @@ Public Module CustomModule
         {MSG_KEY.DELETED, "The {0}: '{1}' is deleted successfully."},
         {MSG_KEY.Pls_Select, "Please select the {0}."},
         {MSG_KEY.Illegal, "The {0} is in use. It can't be deleted."},
-        {MSG_KEY.INVALID, "The {0} is not valid."}}
+        {MSG_KEY.INVALID, "The {0} is not valid."},
+        {MSG_KEY.WAR_PMT, "The applied amount is bigger than what is open on the document."},
+        {MSG_KEY.WAR_DAT, "The {1} document is dated after the {0}."}}
 
     ''' <summary>A new connection from the setting "DORVOLIO" (connectionStrings).</summary>
     Public Function Connection() As MySqlConnection
@@ -351,6 +357,31 @@ Public Module CustomModule
             Cmd.ExecuteNonQuery()
         End Using
     End Sub
+
+    ''' <summary>SELECT Name(@P1, @P2, ...) of a SQL function with Pairs {"P1", v1, ...}: its value.</summary>
+    Public Function GetFunction(ByVal Name As String, ByVal ParamArray Pairs() As Object) As Object
+        Pairs = Flat(Pairs)
+        Using Cn = Connection(), Cmd As New MySqlCommand("", Cn)
+            Dim Names As New List(Of String)
+            For i As Integer = 0 To Pairs.Length - 2 Step 2
+                Names.Add("@" & CStr(Pairs(i)))
+                Cmd.Parameters.AddWithValue(Names.Last, If(Pairs(i + 1), DBNull.Value))
+            Next
+            Cmd.CommandText = "SELECT " & Name & "(" & String.Join(",", Names) & ")"
+            Cn.Open()
+            Return Cmd.ExecuteScalar
+        End Using
+    End Function
+
+    ''' <summary>CALL Name(...) as GetProcedure does, for a procedure that returns nothing.</summary>
+    Public Sub ExecuteProcedue(ByVal Name As String, ByVal ParamArray Pairs() As Object)
+        GetProcedure(Name, Pairs)
+    End Sub
+
+    ''' <summary>True when the class ClassId must be checked: a class is given.</summary>
+    Public Function SysClass(ByVal ClassId As String) As Boolean
+        Return NullOK(ClassId).Trim <> ""
+    End Function
 
     ''' <summary>How many parameters each procedure takes.</summary>
     Private ReadOnly ParamCounts As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
@@ -495,7 +526,7 @@ Public Module CustomModule
     ''' True (after a message, with the cursor in it) when Box is empty or names no row of Table
     ''' for Cond; Args(0) names the field.
     ''' </summary>
-    Public Function InvalidTextBoxDatabase(ByVal Box As TextBox, ByVal Args() As String, ByVal Table As String, ByVal Field As String, ByVal Cond() As Object) As Boolean
+    Public Function InvalidTextBoxDatabase(ByVal Box As TextBox, ByVal Args() As String, ByVal Table As String, ByVal Field As String, ByVal ParamArray Cond() As Object) As Boolean
         If Box.Text.Trim <> "" AndAlso GetTable(Table, Field, Nothing, Cond).Rows.Count > 0 Then Return False
         Loading_Message(MSG_TYPE.Warning, MSG_KEY.INVALID, Args)
         Box.Focus()
@@ -559,7 +590,7 @@ Public Module CustomModule
     End Sub
 
     ''' <summary>True (after a message, with the cursor in it) when nothing of the list is chosen in Box; Args(0) names it.</summary>
-    Public Function InvalidComboBox(ByVal Box As ComboBox, ByVal Args() As String) As Boolean
+    Public Function InvalidComboBox(ByVal Box As ComboBox, ByVal ParamArray Args() As String) As Boolean
         If Box.SelectedIndex >= 0 Then Return False
         MsgBox("Please select the " & Args(0) & ".", MsgBoxStyle.Exclamation, AppMsg)
         Box.Focus()
