@@ -71,7 +71,7 @@ Public Class MtSetupTests
     Public Sub AChangedPrefixIsKeptAndAPrefixInUseCannotBeChangedOrDeleted()
         Ui.Run(Sub()
                    Query("DELETE FROM dorvolio_sys_prefix_custom WHERE var_modid <> 'DEFAULT'; UPDATE dorvolio_sys_prefix_custom SET var_prefix = 'INV' WHERE var_type = 'AR-IN';
-                          INSERT INTO dorvolio_sys_prefix_custom VALUES ('INV2', 'Second invoice', 'IB', 4, 1, 'AR-IN'); DELETE FROM dorvolio_ar_in; INSERT INTO dorvolio_ar_in VALUES ('IB0001', 'INV2', 'Open')")
+                          INSERT INTO dorvolio_sys_prefix_custom VALUES ('INV2', 'Second invoice', 'IB', 4, 1, 'AR-IN'); DELETE FROM dorvolio_ar_in; INSERT INTO dorvolio_ar_in (var_id, var_prefix, var_status) VALUES ('IB0001', 'INV2', 'Open')")
                    Dim Form = Open(Of MT_PREFIX)(Function(m) m.M_MT_PREFIX)
                    Form.TC.SelectedTab = Form.TP2
                    Form.DGV2.Rows(0).Cells(2).Value = "IV"

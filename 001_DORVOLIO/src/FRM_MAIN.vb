@@ -33,6 +33,7 @@ Public Class FRM_MAIN
     Public WithEvents M_ROLE_COPY As New ToolStripMenuItem("Copy Role")
     Public WithEvents M_POS_CUR_NOTE As New ToolStripMenuItem("POS Currency Notes")
     Public WithEvents M_LICENSE As New ToolStripMenuItem("License")
+    Public WithEvents M_EXAMPLE As New ToolStripMenuItem("CustomClass Example")
 
     Public Sub New()
         Text = "DORVOLIO"
@@ -45,7 +46,7 @@ Public Class FRM_MAIN
                                              New ToolStripMenuItem("New Print Template", Nothing, M_TPL_CS, M_TPL_JC, M_TPL_PY, M_TPL_SM)))
         MAIN.Items.Add(New ToolStripMenuItem("System", Nothing, M_ROLE_NEW, M_ROLE_EDIT, M_ROLE_COPY))
         MAIN.Items.Add(New ToolStripMenuItem("POS", Nothing, M_POS_CUR_NOTE))
-        MAIN.Items.Add(New ToolStripMenuItem("Help", Nothing, M_LICENSE))
+        MAIN.Items.Add(New ToolStripMenuItem("Help", Nothing, M_LICENSE, M_EXAMPLE))
         Controls.Add(MAIN)
         MainMenuStrip = MAIN
         F = Me
@@ -149,6 +150,10 @@ Public Class FRM_MAIN
             End If
             Role.ShowDialog(Me)
         End Using
+    End Sub
+
+    Private Sub M_EXAMPLE_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_EXAMPLE.Click
+        ShowChild(New CC_EXAMPLE)
     End Sub
 
     ''' <summary>Shows the licence held, and lets a new serial be entered.</summary>

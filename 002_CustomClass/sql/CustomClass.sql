@@ -196,10 +196,99 @@ INSERT INTO dorvolio_sys_prefix_custom VALUES ('DEFAULT', 'Invoice', 'INV', 5, 1
   ('DEFAULT', 'Item', 'ITE', 5, 1, 'MT-ITE'), ('DEFAULT', 'POS Card', 'CARD', 5, 1, 'POS-CARD'), ('DEFAULT', 'POS Card Transaction', 'CT', 5, 1, 'POS-CARD-TRAN');
 
 -- Documents, as far as the prefix check reads them: a prefix is in use while an open document has it.
-CREATE TABLE dorvolio_ar_in (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20));
+CREATE TABLE dorvolio_ar_in (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20), var_cusid VARCHAR(50),
+  dat_date DATE, var_ref VARCHAR(100), var_desc VARCHAR(2000), var_cur VARCHAR(10), dou_rate DOUBLE NOT NULL DEFAULT 1, dou_net DOUBLE NOT NULL DEFAULT 0);
+CREATE TABLE dorvolio_ap_in (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20), var_venid VARCHAR(50),
+  dat_date DATE, var_ref VARCHAR(100), var_desc VARCHAR(2000), var_cur VARCHAR(10), dou_rate DOUBLE NOT NULL DEFAULT 1, dou_net DOUBLE NOT NULL DEFAULT 0);
+
+-- Payments (var_venid for AP, var_cusid for AR), their lines and what each line applies
+-- (APP_DOC: tin_paid 2 return, 3 debit/credit note, 4 prepayment applied to invoices).
 CREATE TABLE dorvolio_ap_py (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20), var_type VARCHAR(50), var_cur VARCHAR(10),
-  tin_inactive TINYINT(1) NOT NULL DEFAULT 0);
-CREATE TABLE dorvolio_ar_py (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20));
+  tin_inactive TINYINT(1) NOT NULL DEFAULT 0, var_accid VARCHAR(50), var_venid VARCHAR(50), var_claid VARCHAR(50), var_ref VARCHAR(100),
+  var_desc VARCHAR(2000), var_pmttype VARCHAR(100), var_pmtref VARCHAR(100), var_create VARCHAR(50), dat_create DATETIME, dat_date DATETIME,
+  dou_disc DOUBLE, dou_app DOUBLE, dou_amt DOUBLE, dou_net DOUBLE, tin_paid INT NOT NULL DEFAULT 0, dou_rate DOUBLE, dou_rate1 DOUBLE,
+  dou_funapp DOUBLE, dou_fundisc DOUBLE, dou_funamt DOUBLE, dou_funnet DOUBLE, dou_funar DOUBLE);
+CREATE TABLE dorvolio_ar_py LIKE dorvolio_ap_py;
+ALTER TABLE dorvolio_ar_py CHANGE var_venid var_cusid VARCHAR(50);
+CREATE TABLE dorvolio_ap_py_det (var_id VARCHAR(50) NOT NULL, int_line INT NOT NULL, var_docid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000),
+  dou_disc DOUBLE, dou_app DOUBLE, dou_amt DOUBLE, dou_fundisc DOUBLE, dou_funapp DOUBLE, dou_funamt DOUBLE, PRIMARY KEY (var_id, int_line));
+CREATE TABLE dorvolio_ar_py_det LIKE dorvolio_ap_py_det;
+CREATE TABLE dorvolio_ap_py_app (var_id VARCHAR(50) NOT NULL, int_line INT NOT NULL, var_num VARCHAR(50), var_doctype VARCHAR(50), var_docid VARCHAR(50),
+  var_claid VARCHAR(50), var_desc VARCHAR(2000), dou_app DOUBLE, dou_funapp DOUBLE, PRIMARY KEY (var_id, int_line));
+CREATE TABLE dorvolio_ar_py_app LIKE dorvolio_ap_py_app;
+
+-- Accounts and classes, as far as a payment picks them.
+CREATE TABLE dorvolio_mt_acc (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_name VARCHAR(250), tin_inactive TINYINT(1) NOT NULL DEFAULT 0);
+CREATE TABLE dorvolio_mt_cla (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_name VARCHAR(250), tin_inactive TINYINT(1) NOT NULL DEFAULT 0);
+
+-- The applied-payment grid (GridProperty AP-PY, Apply Document).
+INSERT INTO dorvolio_sys_grid VALUES
+  ('AP-PY', 'Apply Document', 1, 'Document Type', 'TEXT', 110, 0, 1, 0), ('AP-PY', 'Apply Document', 2, 'Document No', 'TEXT', 100, 0, 1, 0),
+  ('AP-PY', 'Apply Document', 3, 'Reference', 'TEXT', 90, 0, 1, 0), ('AP-PY', 'Apply Document', 4, 'Date', 'DATE', 90, 0, 1, 0),
+  ('AP-PY', 'Apply Document', 5, 'Currency', 'TEXT', 60, 0, 1, 0), ('AP-PY', 'Apply Document', 6, 'Amount', 'DOUBLE', 90, 2, 1, 0),
+  ('AP-PY', 'Apply Document', 7, 'Open Amount', 'DOUBLE', 90, 2, 1, 0), ('AP-PY', 'Apply Document', 8, 'Balance', 'DOUBLE', 90, 2, 1, 0),
+  ('AP-PY', 'Apply Document', 9, 'Rate', 'DOUBLE', 0, 6, 1, 0), ('AP-PY', 'Apply Document', 10, 'Applied Payment', 'DOUBLE', 100, 2, 0, 0),
+  ('AP-PY', 'Apply Document', 11, 'Apply', 'CHECK', 50, 0, 0, 0), ('AP-PY', 'Apply Document', 12, 'Description', 'TEXT', 150, 0, 0, 1);
+
+DELIMITER //
+-- The prefixes of every document type: its type, the next number's look and its id.
+CREATE PROCEDURE DORVOLIO_PRO_SYS_PREFIX_CUSTOM()
+  SELECT var_type AS `Type`, CONCAT(COALESCE(var_prefix, ''), LPAD(int_next, int_len, '0')) AS `Format`, var_modid AS `Module Id`
+  FROM dorvolio_sys_prefix_custom ORDER BY var_type, var_modid <> 'DEFAULT', var_modid //
+
+-- The prefix user P1 starts with for document type P2.
+CREATE FUNCTION DORVOLIO_FUN_PREFIX_CUSTOM_DEF(P1 VARCHAR(50), P2 VARCHAR(20)) RETURNS VARCHAR(50) READS SQL DATA
+  RETURN 'DEFAULT' //
+
+-- The next number of prefix P1 of document type P2; with P3 = 1 it is taken (the next one follows).
+CREATE FUNCTION DORVOLIO_FUN_PREFIX_CUSTOM(P1 VARCHAR(50), P2 VARCHAR(20), P3 INT) RETURNS VARCHAR(100) MODIFIES SQL DATA
+BEGIN
+  DECLARE num VARCHAR(100);
+  SELECT CONCAT(COALESCE(var_prefix, ''), LPAD(int_next, int_len, '0')) INTO num FROM dorvolio_sys_prefix_custom WHERE var_modid = P1 AND var_type = P2;
+  IF P3 = 1 THEN UPDATE dorvolio_sys_prefix_custom SET int_next = int_next + 1 WHERE var_modid = P1 AND var_type = P2; END IF;
+  RETURN num;
+END //
+
+-- The invoices of vendor (P1 AP-...) or customer (else) P2 that payment P3 may apply to: what is
+-- open on each besides P3's own lines, and what P3 applies.
+CREATE PROCEDURE DORVOLIO_PRO_LOAD_APP_DOC(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
+BEGIN
+  IF P1 LIKE 'AP-%' THEN
+    SELECT 'Purchase Invoice' AS `Document Type`, I.var_id AS `Document No`, I.var_ref AS `Reference`, I.dat_date AS `Date`, I.var_cur AS `Currency`,
+      I.dou_net AS `Amount`, I.dou_net - COALESCE(O.app, 0) AS `Open Amount`, I.dou_net - COALESCE(O.app, 0) - COALESCE(M.app, 0) AS `Balance`,
+      I.dou_rate AS `Rate`, COALESCE(M.app, 0) AS `Applied Payment`, COALESCE(M.app, 0) > 0 AS `Apply`, COALESCE(M.des, I.var_desc) AS `Description`
+    FROM dorvolio_ap_in I
+      LEFT JOIN (SELECT var_docid, SUM(dou_app) AS app FROM dorvolio_ap_py_det WHERE var_id <> COALESCE(P3, '') GROUP BY var_docid) O ON O.var_docid = I.var_id
+      LEFT JOIN (SELECT var_docid, SUM(dou_app) AS app, MAX(var_desc) AS des FROM dorvolio_ap_py_det WHERE var_id = COALESCE(P3, '') GROUP BY var_docid) M ON M.var_docid = I.var_id
+    WHERE I.var_venid = P2 AND COALESCE(I.var_status, 'Open') <> 'Deleted' AND (I.dou_net - COALESCE(O.app, 0) > 0 OR M.app IS NOT NULL)
+    ORDER BY I.dat_date, I.var_id;
+  ELSE
+    SELECT 'Sale Invoice' AS `Document Type`, I.var_id AS `Document No`, I.var_ref AS `Reference`, I.dat_date AS `Date`, I.var_cur AS `Currency`,
+      I.dou_net AS `Amount`, I.dou_net - COALESCE(O.app, 0) AS `Open Amount`, I.dou_net - COALESCE(O.app, 0) - COALESCE(M.app, 0) AS `Balance`,
+      I.dou_rate AS `Rate`, COALESCE(M.app, 0) AS `Applied Payment`, COALESCE(M.app, 0) > 0 AS `Apply`, COALESCE(M.des, I.var_desc) AS `Description`
+    FROM dorvolio_ar_in I
+      LEFT JOIN (SELECT var_docid, SUM(dou_app) AS app FROM dorvolio_ar_py_det WHERE var_id <> COALESCE(P3, '') GROUP BY var_docid) O ON O.var_docid = I.var_id
+      LEFT JOIN (SELECT var_docid, SUM(dou_app) AS app, MAX(var_desc) AS des FROM dorvolio_ar_py_det WHERE var_id = COALESCE(P3, '') GROUP BY var_docid) M ON M.var_docid = I.var_id
+    WHERE I.var_cusid = P2 AND COALESCE(I.var_status, 'Open') <> 'Deleted' AND (I.dou_net - COALESCE(O.app, 0) > 0 OR M.app IS NOT NULL)
+    ORDER BY I.dat_date, I.var_id;
+  END IF;
+END //
+
+-- Before the lines of payment P2 (P1 AP-PY or AR-PY) are written again, the invoices it applied are open again.
+CREATE PROCEDURE DORVOLIO_PRO_UPDATE_PMT_STATUS(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
+BEGIN
+  IF P1 = 'AP-PY' THEN
+    UPDATE dorvolio_ap_in SET var_status = 'Open' WHERE var_id IN (SELECT var_docid FROM dorvolio_ap_py_det WHERE var_id = P2);
+  ELSE
+    UPDATE dorvolio_ar_in SET var_status = 'Open' WHERE var_id IN (SELECT var_docid FROM dorvolio_ar_py_det WHERE var_id = P2);
+  END IF;
+END //
+
+CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_ACC(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
+  CALL DORVOLIO_PRO_PAGE('dorvolio_mt_acc', 'var_id AS `Account ID`, var_name AS `Account Name`', P1, P2, P3, P4) //
+CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_CLA(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
+  CALL DORVOLIO_PRO_PAGE('dorvolio_mt_cla', 'var_id AS `Class ID`, var_name AS `Class Name`', P1, P2, P3, P4) //
+DELIMITER ;
 CREATE TABLE dorvolio_gl_je (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20));
 
 DELIMITER //
