@@ -358,15 +358,26 @@ Public Module CustomModule
         End Using
     End Sub
 
+    ''' <summary>The parameters @name of Cmd from Pairs {"name", value, ...}, in order.</summary>
+    Private Function Named(ByVal Pairs() As Object, ByVal Cmd As MySqlCommand) As List(Of String)
+        Pairs = Flat(Pairs)
+        Dim Names As New List(Of String)
+        For i As Integer = 0 To Pairs.Length - 2 Step 2
+            Names.Add("@" & CStr(Pairs(i)))
+            Cmd.Parameters.AddWithValue(Names.Last, If(Pairs(i + 1), DBNull.Value))
+        Next
+        Return Names
+    End Function
+
+    ''' <summary>Values in order as the pairs {"P1", v1, "P2", v2, ...}.</summary>
+    Private Function Numbered(ByVal Values As IEnumerable(Of Object)) As Object()
+        Return Values.SelectMany(Function(v, i) New Object() {"P" & (i + 1), v}).ToArray
+    End Function
+
     ''' <summary>SELECT Name(@P1, @P2, ...) of a SQL function with Pairs {"P1", v1, ...}: its value.</summary>
     Public Function GetFunction(ByVal Name As String, ByVal ParamArray Pairs() As Object) As Object
-        Pairs = Flat(Pairs)
         Using Cn = Connection(), Cmd As New MySqlCommand("", Cn)
-            Dim Names As New List(Of String)
-            For i As Integer = 0 To Pairs.Length - 2 Step 2
-                Names.Add("@" & CStr(Pairs(i)))
-                Cmd.Parameters.AddWithValue(Names.Last, If(Pairs(i + 1), DBNull.Value))
-            Next
+            Dim Names = Named(Pairs, Cmd)
             Cmd.CommandText = "SELECT " & Name & "(" & String.Join(",", Names) & ")"
             Cn.Open()
             Return Cmd.ExecuteScalar
@@ -388,13 +399,8 @@ Public Module CustomModule
 
     ''' <summary>CALL Name(@P1, @P2, ...) with Pairs {"P1", v1, "P2", v2, ...}; every result set is a table.</summary>
     Public Function GetProcedure(ByVal Name As String, ByVal ParamArray Pairs() As Object) As DataSet
-        Pairs = Flat(Pairs)
         Using Cn = Connection(), Cmd As New MySqlCommand("", Cn)
-            Dim Names As New List(Of String)
-            For i As Integer = 0 To Pairs.Length - 2 Step 2
-                Names.Add("@" & CStr(Pairs(i)))
-                Cmd.Parameters.AddWithValue(Names.Last, If(Pairs(i + 1), DBNull.Value))
-            Next
+            Dim Names = Named(Pairs, Cmd)
             ' Values not given are NULL: a paged list procedure called as a lookup lists every row.
             If Not ParamCounts.ContainsKey(Name) Then
                 Using Count As New MySqlCommand("SELECT COUNT(*) FROM information_schema.PARAMETERS WHERE SPECIFIC_SCHEMA = DATABASE() AND SPECIFIC_NAME = @n AND ROUTINE_TYPE = 'PROCEDURE'", Cn)
@@ -417,11 +423,7 @@ Public Module CustomModule
 
     ''' <summary>Lists in Grid the rows of a lookup procedure, given its parameters in order as P1, P2, ...; the first row is selected.</summary>
     Friend Sub FillLookup(ByVal Grid As DataGridView, ByVal Name As String, ByVal Param As List(Of Object))
-        Dim Pairs As New List(Of Object)
-        For i As Integer = 0 To Param.Count - 1
-            Pairs.Add("P" & (i + 1)) : Pairs.Add(Param(i))
-        Next
-        Grid.DataSource = GetProcedure(Name, Pairs.ToArray).Tables(0)
+        Grid.DataSource = GetProcedure(Name, Numbered(Param)).Tables(0)
         If Grid.RowCount > 0 Then Grid.Rows(0).Selected = True
     End Sub
 
@@ -435,16 +437,18 @@ Public Module CustomModule
         Ds = New DataSet(Key)
         Dim Result As New List(Of MySql.Data.MySqlClient.MySqlDataAdapter)
         For i As Integer = 0 To Tables.Length - 1
-            Dim All As New DataTable
+            ' The empty schema is read once; the adapter's own SELECT names the columns kept.
+            Dim Schema As New DataTable(If(Ds.Tables.Contains(Tables(i)), Tables(i) & i, Tables(i)))
             Using Probe As New MySql.Data.MySqlClient.MySqlDataAdapter("SELECT * FROM " & Tables(i) & " WHERE 1 = 0", Connection())
-                Probe.Fill(All)
+                Probe.Fill(Schema)
             End Using
-            Dim Fields = All.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).Where(Function(c) c <> "var_create" AndAlso c <> "dat_create")
-            Dim Da As New MySql.Data.MySqlClient.MySqlDataAdapter("SELECT " & String.Join(", ", Fields) & " FROM " & Tables(i) & " WHERE 1 = 0", Connection())
-            Dim Name As String = If(Ds.Tables.Contains(Tables(i)), Tables(i) & i, Tables(i))
-            Da.Fill(Ds, Name)
+            For Each Audit In {"var_create", "dat_create"}
+                If Schema.Columns.Contains(Audit) Then Schema.Columns.Remove(Audit)
+            Next
+            Ds.Tables.Add(Schema)
+            Dim Cols = Schema.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToList
+            Dim Da As New MySql.Data.MySqlClient.MySqlDataAdapter("SELECT " & String.Join(", ", Cols) & " FROM " & Tables(i) & " WHERE 1 = 0", Connection())
             If Keys IsNot Nothing AndAlso i < Keys.Length Then
-                Dim Cols = Ds.Tables(Name).Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToList
                 Da.UpdateCommand = New MySqlCommand("UPDATE " & Tables(i) & " SET " & String.Join(", ", Cols.Select(Function(c) c & " = @" & c)) & " WHERE " & Keys(i), Da.SelectCommand.Connection)
                 Cols.ForEach(Sub(c) Da.UpdateCommand.Parameters.Add(New MySqlParameter With {.ParameterName = "@" & c, .SourceColumn = c}))
             End If
@@ -648,13 +652,7 @@ Public Module CustomModule
     ''' returns the rows, then the record count, the page it shows and the page count.
     ''' </summary>
     Public Sub Pagination_GridView(ByVal DGV As DataGridView, ByVal T_Page As ToolStripItem, ByVal L_Page As ToolStripItem, ByVal Mode As Integer, Optional ByVal Page As Integer = 0)
-        Dim Pairs As New List(Of Object)
-        Dim Values As New List(Of Object)(Param)
-        Values.Add(If(Mode = 4, Integer.MaxValue, Math.Max(Page, 1))) : Values.Add(PageSize)
-        For i As Integer = 0 To Values.Count - 1
-            Pairs.Add("P" & (i + 1)) : Pairs.Add(Values(i))
-        Next
-        Dim Ds = GetProcedure(Pro_ProcedureName, Pairs.ToArray)
+        Dim Ds = GetProcedure(Pro_ProcedureName, Numbered(Param.Concat(New Object() {If(Mode = 4, Integer.MaxValue, Math.Max(Page, 1)), PageSize})))
         Dim Rows As New List(Of DataGridViewRow)
         For Each r As DataRow In Ds.Tables(0).Rows
             Dim Row As New DataGridViewRow
