@@ -148,12 +148,8 @@ Public Class MtListTests
                        Dim Ws = P.Workbook.Worksheets(1)
                        Assert.Equal(Grid(Form).Columns(0).HeaderText, Ws.Cells(1, 1).Value)
                        Assert.Equal({"A1", "Alpha", "B1", "Beta"}, {Ws.Cells(2, 1).Value, Ws.Cells(2, 2).Value, Ws.Cells(3, 1).Value, Ws.Cells(3, 2).Value})
-                       For c As Integer = 1 To Ws.Dimension.End.Column
-                           Ws.Cells(4, c).Value = Ws.Cells(3, c).Value
-                       Next
-                       Ws.Cells(4, 1).Value = "C1" : Ws.Cells(4, 2).Value = "Gamma"
-                       P.Save()
                    End Using
+                   CopyThirdRow(File, "C1", "Gamma")
                    Assert.Equal({"The import is completed."}, Act(Menu(Form, "M_IMPORT"), File:=File))
                    Assert.Equal({"A1", "B1", "C1"}, Codes(Form))
                    Assert.Equal("Gamma", Query("SELECT var_name FROM " & Table & " WHERE var_id = 'C1'").Rows(0)(0))

@@ -1,5 +1,4 @@
 Imports MT
-Imports OfficeOpenXml
 
 ''' <summary>Optional fields, number prefixes and roles, opened from the main window's menu.</summary>
 Public Class MtSetupTests
@@ -50,14 +49,7 @@ Public Class MtSetupTests
                    Dim Form = Open(Of MT_OPT)(Function(m) m.M_MT_OPT)
                    Dim File = IO.Path.Combine(IO.Path.GetTempPath, Guid.NewGuid.ToString & ".xlsx")
                    Assert.Equal({"The export is completed."}, Act(Form.M_EXPORT, File:=File))
-                   Using P As New ExcelPackage(New IO.FileInfo(File))
-                       Dim Ws = P.Workbook.Worksheets(1)
-                       For c As Integer = 1 To 12
-                           Ws.Cells(4, c).Value = Ws.Cells(3, c).Value
-                       Next
-                       Ws.Cells(4, 1).Value = 3 : Ws.Cells(4, 2).Value = "Weight"
-                       P.Save()
-                   End Using
+                   CopyThirdRow(File, 3, "Weight")
                    Assert.Equal({"The import is completed."}, Act(Form.M_IMPORT, File:=File))
                    Assert.Equal({"Colour", "Size", "Weight"}, Form.DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToArray)
 

@@ -1,5 +1,3 @@
-Imports OfficeOpenXml
-
 ''' <summary>
 ''' The school lists, each opened from the main window's menu. A row of data names the menu item,
 ''' the table, what a grid row needs besides code and name, and the nouns of the saved, updated and
@@ -133,14 +131,7 @@ Public Class SchoolTests
                    Dim Form = MtListTests.Open(Item)
                    Dim File = IO.Path.Combine(IO.Path.GetTempPath, Guid.NewGuid.ToString & ".xlsx")
                    Assert.Equal({"The export is completed."}, Act(MtListTests.Menu(Form, "M_EXPORT"), File:=File))
-                   Using P As New ExcelPackage(New IO.FileInfo(File))
-                       Dim Ws = P.Workbook.Worksheets(1)
-                       For c As Integer = 1 To Ws.Dimension.End.Column
-                           Ws.Cells(4, c).Value = Ws.Cells(3, c).Value
-                       Next
-                       Ws.Cells(4, 1).Value = "C1" : Ws.Cells(4, 2).Value = "Gamma"
-                       P.Save()
-                   End Using
+                   CopyThirdRow(File, "C1", "Gamma")
                    Dim Before = Query("SELECT * FROM " & Table & " WHERE var_id = 'B1'").Rows(0).ItemArray.Skip(2).Take(8).Select(Function(v) CStr(v.ToString)).ToArray
                    Assert.Equal({"The import is completed."}, Act(MtListTests.Menu(Form, "M_IMPORT"), File:=File))
                    Assert.Equal({"A1", "B1", "C1"}, MtListTests.Codes(Form))

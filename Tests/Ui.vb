@@ -100,6 +100,18 @@ Public Module Ui
         Timer.Stop()
     End Sub
 
+    ''' <summary>Adds to the sheet of the Excel file File a copy of its row 3 as row 4, with Code and Name in its first two cells.</summary>
+    Public Sub CopyThirdRow(ByVal File As String, ByVal Code As Object, ByVal Name As String)
+        Using P As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(File))
+            Dim Ws = P.Workbook.Worksheets(1)
+            For c As Integer = 1 To Ws.Dimension.End.Column
+                Ws.Cells(4, c).Value = Ws.Cells(3, c).Value
+            Next
+            Ws.Cells(4, 1).Value = Code : Ws.Cells(4, 2).Value = Name
+            P.Save()
+        End Using
+    End Sub
+
     ''' <summary>Raises a protected On... event method of a control, as a key or click would.</summary>
     Public Sub Raise(ByVal Target As Control, ByVal Method As String, ByVal Args As EventArgs)
         Target.GetType.GetMethod(Method, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {Args.GetType}, Nothing).Invoke(Target, {Args})
