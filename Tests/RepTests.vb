@@ -30,7 +30,7 @@ Public Class RepTests
 
     <Theory>
     <InlineData("CS", "AR-CS", "dorvolio_mt_cus (var_id, var_name) VALUES ('D1', 'Customer')", "DORVOLIO_AR_CS.RPT")>
-    <InlineData("JC", "JC-JOB", "dorvolio_jc_job (var_id, var_name) VALUES ('D1', 'Job')", "DORVOLIO_JC_JOB.RPT")>
+    <InlineData("JC", "JC-JOB", "dorvolio_jc_job (var_id, var_desc) VALUES ('D1', 'Job')", "DORVOLIO_JC_JOB.RPT")>
     <InlineData("PY", "AP-PY", "dorvolio_ap_py (var_id, var_type, var_cur) VALUES ('D1', 'Apply to Purchase Invoice', 'USD')", "DORVOLIO_PY_IN.RPT")>
     <InlineData("SM", "AR-SM", "dorvolio_ar_sm (var_id, var_cusid) VALUES ('D1', 'C1')", "DORVOLIO_AR_SM_IN_NAME_1.RPT")>
     Public Sub ATemplateIsSavedAndThePreviewGetsItsOptionsAndPutsBackSignatureEdits(ByVal Report As String, ByVal Modid As String, ByVal Document As String, ByVal File As String)

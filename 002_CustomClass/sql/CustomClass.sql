@@ -249,6 +249,15 @@ BEGIN
   RETURN num;
 END //
 
+-- The next number of module P1's prefix (dorvolio_sys_prefix); with P2 = 1 it is taken.
+CREATE FUNCTION DORVOLIO_FUN_PREFIX(P1 VARCHAR(50), P2 INT) RETURNS VARCHAR(100) MODIFIES SQL DATA
+BEGIN
+  DECLARE num VARCHAR(100);
+  SELECT CONCAT(COALESCE(var_prefix, ''), LPAD(int_next, int_len, '0')) INTO num FROM dorvolio_sys_prefix WHERE var_modid = P1;
+  IF P2 = 1 THEN UPDATE dorvolio_sys_prefix SET int_next = int_next + 1 WHERE var_modid = P1; END IF;
+  RETURN num;
+END //
+
 -- The invoices of vendor (P1 AP-...) or customer (else) P2 that payment P3 may apply to: what is
 -- open on each besides P3's own lines, and what P3 applies.
 CREATE PROCEDURE DORVOLIO_PRO_LOAD_APP_DOC(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50))

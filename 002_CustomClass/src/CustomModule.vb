@@ -70,6 +70,13 @@ Public Module CustomModule
         Confirmation = CON
         Cfm = CON
         CONFIRM_DELETE = CON
+        Required = Warning
+        WARNNING = Warning
+        MsgBox_Task = Warning
+        ERRORX = [Error]
+        MsgBox_Error = [Error]
+        MsgBox_Save = Info
+        MsgBox_Question = CON
     End Enum
 
     ''' <summary>A message, under each form's spelling (16 is a raw value in MT_POS); DELETE asks Yes or No.</summary>
@@ -92,6 +99,7 @@ Public Module CustomModule
         DB = [ERROR]
         WAR_NOT_FOU = NotFind
         INFORMATION_REQUIRED = 16
+        Not_Entered = 17
         NIS1 = NotFind
         Not_Found = NotFind
         Customize = Message
@@ -169,6 +177,16 @@ Public Module CustomModule
         Empty = NotFind
         K0012 = NotFind
         NO_RECORD = NotFind
+        Field = INFORMATION_REQUIRED
+        Combo = Pls_Select
+        WARNNING_DATAGRID = NotFind
+        Record_Not_Found = NotFind
+        ERRORX = [ERROR]
+        Type_Message = Message
+        Not_Exist = NoData
+        Successfully_Add = SAVED
+        Successfully_Modified = UPDATED
+        Do_You_Wan_To_Delete = DELETE
     End Enum
 
     ''' <summary>Form or report: which permission table MyPermission reads.</summary>
@@ -184,7 +202,20 @@ Public Module CustomModule
         SCH_GRADE = Frm
         No_Rep = Frm
         SYS_TERM_TYPE = Frm
+        MT = Frm
+        FORM = Frm
+        ' JC_JOB also names the job form's slot of ARR_INDEX.
+        JC_JOB = OFFSET.JC_JOB
     End Enum
+
+    ''' <summary>Slots of ARR_INDEX: the record each navigating form shows.</summary>
+    Public Enum OFFSET
+        JC_JOB = 39
+        JC_JOB_TEM = 43
+    End Enum
+
+    ''' <summary>By slot (OFFSET), the position of the record a form shows in its order; -1 none.</summary>
+    Public ARR_INDEX() As Integer = Enumerable.Repeat(-1, 64).ToArray
 
     ''' <summary>A right n is the column tin_per{n} of the role's row in dorvolio_user_per_frm.</summary>
     Public Enum Permission
@@ -193,6 +224,7 @@ Public Module CustomModule
         DELETE = 3
         Save = 5
         IMPORT = 8
+        Print = 4
         EXPORT = 9
         W = ADD
         AddP = ADD
@@ -204,6 +236,9 @@ Public Module CustomModule
         Void = DELETE
         ImportExcel = IMPORT
         ExportToExcel = EXPORT
+        AddNew = ADD
+        Modify = EDIT
+        Remove = DELETE
     End Enum
 
     ''' <summary>Module and action of a line of the log (dorvolio_sys_log).</summary>
@@ -223,6 +258,7 @@ Public Module CustomModule
         SCH_SESSION
         School_Term
         SYS_TERM_TYPE
+        JO_JOB
     End Enum
 
     Public Enum ActionType
@@ -242,6 +278,7 @@ Public Module CustomModule
         _EDIT_ = EDIT
         Delete = DEL
         _DELETE_ = DEL
+        Remove = DEL
     End Enum
 
     ''' <summary>Kind of a GridHeader column; CBX (under each form's spelling) is a check box.</summary>
@@ -263,6 +300,7 @@ Public Module CustomModule
         {MSG_KEY.Add_Save, "Saved successfully."},
         {MSG_KEY.Exception, "{0}"},
         {MSG_KEY.INFORMATION_REQUIRED, "Please fill in the required information."},
+        {MSG_KEY.Not_Entered, "Please enter the {0}."},
         {MSG_KEY.SAVED, "The {0}: '{1}' is saved successfully."},
         {MSG_KEY.UPDATED, "The {0}: '{1}' is updated successfully."},
         {MSG_KEY.ERROR, "Error: {0}"},
@@ -336,11 +374,12 @@ Public Module CustomModule
         Return Sql.ToString
     End Function
 
-    ''' <summary>SELECT Fields FROM Table [WHERE Cond] [GROUP BY GroupBy] [ORDER BY OrderBy] [LIMIT Limit].</summary>
+    ''' <summary>SELECT Fields FROM Table [WHERE Cond] [GROUP BY GroupBy] [ORDER BY OrderBy] [LIMIT Limit, or {skip, count}].</summary>
     Public Function GetTable(ByVal Table As String, ByVal Fields As String, Optional ByVal OrderBy As String = Nothing, Optional ByVal Cond() As Object = Nothing, Optional ByVal GroupBy As String = Nothing, Optional ByVal Limit As Object = Nothing) As DataTable
         Using Cn = Connection(), Cmd As New MySqlCommand("", Cn)
             Cmd.CommandText = "SELECT " & Fields & " FROM " & Table & Where(Cond, Cmd) & If(String.IsNullOrEmpty(GroupBy), "", " GROUP BY " & GroupBy) &
-                If(String.IsNullOrEmpty(OrderBy), "", " ORDER BY " & OrderBy) & If(Limit Is Nothing, "", " LIMIT " & CInt(Limit))
+                If(String.IsNullOrEmpty(OrderBy), "", " ORDER BY " & OrderBy) &
+                If(Limit Is Nothing, "", " LIMIT " & String.Join(", ", CType(If(TypeOf Limit Is Array, Limit, {Limit}), IEnumerable).Cast(Of Object).Select(Function(v) CInt(v))))
             Dim Dt As New DataTable
             Using Da As New MySql.Data.MySqlClient.MySqlDataAdapter(Cmd)
                 Da.Fill(Dt)
@@ -586,8 +625,8 @@ Public Module CustomModule
         Return Words.Append(KhmerTens(CInt(N \ 10)) & KhmerDigits(CInt(N Mod 10))).ToString
     End Function
 
-    ''' <summary>Enables or disables the controls.</summary>
-    Public Sub EnableCtrl(ByVal Value As Boolean, ByVal ParamArray Ctrls() As Control)
+    ''' <summary>Enables or disables the controls and menu items.</summary>
+    Public Sub EnableCtrl(ByVal Value As Boolean, ByVal ParamArray Ctrls() As Object)
         For Each C In Ctrls
             C.Enabled = Value
         Next
@@ -715,6 +754,61 @@ Public Module CustomModule
         If Dt.Rows.Count > 0 AndAlso ToBoolean(Dt.Rows(0)(0)) Then Return False
         MsgBox("You have no permission to " & FirstName(Right) & " in " & FormName & ".", MsgBoxStyle.Exclamation, AppMsg)
         Return True
+    End Function
+
+    ''' <summary>
+    ''' The value of ARR_INDEX that makes the next move (MOVE_N) show record Id of Table: its
+    ''' position in var_id order, less one. Cond is a further condition of the rows counted.
+    ''' </summary>
+    Public Function INDEX_NUM(ByVal Table As String, ByVal Id As String, Optional ByVal Cond As String = "") As Integer
+        Return CInt(GetTable(If(Cond = "", Table, "(SELECT var_id FROM " & Table & " WHERE " & Cond & ") T"), "COUNT(*)", Nothing, {"var_id", "<", Id}).Rows(0)(0)) - 1
+    End Function
+
+    ''' <summary>Shows the first record of TableName in OrderBy (see MoveTo).</summary>
+    Public Sub MOVE_F(ByVal TableName As String, ByVal Field As String, ByVal OrderBy As String, ByVal Slot As OFFSET, ByVal Ctr() As Control, ByVal Cond() As Object, Optional ByVal Focus As Integer = 0)
+        MoveTo(TableName, Field, OrderBy, Slot, Ctr, Cond, Focus, 0)
+    End Sub
+
+    ''' <summary>Shows the record before the one shown; with none shown, the last.</summary>
+    Public Sub MOVE_P(ByVal TableName As String, ByVal Field As String, ByVal OrderBy As String, ByVal Slot As OFFSET, ByVal Ctr() As Control, ByVal Cond() As Object, Optional ByVal Focus As Integer = 0)
+        MoveTo(TableName, Field, OrderBy, Slot, Ctr, Cond, Focus, If(ARR_INDEX(Slot) < 0, Integer.MaxValue, ARR_INDEX(Slot) - 1))
+    End Sub
+
+    ''' <summary>Shows the record after the one shown; with none shown, the first.</summary>
+    Public Sub MOVE_N(ByVal TableName As String, ByVal Field As String, ByVal OrderBy As String, ByVal Slot As OFFSET, ByVal Ctr() As Control, ByVal Cond() As Object, Optional ByVal Focus As Integer = 0)
+        MoveTo(TableName, Field, OrderBy, Slot, Ctr, Cond, Focus, ARR_INDEX(Slot) + 1)
+    End Sub
+
+    ''' <summary>Shows the last record.</summary>
+    Public Sub MOVE_L(ByVal TableName As String, ByVal Field As String, ByVal OrderBy As String, ByVal Slot As OFFSET, ByVal Ctr() As Control, ByVal Cond() As Object, Optional ByVal Focus As Integer = 0)
+        MoveTo(TableName, Field, OrderBy, Slot, Ctr, Cond, Focus, Integer.MaxValue)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the record at Position (kept within the first and the last) of TableName's rows for
+    ''' Cond in OrderBy: Field's values go to the controls Ctr in order, ARR_INDEX(Slot) keeps the
+    ''' position and Ctr(Focus) gets the cursor. With no rows the controls are emptied.
+    ''' </summary>
+    Private Sub MoveTo(ByVal TableName As String, ByVal Field As String, ByVal OrderBy As String, ByVal Slot As OFFSET, ByVal Ctr() As Control, ByVal Cond() As Object, ByVal Focus As Integer, ByVal Position As Integer)
+        Dim Count As Integer = CInt(GetTable(TableName, "COUNT(*)", Nothing, Cond).Rows(0)(0))
+        If Count = 0 Then ARR_INDEX(Slot) = -1 : ClearCtrl(Ctr, False) : Return
+        ARR_INDEX(Slot) = Math.Max(0, Math.Min(Position, Count - 1))
+        Dim Row As DataRow = GetTable(TableName, Field, OrderBy, Cond, Nothing, {ARR_INDEX(Slot), 1}).Rows(0)
+        For i As Integer = 0 To Ctr.Length - 1
+            If TypeOf Ctr(i) Is DateTimePicker Then
+                DirectCast(Ctr(i), DateTimePicker).Value = If(IsDBNull(Row(i)), Today, CDate(Row(i)))
+            ElseIf TypeOf Ctr(i) Is CheckBox Then
+                DirectCast(Ctr(i), CheckBox).Checked = ToBoolean(Row(i))
+            Else
+                Ctr(i).Text = NullOK(Row(i))
+            End If
+        Next
+        Ctr(Focus).Focus()
+    End Sub
+
+    ''' <summary>The day of Value, for a DATE column.</summary>
+    Public Function ToDateTime(ByVal Value As Date) As DateTime
+        Return Value.Date
     End Function
 
     ''' <summary>"" for Nothing and DBNull, otherwise the value as text; a date as the program shows dates (dd-MMM-yyyy).</summary>

@@ -4,6 +4,7 @@
 ''' typed in the list go to Pro_TextBox and filter the list through P1; Escape closes it. The
 ''' caller handles DGV's CellDoubleClick and KeyDown to take the selected row. A fixed list is
 ''' given in Pro_DT instead; Pro_ProcedureName then holds the current value, whose row is selected.
+''' With Pro_AddNew the button B_ADD shows under the list, for the caller to add a new record.
 ''' </summary>
 Public Class SHOW
     Inherits Form
@@ -13,17 +14,20 @@ Public Class SHOW
     Public Pro_Param As New List(Of Object)
     Public Pro_TextBox As TextBox
     Public Pro_DT As DataTable
+    Public Pro_AddNew As Boolean
+    Public B_ADD As New Button With {.Text = "Add New", .Dock = DockStyle.Bottom, .Visible = False}
 
     Public Sub New()
         Name = "SHOW"
         FormBorderStyle = FormBorderStyle.FixedSingle
         ControlBox = False
         ShowInTaskbar = False
-        Controls.Add(DGV)
+        Controls.AddRange({DGV, B_ADD})
     End Sub
 
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
         MyBase.OnLoad(e)
+        B_ADD.Visible = Pro_AddNew
         If Pro_DT Is Nothing Then FillLookup(DGV, Pro_ProcedureName, Pro_Param) : Return
         DGV.DataSource = Pro_DT
         Dim Current = DGV.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) NullOK(r.Cells(0).Value) = Pro_ProcedureName)

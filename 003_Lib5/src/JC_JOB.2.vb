@@ -10,7 +10,7 @@ Partial Public Class JC_JOB
         T_CUS
     End Enum
     Private CTRL As CTRL_KEYPRESS
-    Public Sub MyShow_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Public Sub MyShow_KeyPress(sender As Object, e As KeyPressEventArgs) Handles T_ID.KeyPress, T_CUS.KeyPress
         Try
             If e.KeyChar = Chr(Keys.Enter) Then
                 Dim XX As Integer = sender.Left
@@ -161,7 +161,9 @@ Partial Public Class JC_JOB
     ''' </summary>
     Public Sub MyLabel_LinkClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles _
        L_BILLABLE_ITE.LinkClicked, L_ACTUAL_TOTAL.LinkClicked, L_ACTUAL_ACC.LinkClicked, L_ACTUAL_ITE.LinkClicked,
-       L_BUDGET_TEXT.LinkClicked, L_ACTUAL_TEXT.LinkClicked, L_BILLABLE_TEXT.LinkClicked, L_INVOICE_TEXT.LinkClicked
+       L_BUDGET_TEXT.LinkClicked, L_ACTUAL_TEXT.LinkClicked, L_BILLABLE_TEXT.LinkClicked, L_INVOICE_TEXT.LinkClicked,
+       L_BUDGET_ITE.LinkClicked, L_BUDGET_ACC.LinkClicked, L_BUDGET_TOTAL.LinkClicked, L_BILLABLE_ACC.LinkClicked,
+       L_BILLABLE_TOTAL.LinkClicked, L_INVOICE_ITE.LinkClicked, L_INVOICE_ACC.LinkClicked, L_INVOICE_TOTAL.LinkClicked
         Dim A As New JC_JPL_HIS
         A.Param.Add(T_ID.Text.Trim)
         If sender Is L_BUDGET_ITE Then

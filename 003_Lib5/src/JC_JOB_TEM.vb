@@ -36,7 +36,7 @@ Public Class JC_JOB_TEM
         Cond = Nothing
 
         ' This adapter's table, Ds.Tables(0), is rebuilt by MyInsertDetail on every save.
-        Da = MySqlDataAdapter({"dorvolio_jc_job_form_2"}, "JC_JOB_TEM", {"var_jobid = @var_jobid"}, Ds)
+        Da = CustomClass.CustomModule.MySqlDataAdapter({"dorvolio_jc_job_form_2"}, "JC_JOB_TEM", {"var_jobid = @var_jobid"}, Ds)
     End Sub
     Public Sub JC_JOB_Load(sender As Object, e As EventArgs) Handles Me.Load
         MyIcon(Me)
@@ -169,7 +169,7 @@ Public Class JC_JOB_TEM
             If Exist("dorvolio_jc_job_form_1", "var_id", {"var_id", "=", T_ID.Text.Trim}, New String() {}, False) Then
                 If Loading_Message(MSG_TYPE.MsgBox_Question, MSG_KEY.Do_You_Wan_To_Delete, "job template", T_ID.Text.Trim) Then
                     DeleteTable("dorvolio_jc_job_form_1", "var_id", "=", T_ID.Text.Trim)
-                    DeleteTable("dorvolio_jc_job_form_2", "var_id", "=", T_ID.Text.Trim)
+                    DeleteTable("dorvolio_jc_job_form_2", "var_jobid", "=", T_ID.Text.Trim)
                     DeleteTable("dorvolio_jc_job_form_3", "var_id", "=", T_ID.Text.Trim)
                     MyLog(ModuleType.JO_JOB, ActionType.Remove, T_ID.Text.Trim)
                     Loading_Message(MSG_TYPE.MsgBox_Save, MSG_KEY.Successfully_Deleted, "job template", T_ID.Text.Trim)

@@ -5,6 +5,9 @@ CREATE TABLE dorvolio_mt_cur (
   var_name VARCHAR(100),
   tin_inactive TINYINT NOT NULL DEFAULT 0,
   int_per INT NOT NULL DEFAULT 2,
+  int_amt INT NOT NULL DEFAULT 2,
+  int_qty INT NOT NULL DEFAULT 2,
+  int_price INT NOT NULL DEFAULT 2,
   tin_default TINYINT NOT NULL DEFAULT 0
 );
 
@@ -109,6 +112,9 @@ INSERT INTO dorvolio_sys_module (var_modid, int_sort, var_group, var_name, tin_p
   ('MT_LOC', 14, 'Master Tables', 'Location', 1, 1, 1, 1, 1), ('MT_PMT_TERM', 15, 'Master Tables', 'Payment Term', 1, 1, 1, 1, 1),
   ('MT_OPT', 16, 'Master Tables', 'Optional Field', 1, 0, 1, 1, 1), ('MT_PREFIX', 17, 'Master Tables', 'Number Prefix', 0, 1, 0, 0, 0);
 INSERT INTO dorvolio_user_per_frm VALUES (1, 'MT_OPT', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1), (1, 'MT_PREFIX', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1);
+-- A customer is added from the job's customer lookup (MT_CUS).
+INSERT INTO dorvolio_sys_module (var_modid, int_sort, var_group, var_name, tin_per1) VALUES ('MT_CUS', 18, 'Master Tables', 'Customer', 1);
+INSERT INTO dorvolio_user_per_frm VALUES (1, 'MT_CUS', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1);
 
 -- Optional fields (MT_OPT), the values of a LIST field (MT_OPT_VAL), and a field's value on a record
 -- of a module (var_modid MT_ITE, MT_EMP, ...).
@@ -169,9 +175,9 @@ CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_LOC(IN P1 VARCHAR(100), IN P2 VARCHAR(10
 CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_PMT_TERM(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
   CALL DORVOLIO_PRO_PAGE('dorvolio_mt_pmt_term', 'var_id AS `Payment Term Code`, var_name AS `Description`, var_type AS `Type`, int_daydue AS `Net Due Days`, dou_disc AS `Discount %`, int_daydisc AS `Discount Days`, int_dayminpay AS `Min Days to Pay`, tin_inactive AS `Inactive`', P1, P2, P3, P4) //
 
--- Decimals of percentages: of the functional currency (P1 'DEC_FUN'), else of currency P2.
+-- Decimals of percentages, amounts, quantities and prices: of the functional currency (P1 'DEC_FUN'), else of currency P2.
 CREATE PROCEDURE DORVOLIO_PRO_LOAD_CUR_RATE_DEC(IN P1 VARCHAR(20), IN P2 VARCHAR(10))
-  SELECT int_per FROM dorvolio_mt_cur
+  SELECT int_per, int_amt, int_qty, int_price FROM dorvolio_mt_cur
   WHERE var_id = IF(P1 = 'DEC_FUN', (SELECT var_name FROM dorvolio_sys_config WHERE var_id = 'FUN_CUR'), P2) //
 DELIMITER ;
 

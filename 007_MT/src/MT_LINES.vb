@@ -13,7 +13,8 @@ Public MustInherit Class MT_LINES
     Public WithEvents B_SAVE As New Button With {.Text = "Save"}
     Public WithEvents B_CLOSE As New Button With {.Text = "Close"}
     Protected Key As Object
-    Private ReadOnly Table, KeyColumn, FormName As String, Fields() As String
+    Protected Table, KeyColumn, FormName As String
+    Private ReadOnly Fields() As String
 
     Protected Sub New(ByVal Table As String, ByVal KeyColumn As String, ByVal FormName As String, ByVal Fields() As String, ByVal Headers() As String)
         Me.Table = Table : Me.KeyColumn = KeyColumn : Me.FormName = FormName : Me.Fields = Fields
