@@ -5,6 +5,7 @@ Public Class FRM_MAIN
     Inherits Form
 
     Public WithEvents MAIN As New MenuStrip
+    Public WithEvents M_MT_ITE As New ToolStripMenuItem("Item")
     Public WithEvents M_MT_UOM As New ToolStripMenuItem("Unit of Measure")
     Public WithEvents M_MT_POS As New ToolStripMenuItem("Position")
     Public WithEvents M_MT_PRI_COD As New ToolStripMenuItem("Price Code")
@@ -42,7 +43,7 @@ Public Class FRM_MAIN
         IsMdiContainer = True
         Size = New Size(1000, 680)
         WindowState = FormWindowState.Maximized
-        MAIN.Items.Add(New ToolStripMenuItem("Master Tables", Nothing, M_MT_UOM, M_MT_POS, M_MT_PRI_COD, M_MT_PMT_METH, M_MT_LOC, M_MT_PMT_TERM, M_MT_OPT, M_MT_PREFIX))
+        MAIN.Items.Add(New ToolStripMenuItem("Master Tables", Nothing, M_MT_ITE, M_MT_UOM, M_MT_POS, M_MT_PRI_COD, M_MT_PMT_METH, M_MT_LOC, M_MT_PMT_TERM, M_MT_OPT, M_MT_PREFIX))
         MAIN.Items.Add(New ToolStripMenuItem("School", Nothing, M_SCH_CLASS, M_SCH_GRADE, M_SCH_PROG_TYPE, M_SCH_SESSION, M_SCH_TERM, M_SCH_TERM_TYPE, M_SCH_ITE_PRI))
         MAIN.Items.Add(New ToolStripMenuItem("Job Cards", Nothing, M_JC_JOB, M_JC_JOB_TEM))
         MAIN.Items.Add(New ToolStripMenuItem("Reports", Nothing, M_RPT_CS, M_RPT_JC, M_RPT_PY, M_RPT_SM,
@@ -62,8 +63,10 @@ Public Class FRM_MAIN
         Child.BringToFront()
     End Sub
 
-    Private Sub M_MT_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_MT_UOM.Click, M_MT_POS.Click, M_MT_PRI_COD.Click, M_MT_PMT_METH.Click, M_MT_LOC.Click, M_MT_PMT_TERM.Click, M_MT_OPT.Click, M_MT_PREFIX.Click
-        If sender Is M_MT_UOM Then
+    Private Sub M_MT_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_MT_ITE.Click, M_MT_UOM.Click, M_MT_POS.Click, M_MT_PRI_COD.Click, M_MT_PMT_METH.Click, M_MT_LOC.Click, M_MT_PMT_TERM.Click, M_MT_OPT.Click, M_MT_PREFIX.Click
+        If sender Is M_MT_ITE Then
+            ShowChild(New MT.MT_ITE_MAIN)
+        ElseIf sender Is M_MT_UOM Then
             ShowChild(New MT.MT_UOM)
         ElseIf sender Is M_MT_POS Then
             ShowChild(New MT.MT_POS)

@@ -231,9 +231,9 @@ INSERT INTO dorvolio_sys_grid VALUES
   ('AP-PY', 'Apply Document', 11, 'Apply', 'CHECK', 50, 0, 0, 0), ('AP-PY', 'Apply Document', 12, 'Description', 'TEXT', 150, 0, 0, 1);
 
 DELIMITER //
--- The prefixes of every document type: its type, the next number's look and its id.
+-- The prefixes of every document type: its type (also as Category), the next number's look and its id.
 CREATE PROCEDURE DORVOLIO_PRO_SYS_PREFIX_CUSTOM()
-  SELECT var_type AS `Type`, CONCAT(COALESCE(var_prefix, ''), LPAD(int_next, int_len, '0')) AS `Format`, var_modid AS `Module Id`
+  SELECT var_type AS `Type`, CONCAT(COALESCE(var_prefix, ''), LPAD(int_next, int_len, '0')) AS `Format`, var_modid AS `Module Id`, var_type AS `Category`
   FROM dorvolio_sys_prefix_custom ORDER BY var_type, var_modid <> 'DEFAULT', var_modid //
 
 -- The prefix user P1 starts with for document type P2.

@@ -92,6 +92,7 @@ Public Module CustomModule
         DELETE = 8
         DELETED = 9
         Pls_Select = 10
+        Not_Selected = 11
         Illegal = 12
         INVALID = 13
         WAR_PMT = 14
@@ -210,6 +211,7 @@ Public Module CustomModule
 
     ''' <summary>Slots of ARR_INDEX: the record each navigating form shows.</summary>
     Public Enum OFFSET
+        MT_ITE = 20
         JC_JOB = 39
         JC_JOB_TEM = 43
     End Enum
@@ -259,6 +261,7 @@ Public Module CustomModule
         School_Term
         SYS_TERM_TYPE
         JO_JOB
+        MT_ITE
     End Enum
 
     Public Enum ActionType
@@ -307,6 +310,7 @@ Public Module CustomModule
         {MSG_KEY.DELETE, "Do you want to delete the {0}: '{1}'?"},
         {MSG_KEY.DELETED, "The {0}: '{1}' is deleted successfully."},
         {MSG_KEY.Pls_Select, "Please select the {0}."},
+        {MSG_KEY.Not_Selected, "Please select the {0}."},
         {MSG_KEY.Illegal, "The {0} is in use. It can't be deleted."},
         {MSG_KEY.INVALID, "The {0} is not valid."},
         {MSG_KEY.WAR_PMT, "The applied amount is bigger than what is open on the document."},
@@ -483,6 +487,12 @@ Public Module CustomModule
             End Using
             For Each Audit In {"var_create", "dat_create"}
                 If Schema.Columns.Contains(Audit) Then Schema.Columns.Remove(Audit)
+            Next
+            ' A row added with fewer values gets the table's defaults for the others.
+            For Each c As DataRow In GetTable("information_schema.COLUMNS", "COLUMN_NAME, COLUMN_DEFAULT", Nothing, {"TABLE_SCHEMA", "=", Connection().Database, "AND", "TABLE_NAME", "=", Tables(i)}).Rows
+                If Not Schema.Columns.Contains(c(0)) OrElse IsDBNull(c(1)) OrElse c(1) = "NULL" Then Continue For
+                Dim Col = Schema.Columns(c(0)), Value As String = CStr(c(1)).Trim("'"c)
+                Col.DefaultValue = If(Col.DataType Is GetType(Boolean), ToBoolean(Value), Convert.ChangeType(Value, Col.DataType))
             Next
             Ds.Tables.Add(Schema)
             Dim Cols = Schema.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).ToList
@@ -797,6 +807,8 @@ Public Module CustomModule
         For i As Integer = 0 To Ctr.Length - 1
             If TypeOf Ctr(i) Is DateTimePicker Then
                 DirectCast(Ctr(i), DateTimePicker).Value = If(IsDBNull(Row(i)), Today, CDate(Row(i)))
+            ElseIf TypeOf Ctr(i) Is ComboBox AndAlso DirectCast(Ctr(i), ComboBox).ValueMember <> "" Then
+                DirectCast(Ctr(i), ComboBox).SelectedValue = Row(i)
             ElseIf TypeOf Ctr(i) Is CheckBox Then
                 DirectCast(Ctr(i), CheckBox).Checked = ToBoolean(Row(i))
             Else
@@ -804,6 +816,26 @@ Public Module CustomModule
             End If
         Next
         Ctr(Focus).Focus()
+    End Sub
+
+    Public Enum Enum_FieldType
+        ZeroValue
+    End Enum
+
+    ''' <summary>Puts zero in a number box (ZeroValue), with Separator and the decimals of percentages.</summary>
+    Public Sub ApplyDecimalPlace(ByVal Box As TextBox, ByVal Kind As Enum_FieldType, ByVal Separator As String)
+        Box.Text = "0" & Separator & New String("0"c, P_DEC_PER_SYS)
+    End Sub
+
+    Public Function DirectoryExists(ByVal Path As String) As Boolean
+        Return IO.Directory.Exists(Path)
+    End Function
+
+    ''' <summary>Saves at Path a copy of Picture 100 pixels wide.</summary>
+    Public Sub ResizeImage(ByVal Picture As Bitmap, ByVal Path As String)
+        Using Thumb As New Bitmap(Picture, 100, Math.Max(1, Picture.Height * 100 \ Math.Max(1, Picture.Width)))
+            Thumb.Save(Path)
+        End Using
     End Sub
 
     ''' <summary>The day of Value, for a DATE column.</summary>
@@ -857,9 +889,8 @@ Public Module CustomModule
     ''' <summary>The image in the file at Path, or Nothing when it is missing or no image.</summary>
     Public Function SafeImageFromFile(ByVal Path As String) As Image
         Try
-            Using Bytes As New IO.MemoryStream(IO.File.ReadAllBytes(Path))
-                Return New Bitmap(Image.FromStream(Bytes))
-            End Using
+            ' The stream stays open with the image, which keeps its format (PNG, JPEG, ...); the file does not.
+            Return Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(Path)))
         Catch ex As Exception
             Return Nothing
         End Try

@@ -6,6 +6,10 @@ BEGIN
   IF P1 = 'MT_UOM' THEN
     SELECT var_id AS `UOM Code`, var_name AS `UOM Name`, var_desc AS `Remark`, tin_inactive AS `Inactive`
     FROM dorvolio_mt_uom ORDER BY var_id;
+  ELSEIF P1 = 'MT_ITE_IMP' THEN
+    SELECT var_id, var_name, var_type, var_groupid, var_uomid, var_barcode, var_code, var_mainid, var_prefix, var_img,
+      tin_no_disc, tin_vat, tin_sct, tin_svc, tin_inactive, tin_sch_item
+    FROM dorvolio_mt_ite ORDER BY var_id;
   ELSEIF P1 = 'MT_POS' THEN
     SELECT var_id AS `Position Code`, var_name AS `Position Name`, var_addr AS `Position Name (S.L)`, var_desc AS `Remark`, tin_inactive AS `Inactive`
     FROM dorvolio_mt_pos ORDER BY var_id;

@@ -26,13 +26,19 @@ BEGIN
 END //
 DELIMITER ;
 
--- Items, as far as the POS menu reads them.
+-- Items: those of the item master (MT_ITE_MAIN) are the variants of a main item (var_mainid),
+-- written in this column order; the POS menu reads them too.
 CREATE TABLE dorvolio_mt_ite (
   var_id VARCHAR(50) NOT NULL PRIMARY KEY,
   var_name VARCHAR(250),
+  var_type VARCHAR(50),
   var_groupid VARCHAR(50),
-  var_img VARCHAR(250),
+  var_uomid VARCHAR(100),
+  var_barcode VARCHAR(100),
+  var_code VARCHAR(100),
+  var_mainid VARCHAR(50),
   var_prefix VARCHAR(50),
+  var_img VARCHAR(250),
   tin_no_disc TINYINT NOT NULL DEFAULT 0,
   tin_vat TINYINT NOT NULL DEFAULT 0,
   tin_sct TINYINT NOT NULL DEFAULT 0,
@@ -236,3 +242,54 @@ CREATE TABLE dorvolio_mt_pmt_term_sd (
 
 INSERT INTO dorvolio_user_per_frm VALUES (1, 'MT_POS', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1), (1, 'MT_PRI_COD', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1),
   (1, 'MT_PMT_METH', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1), (1, 'MT_LOC', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1), (1, 'MT_PMT_TERM', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1);
+
+-- Item master (MT_ITE_MAIN): the main item, its variants (an item each, with the option values it
+-- has), its specific and package lines and its pictures; the options and their values, the
+-- category levels (sm_typ) and the categories of each level under one of the level above.
+CREATE TABLE sm_ite (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_name VARCHAR(250), var_groupid VARCHAR(50), var_uomid VARCHAR(100),
+  tin_inactive TINYINT(1) NOT NULL DEFAULT 0, var_prefix VARCHAR(50), int_cat INT, var_create VARCHAR(50), dat_create DATETIME, var_modify VARCHAR(50), dat_modify DATETIME);
+CREATE TABLE sm_ite_det (var_mainid VARCHAR(50) NOT NULL, var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_option VARCHAR(1000),
+  tin_inv TINYINT(1) NOT NULL DEFAULT 0, tin_delivery TINYINT(1) NOT NULL DEFAULT 0, dou_min DOUBLE, dou_max DOUBLE);
+CREATE TABLE sm_ite_attr (var_mainid VARCHAR(50) NOT NULL, var_id VARCHAR(50) NOT NULL, var_name VARCHAR(100), var_valueid VARCHAR(50), int_line INT NOT NULL AUTO_INCREMENT PRIMARY KEY);
+CREATE TABLE sm_ite_spec (var_mainid VARCHAR(50) NOT NULL, var_key VARCHAR(250), var_value VARCHAR(1000), var_type VARCHAR(20), int_line INT NOT NULL AUTO_INCREMENT PRIMARY KEY);
+CREATE TABLE sm_ite_thumb (var_mainid VARCHAR(50) NOT NULL, int_line INT NOT NULL, var_file VARCHAR(250), PRIMARY KEY (var_mainid, int_line));
+CREATE TABLE sm_opt (tin_id TINYINT NOT NULL PRIMARY KEY, var_name VARCHAR(100));
+CREATE TABLE sm_opt_val (int_id INT NOT NULL PRIMARY KEY, tin_opt TINYINT NOT NULL, var_name VARCHAR(100));
+CREATE TABLE sm_typ (tin_id TINYINT NOT NULL PRIMARY KEY, var_name VARCHAR(100), tin_level TINYINT NOT NULL);
+CREATE TABLE sm_cat (int_id INT NOT NULL PRIMARY KEY, tin_typ TINYINT NOT NULL, int_parent INT NOT NULL DEFAULT 0, var_name VARCHAR(100));
+CREATE TABLE dorvolio_mt_ite_gro (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_name VARCHAR(250), tin_inactive TINYINT(1) NOT NULL DEFAULT 0);
+-- Read by the item import's adapters besides the items.
+CREATE TABLE dorvolio_mt_acc_set (var_type VARCHAR(50), var_groupid VARCHAR(50), var_subgroupid VARCHAR(50));
+CREATE TABLE dorvolio_mt_ite_ass (var_id VARCHAR(50), var_itemid VARCHAR(50), var_uomid_ass VARCHAR(100), var_uomid VARCHAR(100));
+INSERT INTO sm_opt VALUES (1, 'Color'), (2, 'Size');
+INSERT INTO sm_opt_val VALUES (1, 1, 'Red'), (2, 1, 'Blue'), (3, 2, 'S'), (4, 2, 'M'), (5, 2, 'L');
+INSERT INTO sm_typ VALUES (1, 'Category', 1), (2, 'Sub-category', 2);
+INSERT INTO sm_cat VALUES (1, 1, 0, 'Clothing'), (2, 2, 1, 'Shirts'), (3, 2, 1, 'Trousers'), (4, 1, 0, 'Food');
+INSERT INTO dorvolio_sys_config VALUES ('DEFAULTCURRENCY', 'USD'), ('DEFAULTPRICECODE', 'RETAIL');
+INSERT INTO dorvolio_sys_module (var_modid, int_sort, var_group, var_name, tin_per1, tin_per2, tin_per3, tin_per8, tin_per9) VALUES ('MT_ITE_MAIN', 9, 'Master Tables', 'Item', 1, 1, 1, 1, 1);
+INSERT INTO dorvolio_user_per_frm VALUES (1, 'MT_ITE_MAIN', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1);
+
+DELIMITER //
+-- The values of option P1: the option, the value's id and name.
+CREATE PROCEDURE DORVOLIO_PRO_MT_ITE_OPT_LOAD_CMB(IN P1 INT)
+  SELECT tin_opt, int_id, var_name FROM sm_opt_val WHERE tin_opt = P1 ORDER BY int_id //
+CREATE PROCEDURE DORVOLIO_PRO_DIALOG_SM_ITE(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
+  CALL DORVOLIO_PRO_PAGE('sm_ite', 'var_id AS `Item No`, var_name AS `Item Name`, var_groupid AS `Item Group`', P1, P2, P3, P4) //
+CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_ITE_GRO(IN P1 VARCHAR(100), IN P2 VARCHAR(10), IN P3 INT, IN P4 INT)
+  CALL DORVOLIO_PRO_PAGE('dorvolio_mt_ite_gro', 'var_id AS `Item Group`, var_name AS `Description`', P1, P2, P3, P4) //
+-- Main item P1: its variants in the grid's column order (the price of the default price code and
+-- currency), their specific and package lines, their pictures, the item's pictures.
+CREATE PROCEDURE DORVOLIO_PRO_LOAD_MT_ITE(IN P1 VARCHAR(50))
+BEGIN
+  SELECT NULL, (SELECT GROUP_CONCAT(A.var_valueid ORDER BY A.int_line SEPARATOR ',') FROM sm_ite_attr A WHERE A.var_id = D.var_id),
+    D.var_option, D.tin_inv, I.var_barcode, I.var_code, P.dou_price, D.tin_delivery, D.dou_min, D.dou_max, D.var_id, NULL
+  FROM sm_ite_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_id
+    LEFT JOIN dorvolio_mt_ite_pri P ON P.var_id = D.var_id AND P.var_uomid = I.var_uomid
+      AND P.var_pricecode = (SELECT var_name FROM dorvolio_sys_config WHERE var_id = 'DEFAULTPRICECODE')
+      AND P.var_cur = (SELECT var_name FROM dorvolio_sys_config WHERE var_id = 'DEFAULTCURRENCY')
+  WHERE D.var_mainid = P1 ORDER BY D.var_id;
+  SELECT var_key, var_value, var_type FROM sm_ite_spec WHERE var_mainid = P1 ORDER BY int_line;
+  SELECT I.var_img FROM sm_ite_det D LEFT JOIN dorvolio_mt_ite I ON I.var_id = D.var_id WHERE D.var_mainid = P1 ORDER BY D.var_id;
+  SELECT var_file FROM sm_ite_thumb WHERE var_mainid = P1 ORDER BY int_line;
+END //
+DELIMITER ;

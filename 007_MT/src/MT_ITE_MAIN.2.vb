@@ -224,8 +224,8 @@ Partial Public Class MT_ITE_MAIN
                     ' CreateDirectory also creates the MT_ITE folder, so both the full image and
                     ' the thumbnail have a target.
                     If Not DirectoryExists(MT_ITE_FOLDER & "\MT_ITE\thumb") Then Directory.CreateDirectory(MT_ITE_FOLDER & "\MT_ITE\thumb")
-                    TempBitMap.Save(MT_ITE_FOLDER & "\MT_ITE\" & SaveImage, Var_StrImage.RawFormat)
-                    ResizeImage(TempBitMap, MT_ITE_FOLDER & "\MT_ITE\thumb\" & SaveImage)
+                    TempBitMap.Save(Path.Combine(MT_ITE_FOLDER, "MT_ITE", SaveImage), Var_StrImage.RawFormat)
+                    ResizeImage(TempBitMap, Path.Combine(MT_ITE_FOLDER, "MT_ITE", "thumb", SaveImage))
                 End If
             Catch ex As Exception
             End Try
