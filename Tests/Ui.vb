@@ -43,7 +43,7 @@ Public Module Ui
         Dim Timer As New Windows.Forms.Timer With {.Interval = 200}
         AddHandler Timer.Tick, Sub()
                                    For Each Form In Application.OpenForms.Cast(Of Form).ToList
-                                       If Form.Visible Then Form.BeginInvoke(Sub() If Not Form.IsDisposed AndAlso Form.Visible Then Answer(Form))
+                                       If Form.Visible AndAlso Form.IsHandleCreated Then Form.BeginInvoke(Sub() If Not Form.IsDisposed AndAlso Form.Visible Then Answer(Form))
                                    Next
                                End Sub
         Timer.Start()

@@ -23,6 +23,9 @@ Public Class FRM_MAIN
     Public WithEvents M_SCH_ITE_PRI As New ToolStripMenuItem("Item Pricing")
     Public WithEvents M_JC_JOB As New ToolStripMenuItem("Job")
     Public WithEvents M_JC_JOB_TEM As New ToolStripMenuItem("Job Template")
+    Public WithEvents M_AP_IN As New ToolStripMenuItem("Purchase / Receive Inventory")
+    Public WithEvents M_AP_PR As New ToolStripMenuItem("Purchase Request")
+    Public WithEvents M_AP_RF As New ToolStripMenuItem("AP Refund")
     Public WithEvents M_RPT_CS As New ToolStripMenuItem("Customer Statement")
     Public WithEvents M_RPT_JC As New ToolStripMenuItem("Job")
     Public WithEvents M_RPT_PY As New ToolStripMenuItem("Payment Voucher")
@@ -46,6 +49,7 @@ Public Class FRM_MAIN
         MAIN.Items.Add(New ToolStripMenuItem("Master Tables", Nothing, M_MT_ITE, M_MT_UOM, M_MT_POS, M_MT_PRI_COD, M_MT_PMT_METH, M_MT_LOC, M_MT_PMT_TERM, M_MT_OPT, M_MT_PREFIX))
         MAIN.Items.Add(New ToolStripMenuItem("School", Nothing, M_SCH_CLASS, M_SCH_GRADE, M_SCH_PROG_TYPE, M_SCH_SESSION, M_SCH_TERM, M_SCH_TERM_TYPE, M_SCH_ITE_PRI))
         MAIN.Items.Add(New ToolStripMenuItem("Job Cards", Nothing, M_JC_JOB, M_JC_JOB_TEM))
+        MAIN.Items.Add(New ToolStripMenuItem("Purchases", Nothing, M_AP_IN, M_AP_PR, M_AP_RF))
         MAIN.Items.Add(New ToolStripMenuItem("Reports", Nothing, M_RPT_CS, M_RPT_JC, M_RPT_PY, M_RPT_SM,
                                              New ToolStripMenuItem("New Print Template", Nothing, M_TPL_CS, M_TPL_JC, M_TPL_PY, M_TPL_SM)))
         MAIN.Items.Add(New ToolStripMenuItem("System", Nothing, M_ROLE_NEW, M_ROLE_EDIT, M_ROLE_COPY))
@@ -87,6 +91,10 @@ Public Class FRM_MAIN
 
     Private Sub M_JC_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_JC_JOB.Click, M_JC_JOB_TEM.Click
         ShowChild(If(sender Is M_JC_JOB, New Lib5.JC_JOB, CType(New Lib5.JC_JOB_TEM, Form)))
+    End Sub
+
+    Private Sub M_AP_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_AP_IN.Click, M_AP_PR.Click, M_AP_RF.Click
+        ShowChild(If(sender Is M_AP_IN, New Lib1.AP_IN, If(sender Is M_AP_PR, CType(New Lib1.AP_PR, Form), New Lib1.AP_RF)))
     End Sub
 
     Private Sub M_POS_CUR_NOTE_Click(ByVal sender As Object, ByVal e As EventArgs) Handles M_POS_CUR_NOTE.Click

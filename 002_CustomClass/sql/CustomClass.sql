@@ -198,8 +198,12 @@ INSERT INTO dorvolio_sys_prefix_custom VALUES ('DEFAULT', 'Invoice', 'INV', 5, 1
 -- Documents, as far as the prefix check reads them: a prefix is in use while an open document has it.
 CREATE TABLE dorvolio_ar_in (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20), var_cusid VARCHAR(50),
   dat_date DATE, var_ref VARCHAR(100), var_desc VARCHAR(2000), var_cur VARCHAR(10), dou_rate DOUBLE NOT NULL DEFAULT 1, dou_net DOUBLE NOT NULL DEFAULT 0);
+-- Purchase / receive inventory documents (Lib1 AP_IN) besides.
 CREATE TABLE dorvolio_ap_in (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix VARCHAR(50), var_status VARCHAR(20), var_venid VARCHAR(50),
-  dat_date DATE, var_ref VARCHAR(100), var_desc VARCHAR(2000), var_cur VARCHAR(10), dou_rate DOUBLE NOT NULL DEFAULT 1, dou_net DOUBLE NOT NULL DEFAULT 0);
+  dat_date DATE, var_ref VARCHAR(100), var_desc VARCHAR(2000), var_cur VARCHAR(10), dou_rate DOUBLE NOT NULL DEFAULT 1, dou_net DOUBLE NOT NULL DEFAULT 0,
+  var_type VARCHAR(50), var_termid VARCHAR(50), dat_due DATE, var_claid VARCHAR(50), var_carid VARCHAR(50), dou_sub DOUBLE NOT NULL DEFAULT 0,
+  dou_vat DOUBLE NOT NULL DEFAULT 0, dou_wht DOUBLE NOT NULL DEFAULT 0, tin_paid TINYINT(1) NOT NULL DEFAULT 0, tin_inactive TINYINT(1) NOT NULL DEFAULT 0,
+  var_create VARCHAR(50), dat_create DATETIME, var_modify VARCHAR(50), dat_modify DATETIME);
 
 -- Payments (var_venid for AP, var_cusid for AR), their lines and what each line applies
 -- (APP_DOC: tin_paid 2 return, 3 debit/credit note, 4 prepayment applied to invoices).

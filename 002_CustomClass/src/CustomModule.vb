@@ -32,8 +32,8 @@ Public Module CustomModule
 
     ''' <summary>Kind of message, under each form's spelling; CON asks Yes or No.</summary>
     Public Enum MSG_TYPE
-        [Error] = 0
-        Info = 1
+        [ERROR] = 0
+        INFO = 1
         Warning = 3
         CON = 4
         ERR = [Error]
@@ -104,7 +104,7 @@ Public Module CustomModule
         NIS1 = NotFind
         Not_Found = NotFind
         Customize = Message
-        Custom = Message
+        CUSTOM = Message
         SAVE_SUCCESS = SAVED
         Successfully_Saved = SAVED
         UPDATE_SUCCESS = UPDATED
@@ -179,6 +179,9 @@ Public Module CustomModule
         K0012 = NotFind
         NO_RECORD = NotFind
         Field = INFORMATION_REQUIRED
+        GRID_FOUND_NO = NotFind
+        Datanot = NoData
+        ColEmpty = 18
         Combo = Pls_Select
         WARNNING_DATAGRID = NotFind
         Record_Not_Found = NotFind
@@ -205,12 +208,17 @@ Public Module CustomModule
         SYS_TERM_TYPE = Frm
         MT = Frm
         FORM = Frm
+        AP = Frm
         ' JC_JOB also names the job form's slot of ARR_INDEX.
         JC_JOB = OFFSET.JC_JOB
     End Enum
 
     ''' <summary>Slots of ARR_INDEX: the record each navigating form shows.</summary>
     Public Enum OFFSET
+        RANK_END = 7
+        AP_RET = 8
+        AP_DN = 9
+        AP_PY = 10
         MT_ITE = 20
         JC_JOB = 39
         JC_JOB_TEM = 43
@@ -227,6 +235,7 @@ Public Module CustomModule
         Save = 5
         IMPORT = 8
         Print = 4
+        Post = 7
         EXPORT = 9
         W = ADD
         AddP = ADD
@@ -304,6 +313,7 @@ Public Module CustomModule
         {MSG_KEY.Exception, "{0}"},
         {MSG_KEY.INFORMATION_REQUIRED, "Please fill in the required information."},
         {MSG_KEY.Not_Entered, "Please enter the {0}."},
+        {MSG_KEY.ColEmpty, "Please fill in the account and the vendor of each amount."},
         {MSG_KEY.SAVED, "The {0}: '{1}' is saved successfully."},
         {MSG_KEY.UPDATED, "The {0}: '{1}' is updated successfully."},
         {MSG_KEY.ERROR, "Error: {0}"},
@@ -837,6 +847,30 @@ Public Module CustomModule
             Thumb.Save(Path)
         End Using
     End Sub
+
+    ''' <summary>Value as a number as it is, not rounded.</summary>
+    Public Function ToDoubleNoRound(ByVal Value As Object) As Double
+        Return ToDouble(Value)
+    End Function
+
+    ''' <summary>The due date of a document dated [Date] under payment term Term (its net due days).</summary>
+    Public Function SysDueDate(ByVal Term As String, ByVal [Date] As DateTime) As DateTime
+        Dim Dt = GetTable("dorvolio_mt_pmt_term", "int_daydue", Nothing, {"var_id", "=", Term})
+        Return [Date].AddDays(If(Dt.Rows.Count = 0, 0, ToDouble(Dt.Rows(0)(0), 0)))
+    End Function
+
+    ''' <summary>True (after a message) when the current user's role hides costs (other right HIDE_COST).</summary>
+    Public Function MyPermissionHideCost() As Boolean
+        Dim Dt = GetTable("dorvolio_sys_user T1 INNER JOIN dorvolio_user_per_oth T2 ON T2.int_id = T1.int_roleid", "T2.tin_per", Nothing, {"T1.var_id", "=", UID, "AND", "T2.var_othid", "=", "HIDE_COST"})
+        If Dt.Rows.Count = 0 OrElse Not ToBoolean(Dt.Rows(0)(0)) Then Return False
+        MsgBox("You have no permission to see the cost.", MsgBoxStyle.Exclamation, AppMsg)
+        Return True
+    End Function
+
+    ''' <summary>The form of the main window named Name (Tag Key) that is open, or Nothing.</summary>
+    Public Function GetChild(ByVal Name As String, ByVal Key As String) As Form
+        Return F.MdiChildren.FirstOrDefault(Function(c) c.Name = Name AndAlso NullOK(c.Tag) = Key)
+    End Function
 
     ''' <summary>The day of Value, for a DATE column.</summary>
     Public Function ToDateTime(ByVal Value As Date) As DateTime

@@ -10,6 +10,10 @@ BEGIN
     SELECT var_id, var_name, var_type, var_groupid, var_uomid, var_barcode, var_code, var_mainid, var_prefix, var_img,
       tin_no_disc, tin_vat, tin_sct, tin_svc, tin_inactive, tin_sch_item
     FROM dorvolio_mt_ite ORDER BY var_id;
+  ELSEIF P1 = 'DORVOLIO_IN_P_RECEIVE_INVEN_HEADER' THEN
+    SELECT var_id, var_prefix, var_status, var_venid, dat_date, var_ref, var_desc, var_cur, dou_rate, dou_net, var_type, var_termid, dat_due,
+      var_claid, var_carid, dou_sub, dou_vat, dou_wht, tin_paid, tin_inactive, var_modify, dat_modify
+    FROM dorvolio_ap_in ORDER BY var_id;
   ELSEIF P1 = 'MT_POS' THEN
     SELECT var_id AS `Position Code`, var_name AS `Position Name`, var_addr AS `Position Name (S.L)`, var_desc AS `Remark`, tin_inactive AS `Inactive`
     FROM dorvolio_mt_pos ORDER BY var_id;
