@@ -6,7 +6,7 @@ Public Class JcTests
     ''' Clicks Item: messages are answered Answer (else OK) and recorded, a list picks the row of
     ''' Code, and Work gets the first other dialog.
     ''' </summary>
-    Private Shared Function Use(ByVal Item As ToolStripItem, Optional ByVal Code As String = Nothing, Optional ByVal Work As Action(Of Form) = Nothing, Optional ByVal Answer As String = "OK") As List(Of String)
+    Private Shared Function Use(ByVal Item As Object, Optional ByVal Code As String = Nothing, Optional ByVal Work As Action(Of Form) = Nothing, Optional ByVal Answer As String = "OK") As List(Of String)
         Dim Messages As New List(Of String), Done As Boolean
         Dim Timer = Answering(Sub(W)
                                   Dim Pick = TryCast(W, CustomClass.DIALOG)
@@ -20,7 +20,7 @@ Public Class JcTests
                                       Done = True : Work(W)
                                   End If
                               End Sub)
-        Item.PerformClick()
+        If TypeOf Item Is Button Then DirectCast(Item, Button).PerformClick() Else DirectCast(Item, ToolStripItem).PerformClick()
         Timer.Stop()
         Return Messages
     End Function
@@ -106,6 +106,12 @@ Public Class JcTests
                    Dim Printed As Rep1.RPT_JC_JOB = Nothing
                    Use(Form.M_PRINT, Work:=Sub(W) If True Then Printed = DirectCast(W, Rep1.RPT_JC_JOB_TEM) : W.Close())
                    Assert.Equal({"JT1", "JC-JOB-TEM"}, Printed.Param.Cast(Of String).ToArray)
+
+                   Dim File = IO.Path.Combine(IO.Path.GetTempPath, "plan.txt")
+                   IO.File.WriteAllText(File, "plan")
+                   Attach(Form.M_ATTACH, File)
+                   Assert.True(IO.File.Exists(IO.Path.Combine(CustomClass.CustomModule.AttachFolder, "JC_JOB_TEM", "JT1", "plan.txt")))
+                   Assert.EndsWith("(1)", Form.M_ATTACH.Text)
                End Sub)
     End Sub
 
@@ -126,7 +132,8 @@ Public Class JcTests
                    Assert.Equal({"Desk", "Fee", "Note"}, Rows("SELECT var_desc FROM dorvolio_jc_job_2 WHERE var_jobid = 'JOB00001' ORDER BY int_line"))
 
                    Form.M_NEW.PerformClick()
-                   Form.B_F.PerformClick()
+                   Form.T_ID.Text = "JOB"
+                   Use(Form.B_ID, "JOB00001")
                    Assert.Equal({"JOB00001", "C1", "Acme", "Office", "Open", "125.00", "0.00"}, {Form.T_ID.Text, Form.T_CUS.Text, Form.T_CUS_NAME.Text, Form.T_NAME.Text, Form.L_STATUS.Text, Form.L_BUDGET_TOTAL.Text, Form.L_ACTUAL_TOTAL.Text})
                    Assert.Equal(2, Form.DGV.RowCount - 1)
                    Dim History As Integer = -1
