@@ -141,6 +141,12 @@ Public Class JcTests
                    Raise(Form.L_BUDGET_TOTAL, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Form.L_BUDGET_TOTAL.Links(0)))
                    Timer.Stop()
                    Assert.Equal(3, History)
+                   Use(Form.M_JPL, Work:=Sub(W)
+                                             Dim Lines = DirectCast(W, JC_JPL_TEM)
+                                             Lines.DGV.Rows.Add("Build", "Account", "Permit", 7, 9)
+                                             Lines.B_SAVE.PerformClick()
+                                         End Sub)
+                   Assert.Equal({"27.00", "132.00"}, {Form.L_BUDGET_ACC.Text, Form.L_BUDGET_TOTAL.Text})
                    Dim Printed As Rep1.RPT_JC_JOB = Nothing
                    Use(Form.M_PRINT, Work:=Sub(W) If True Then Printed = DirectCast(W, Rep1.RPT_JC_JOB) : W.Close())
                    Assert.Equal({"JOB00001", "JC-JOB"}, Printed.Param.Cast(Of String).ToArray)
