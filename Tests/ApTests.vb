@@ -135,4 +135,27 @@ Public Class ApTests
                    Next
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub APurchaseTakesTheLinesOfARequestAndACostingOrGLDocumentStartsFromTheMenu()
+        Ui.Run(Sub()
+                   Seed()
+                   Query("INSERT INTO dorvolio_ap_pr (var_id, var_type) VALUES ('PR1', 'Purchase Inventory');
+                          INSERT INTO dorvolio_ap_pr_det (var_id, int_line, var_type, var_venid, var_itemid, var_locid, var_uomid, dou_orderqty, dou_price) VALUES
+                            ('PR1', 1, 'ITE', 'V1', 'IT1', 'L1', 'PCS', 4, 5), ('PR1', 2, 'ITE', 'V2', 'IT1', 'L1', 'PCS', 9, 9), ('PR1', 3, 'TXV', 'V1', 'IT1', 'L1', 'PCS', 0, 0)")
+                   Dim Form = DirectCast(MtListTests.Open("M_AP_IN"), AP_IN)
+                   Form.M_T1.PerformClick()
+                   Form.T_VEN.Text = "V1"
+                   Use(Form.M_GEN)
+                   Assert.Equal({"IT1 Paper L1 PCS 20"}, Form.DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) String.Join(" ", {"Item ID", "Description", "Location", "UOM", "After Disc"}.Select(Function(c) CStr(r.Cells(c).Value)))))
+                   Assert.Equal("2.00", Form.T_VAT.T_1.Text)
+                   Form.M_T3.PerformClick()
+                   Assert.Equal({"Apply to GL Account", "Account"}, {Form.C_TYPE.Text, Form.DGV.Columns(1).Name})
+                   Form.M_T1.PerformClick()
+                   Form.T_VEN.Text = "V1" : Form.T_TERM.Text = "N30"
+                   Use(Form.M_SAVE)
+                   Form.M_ADD_COST.PerformClick()
+                   Assert.Equal({"***NEW***", "Additional Costing", "V1", "N30"}, {Form.T_ID.Text, Form.C_TYPE.Text, Form.T_VEN.Text, Form.T_TERM.Text})
+               End Sub)
+    End Sub
 End Class
