@@ -2,9 +2,6 @@ Imports Lib1
 
 ''' <summary>Purchase documents, opened from the main window's Purchases menu.</summary>
 Public Class ApTests
-    Private Shared Function Rows(ByVal Sql As String) As String()
-        Return Query(Sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)).ToArray
-    End Function
 
     ''' <summary>Vendors V1 (term N30, USD) and V2 (inactive), class C1, carrier K1, employee E1, item IT1 in PCS at L1.</summary>
     Private Shared Sub Seed()
@@ -18,23 +15,6 @@ Public Class ApTests
                INSERT INTO dorvolio_mt_emp (var_id, var_name) VALUES ('E1', 'Dara'); INSERT INTO dorvolio_mt_loc (var_id, var_name) VALUES ('L1', 'Store');
                INSERT INTO dorvolio_mt_ite (var_id, var_name) VALUES ('IT1', 'Paper'); INSERT INTO dorvolio_mt_ite_uom (var_id, var_uomid) VALUES ('IT1', 'PCS')")
     End Sub
-
-    ''' <summary>Clicks Item: messages are answered Answer (else OK) and recorded, a list picks its first row.</summary>
-    Private Shared Function Use(ByVal Item As Object, Optional ByVal Answer As String = "OK") As List(Of String)
-        Dim Messages As New List(Of String)
-        Dim Timer = Answering(Sub(W)
-                                  Dim Pick = TryCast(W, CustomClass.DIALOG)
-                                  If MessageText(W) IsNot Nothing Then
-                                      Messages.Add(MessageText(W))
-                                      Click(W, If(W.Controls.OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = Answer), Answer, "OK"))
-                                  ElseIf Pick IsNot Nothing AndAlso Pick.dgv.RowCount > 0 Then
-                                      Pick.B_OK.PerformClick()
-                                  End If
-                              End Sub)
-        If TypeOf Item Is ToolStripItem Then DirectCast(Item, ToolStripItem).PerformClick() Else DirectCast(Item, Button).PerformClick()
-        Timer.Stop()
-        Return Messages
-    End Function
 
     <Fact>
     Public Sub APurchaseIsEnteredWithItsTaxesSavedNavigatedCopiedPostedPaidAndDeleted()
@@ -73,7 +53,7 @@ Public Class ApTests
                    Assert.Equal({"PI00001 Paid True", "PI00002 Open False"}, Rows("SELECT var_id, var_status, tin_paid FROM dorvolio_ap_in ORDER BY var_id"))
 
                    Form.B_L.PerformClick()
-                   Assert.Equal({"Do you want to delete the document: 'PI00002'?", "The document: 'PI00002' is deleted successfully."}, Use(Form.M_DELETE, "Yes"))
+                   Assert.Equal({"Do you want to delete the document: 'PI00002'?", "The document: 'PI00002' is deleted successfully."}, Use(Form.M_DELETE, Answer:="Yes"))
                    Assert.Equal({"PI00001"}, Rows("SELECT DISTINCT var_id FROM dorvolio_ap_in UNION SELECT DISTINCT var_id FROM dorvolio_ap_in_det"))
                End Sub)
     End Sub

@@ -2,32 +2,6 @@ Imports Lib5
 
 ''' <summary>Job templates and jobs, opened from the main window's Job Cards menu.</summary>
 Public Class JcTests
-    ''' <summary>
-    ''' Clicks Item: messages are answered Answer (else OK) and recorded, a list picks the row of
-    ''' Code, and Work gets the first other dialog.
-    ''' </summary>
-    Private Shared Function Use(ByVal Item As Object, Optional ByVal Code As String = Nothing, Optional ByVal Work As Action(Of Form) = Nothing, Optional ByVal Answer As String = "OK") As List(Of String)
-        Dim Messages As New List(Of String), Done As Boolean
-        Dim Timer = Answering(Sub(W)
-                                  Dim Pick = TryCast(W, CustomClass.DIALOG)
-                                  If MessageText(W) IsNot Nothing Then
-                                      Messages.Add(MessageText(W))
-                                      Click(W, If(W.Controls.OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = Answer), Answer, "OK"))
-                                  ElseIf Pick IsNot Nothing Then
-                                      Dim Row = Pick.dgv.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) CStr(r.Cells(0).Value) = Code)
-                                      If Row IsNot Nothing Then Row.Selected = True : Pick.B_OK.PerformClick()
-                                  ElseIf W.Modal AndAlso Not Done AndAlso Work IsNot Nothing Then
-                                      Done = True : Work(W)
-                                  End If
-                              End Sub)
-        If TypeOf Item Is Button Then DirectCast(Item, Button).PerformClick() Else DirectCast(Item, ToolStripItem).PerformClick()
-        Timer.Stop()
-        Return Messages
-    End Function
-
-    Private Shared Function Rows(ByVal Sql As String) As String()
-        Return Query(Sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)).ToArray
-    End Function
 
     Private Shared Sub Enter(ByVal Box As TextBox, ByVal Text As String)
         Box.Text = Text

@@ -2,9 +2,6 @@ Imports MT
 
 ''' <summary>The item master (Master Tables, Item): an item with its variants, opened from the main window's menu.</summary>
 Public Class MtIteTests
-    Private Shared Function Rows(ByVal Sql As String) As String()
-        Return Query(Sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)).ToArray
-    End Function
 
     Private Shared Function Open() As MT_ITE_MAIN
         Query("DELETE FROM sm_ite; DELETE FROM sm_ite_det; DELETE FROM sm_ite_attr; DELETE FROM sm_ite_spec; DELETE FROM sm_ite_thumb; DELETE FROM dorvolio_mt_ite;
@@ -22,31 +19,6 @@ Public Class MtIteTests
 
     Private Shared Function Combo(ByVal Form As Form, ByVal Parent As String, ByVal Name As String) As ComboBox
         Return Form.Controls.Find(Parent, True)(0).Controls.Find(Name, True).OfType(Of ComboBox).Single
-    End Function
-
-    ''' <summary>Clicks Item: messages are answered OK and recorded, a box asking for a value gets Answer, a file dialog File, a list picks Code.</summary>
-    Private Shared Function Use(ByVal Item As Object, Optional ByVal Answer As String = Nothing, Optional ByVal File As String = Nothing, Optional ByVal Code As String = Nothing) As List(Of String)
-        Dim Messages As New List(Of String)
-        Dim Timer = Answering(Sub(W)
-                                  Dim Pick = TryCast(W, CustomClass.DIALOG)
-                                  If MessageText(W) IsNot Nothing Then
-                                      Messages.Add(MessageText(W)) : Click(W, If(W.Controls.OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Yes"), "Yes", "OK"))
-                                  ElseIf Pick IsNot Nothing Then
-                                      Dim Row = Pick.dgv.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) CStr(r.Cells(0).Value) = Code)
-                                      If Row IsNot Nothing Then Row.Selected = True : Pick.B_OK.PerformClick()
-                                  ElseIf Not ChooseFile(W, File) AndAlso W.Modal AndAlso W.Controls.OfType(Of TextBox).Any Then
-                                      W.Controls.OfType(Of TextBox).First.Text = Answer : Click(W, "OK")
-                                  End If
-                              End Sub)
-        If TypeOf Item Is ToolStripItem Then
-            DirectCast(Item, ToolStripItem).PerformClick()
-        ElseIf TypeOf Item Is TextBox Then
-            Raise(Item, "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
-        Else
-            DirectCast(Item, Button).PerformClick()
-        End If
-        Timer.Stop()
-        Return Messages
     End Function
 
     ''' <summary>A new item Shirt (group G1, unit PCS, Clothing / Shirts) with the variants Red and Blue in size S.</summary>
@@ -69,7 +41,7 @@ Public Class MtIteTests
                    Assert.Equal({"Red , S", "Blue , S"}, Form.DGV1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(2).Value)))
                    Form.DGV1.Rows(0).Cells(0).Value = True
                    Form.CTMS_TURN_ON.PerformClick() : Form.CTMS_SET.PerformClick()
-                   Use(Form.CTMS_PRICE, "12.5")
+                   Use(Form.CTMS_PRICE, Text:="12.5")
                    Form.DGV2.Rows.Add("Material", "Cotton") : Form.DGV3.Rows.Add("Box", "10")
 
                    Dim Picture = IO.Path.Combine(IO.Path.GetTempPath, "shirt.png")
@@ -134,7 +106,7 @@ Public Class MtIteTests
                    Assert.Equal({"The item: 'ITE00001' is updated successfully."}, Use(Form.M_SAVE))
                    Assert.Equal({"ITE00001-001"}, Rows("SELECT var_id FROM dorvolio_mt_ite WHERE var_mainid = 'ITE00001'"))
 
-                   Assert.Equal({"Do you want to delete the item: 'ITE00001'?", "The item: 'ITE00001' is deleted successfully."}, Use(Form.M_DELETE))
+                   Assert.Equal({"Do you want to delete the item: 'ITE00001'?", "The item: 'ITE00001' is deleted successfully."}, Use(Form.M_DELETE, Answer:="Yes"))
                    Assert.Empty(Rows("SELECT var_id FROM sm_ite WHERE var_id = 'ITE00001' UNION ALL SELECT var_id FROM dorvolio_mt_ite WHERE var_mainid = 'ITE00001'
                                       UNION ALL SELECT var_mainid FROM sm_ite_attr WHERE var_mainid = 'ITE00001'"))
                    Assert.Equal("ITE00002", Form.T_ID.Text)

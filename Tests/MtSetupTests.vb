@@ -9,10 +9,6 @@ Public Class MtSetupTests
         Return Main.MdiChildren.OfType(Of T).Last
     End Function
 
-    Private Shared Function Rows(ByVal Sql As String) As String()
-        Return Query(Sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)).ToArray
-    End Function
-
     <Fact>
     Public Sub AListFieldIsAddedWithItsValuesAndEditedInTheGrid()
         Ui.Run(Sub()

@@ -134,4 +134,43 @@ Public Module Ui
             Return Dt
         End Using
     End Function
+
+    ''' <summary>
+    ''' Clicks Item (a text box gets Enter) and works the windows it opens: messages get Answer (else
+    ''' OK) and are returned, a list picks the row of Code (the first row without one), file dialogs
+    ''' get File, Work gets the first other dialog, and a box asking for a value gets Text.
+    ''' </summary>
+    Public Function Use(ByVal Item As Object, Optional ByVal Code As String = Nothing, Optional ByVal Work As Action(Of Form) = Nothing, Optional ByVal Answer As String = "OK",
+                        Optional ByVal File As String = Nothing, Optional ByVal Text As String = Nothing) As List(Of String)
+        Dim Messages As New List(Of String), Done As Boolean
+        Dim Timer = Answering(Sub(W)
+                                  Dim Pick = TryCast(W, CustomClass.DIALOG)
+                                  If MessageText(W) IsNot Nothing Then
+                                      Messages.Add(MessageText(W))
+                                      Click(W, If(W.Controls.OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = Answer), Answer, "OK"))
+                                  ElseIf Pick IsNot Nothing Then
+                                      Dim Row = Pick.dgv.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) Code Is Nothing OrElse CStr(r.Cells(0).Value) = Code)
+                                      If Row IsNot Nothing Then Row.Selected = True : Pick.B_OK.PerformClick()
+                                  ElseIf ChooseFile(W, File) OrElse Not W.Modal Then
+                                  ElseIf Work IsNot Nothing AndAlso Not Done Then
+                                      Done = True : Work(W)
+                                  ElseIf Text IsNot Nothing AndAlso W.Controls.OfType(Of TextBox).Any Then
+                                      W.Controls.OfType(Of TextBox).First.Text = Text : Click(W, "OK")
+                                  End If
+                              End Sub)
+        If TypeOf Item Is ToolStripItem Then
+            DirectCast(Item, ToolStripItem).PerformClick()
+        ElseIf TypeOf Item Is TextBox Then
+            Raise(Item, "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
+        Else
+            DirectCast(Item, Button).PerformClick()
+        End If
+        Timer.Stop()
+        Return Messages
+    End Function
+
+    ''' <summary>The rows of an SQL query, each its values joined by spaces.</summary>
+    Public Function Rows(ByVal Sql As String) As String()
+        Return Query(Sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)).ToArray
+    End Function
 End Module

@@ -88,6 +88,13 @@ namespace Lib1
             M.MyAttachFile("AP_IN\\" + id, L_STATUS.Text, M_ATTACH);
         }
 
+        /// <summary>Shows document id: the next move from the place before it.</summary>
+        private void MyShow(string id)
+        {
+            M.ARR_INDEX[(int)M.OFFSET.RANK_END] = M.INDEX_NUM("dorvolio_ap_in", id);
+            B_N.PerformClick();
+        }
+
         public void Click_New()
         {
             MyEnable(true);
@@ -136,8 +143,7 @@ namespace Lib1
                 else
                     M.UpdateTable("dorvolio_ap_in", new object[] { "var_id", "=", id }, header.Concat(new object[] { "var_modify", M.UID, "dat_modify", DateTime.Now }).ToArray());
                 M.Loading_Message(M.MSG_TYPE.INFO, isNew ? M.MSG_KEY.SAVED : M.MSG_KEY.UPDATED, "document", id);
-                M.ARR_INDEX[(int)M.OFFSET.RANK_END] = M.INDEX_NUM("dorvolio_ap_in", id);
-                B_N.PerformClick();
+                MyShow(id);
             }
             catch (Exception ex)
             {
@@ -153,8 +159,7 @@ namespace Lib1
             M.DeleteTable("dorvolio_ap_in_det", "var_id", "=", id);
             M.DeleteTable("dorvolio_ap_in", "var_id", "=", id);
             M.Loading_Message(M.MSG_TYPE.INFO, M.MSG_KEY.DELETED, "document", id);
-            M.ARR_INDEX[(int)M.OFFSET.RANK_END] = M.INDEX_NUM("dorvolio_ap_in", id);
-            B_N.PerformClick();
+            MyShow(id);
         }
 
         public void Click_Preview()
@@ -171,8 +176,7 @@ namespace Lib1
             if (M.MyPermission(M.FrmRep.AP, right, "AP_IN")) return;
             M.UpdateTable("dorvolio_ap_in", new object[] { "var_id", "=", id }, "var_status", status, "tin_paid", status == "Paid" ? 1 : 0, "var_modify", M.UID, "dat_modify", DateTime.Now);
             M.Loading_Message(M.MSG_TYPE.INFO, M.MSG_KEY.UPDATED, "document", id);
-            M.ARR_INDEX[(int)M.OFFSET.RANK_END] = M.INDEX_NUM("dorvolio_ap_in", id);
-            B_N.PerformClick();
+            MyShow(id);
         }
 
         public void Click_Paid(string id) => SetStatus(id, "Paid", M.Permission.EDIT);
@@ -195,8 +199,7 @@ namespace Lib1
             var F = new DIALOG { Pro_ProcedureName = "DORVOLIO_PRO_DIALOG_AP_IN" };
             F.Pro_Param.Add("");
             if (F.ShowDialog() != DialogResult.OK) return;
-            M.ARR_INDEX[(int)M.OFFSET.RANK_END] = M.INDEX_NUM("dorvolio_ap_in", M.NullOK(F.dgv.SelectedRows[0].Cells[0].Value));
-            B_N.PerformClick();
+            MyShow(M.NullOK(F.dgv.SelectedRows[0].Cells[0].Value));
             Click_Copy_To();
             if (M.NullOK(tag) != "") { T_ID.Text = id; M_SAVE.Tag = tag; L_STATUS.Text = status; }
         }
@@ -247,35 +250,35 @@ namespace Lib1
             P_DEC_AMT_FOR = dec.Rows.Count > 0 ? M.ToDouble(dec.Rows[0]["int_amt"]) : 2;
         }
 
-        /// <summary>Asks a code and a name, and adds them to Table: the code, or Nothing when none was given.</summary>
-        private static string AddNew(string noun, string table, params object[] more)
+        /// <summary>Asks a code and a name, and adds them to Table: the code and the name, or null when no new code was given.</summary>
+        private static string[] AddNew(string noun, string table, params object[] more)
         {
             string id = Interaction.InputBox(noun + " ID", M.AppMsg).Trim();
             if (id == "" || M.Exist(table, "var_id", new object[] { "var_id", "=", id }, new[] { noun, id }, true)) return null;
             string name = Interaction.InputBox(noun + " Name", M.AppMsg).Trim();
             M.InsertTable(table, new object[] { "var_id", id, "var_name", name }.Concat(more).ToArray());
-            return id;
+            return new[] { id, name };
         }
 
         public void MyAddNewVendor()
         {
-            string id = AddNew("Vendor", "dorvolio_mt_ven", "var_cur", Config("FUN_CUR"));
-            if (id == null) return;
-            T_VEN.Text = id; T_VEN_NAME.Text = M.NullOK(M.GetTable("dorvolio_mt_ven", "var_name", null, new object[] { "var_id", "=", id }).Rows[0][0]);
+            string[] added = AddNew("Vendor", "dorvolio_mt_ven", "var_cur", Config("FUN_CUR"));
+            if (added == null) return;
+            T_VEN.Text = added[0]; T_VEN_NAME.Text = added[1];
         }
 
         public void MyAddNewTerm()
         {
-            string id = AddNew("Payment Term", "dorvolio_mt_pmt_term");
-            if (id == null) return;
-            T_TERM.Text = id; D_DUE.Value = M.SysDueDate(id, D_DATE.Value.Date);
+            string[] added = AddNew("Payment Term", "dorvolio_mt_pmt_term");
+            if (added == null) return;
+            T_TERM.Text = added[0]; D_DUE.Value = M.SysDueDate(added[0], D_DATE.Value.Date);
         }
 
         public void MyAddNewClass(object sender)
         {
-            string id = AddNew("Class", "dorvolio_mt_cla");
-            if (id == null) return;
-            T_CLA.Text = id; T_CLA_NAME.Text = M.NullOK(M.GetTable("dorvolio_mt_cla", "var_name", null, new object[] { "var_id", "=", id }).Rows[0][0]);
+            string[] added = AddNew("Class", "dorvolio_mt_cla");
+            if (added == null) return;
+            T_CLA.Text = added[0]; T_CLA_NAME.Text = added[1];
         }
 
         public void Temp_Form_Closing(object sender, FormClosingEventArgs e)
@@ -309,8 +312,7 @@ namespace Lib1
             switch (CTRL)
             {
                 case CTRL_KEYPRESS.T_ID:
-                    M.ARR_INDEX[(int)M.OFFSET.RANK_END] = M.INDEX_NUM("dorvolio_ap_in", M.NullOK(R.Cells[0].Value));
-                    B_N.PerformClick();
+                    MyShow(M.NullOK(R.Cells[0].Value));
                     break;
                 case CTRL_KEYPRESS.T_VEN:
                     T_VEN.Text = M.NullOK(R.Cells[0].Value); T_VEN_NAME.Text = M.NullOK(R.Cells[1].Value); T_TERM.Text = M.NullOK(R.Cells["Payment Term"].Value);

@@ -425,15 +425,7 @@ Partial Public Class MT_ITE_MAIN
             ' New variants take the numbers after the highest one in use.
             ITE.SeriesID = 1 + DGV1.Rows.Cast(Of DataGridViewRow).Select(AddressOf Get_Item_ID).Where(Function(v) v.StartsWith(ITE.Varname)).Select(Function(v) CInt(Val(v.Substring(ITE.Varname.Length)))).DefaultIfEmpty(0).Max
 
-            Dim Old = GetTable("dorvolio_mt_ite", "var_id", Nothing, {"var_mainid", "=", Id}).Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray
-            DeleteTable("dorvolio_mt_ite_uom", "var_id", "IN", Old)
-            DeleteTable("dorvolio_mt_ite_pri", "var_id", "IN", Old, "AND", "var_pricecode", "=", ITE.Varprice, "AND", "var_cur", "=", ITE.VarCurr)
-            For Each Table In {"sm_ite_det", "sm_ite_attr", "sm_ite_spec", "sm_ite_thumb", "dorvolio_mt_ite"}
-                DeleteTable(Table, "var_mainid", "=", Id)
-            Next
-            For Each Folder In {AttachFolder & "\MT_ITE", AttachFolder & "\MT_ITE\thumb"}
-                If DirectoryExists(Folder) Then IO.Directory.GetFiles(Folder).Where(AddressOf ITE.Is_Item_Image).ToList.ForEach(AddressOf Delete_Image)
-            Next
+            Delete_Variants(ITE, "AND", "var_pricecode", "=", ITE.Varprice, "AND", "var_cur", "=", ITE.VarCurr)
             Var_DataSet.Tables.Cast(Of DataTable).ToList.ForEach(Sub(t) t.Rows.Clear())
 
             DGV1.Rows.Cast(Of DataGridViewRow).Where(AddressOf Is_Not_New_Row).ToList.ForEach(AddressOf ITE.Add_New_Data)
@@ -467,21 +459,28 @@ Partial Public Class MT_ITE_MAIN
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Removes the variants of item ITE.COM_CODE (their units, the prices that also meet PriceCond,
+    ''' option values, lines and pictures) and the item's picture files.
+    ''' </summary>
+    Private Sub Delete_Variants(ByVal ITE As MT_ITE, ByVal ParamArray PriceCond() As Object)
+        Dim Old = GetTable("dorvolio_mt_ite", "var_id", Nothing, {"var_mainid", "=", ITE.COM_CODE}).Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray
+        DeleteTable("dorvolio_mt_ite_uom", "var_id", "IN", Old)
+        DeleteTable("dorvolio_mt_ite_pri", New Object() {"var_id", "IN", Old}.Concat(PriceCond).ToArray)
+        For Each Table In {"sm_ite_det", "sm_ite_attr", "sm_ite_spec", "sm_ite_thumb", "dorvolio_mt_ite"}
+            DeleteTable(Table, "var_mainid", "=", ITE.COM_CODE)
+        Next
+        For Each Folder In {AttachFolder & "\MT_ITE", AttachFolder & "\MT_ITE\thumb"}
+            If DirectoryExists(Folder) Then IO.Directory.GetFiles(Folder).Where(AddressOf ITE.Is_Item_Image).ToList.ForEach(AddressOf Delete_Image)
+        Next
+    End Sub
+
     Sub Sub_Delete()
         If MyPermission(FrmRep.Frm, Permission.DELETE, UCase(Me.Name)) Then Exit Sub
         Dim Id As String = T_ID.Text.Trim
         If Not Loading_Message(MSG_TYPE.CON, MSG_KEY.DELETE, "item", Id) Then Exit Sub
-        Dim ITE As New MT_ITE With {.COM_CODE = Id}
-        Dim Old = GetTable("dorvolio_mt_ite", "var_id", Nothing, {"var_mainid", "=", Id}).Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray
-        DeleteTable("dorvolio_mt_ite_uom", "var_id", "IN", Old)
-        DeleteTable("dorvolio_mt_ite_pri", "var_id", "IN", Old)
-        For Each Table In {"sm_ite_det", "sm_ite_attr", "sm_ite_spec", "sm_ite_thumb", "dorvolio_mt_ite"}
-            DeleteTable(Table, "var_mainid", "=", Id)
-        Next
+        Delete_Variants(New MT_ITE With {.COM_CODE = Id})
         DeleteTable("sm_ite", "var_id", "=", Id)
-        For Each Folder In {AttachFolder & "\MT_ITE", AttachFolder & "\MT_ITE\thumb"}
-            If DirectoryExists(Folder) Then IO.Directory.GetFiles(Folder).Where(AddressOf ITE.Is_Item_Image).ToList.ForEach(AddressOf Delete_Image)
-        Next
         MyLog(ModuleType.MT_ITE, ActionType.DEL, Id)
         Loading_Message(MSG_TYPE.Info, MSG_KEY.DELETED, "item", Id)
         ARR_INDEX(OFFSET.MT_ITE) = INDEX_NUM("sm_ite", Id) : B_N.PerformClick()
