@@ -6,7 +6,7 @@ Public Class MtIteTests
     Private Shared Function Open() As MT_ITE_MAIN
         Query("DELETE FROM sm_ite; DELETE FROM sm_ite_det; DELETE FROM sm_ite_attr; DELETE FROM sm_ite_spec; DELETE FROM sm_ite_thumb; DELETE FROM dorvolio_mt_ite;
                DELETE FROM dorvolio_mt_ite_uom; DELETE FROM dorvolio_mt_ite_pri; DELETE FROM dorvolio_mt_ite_gro; DELETE FROM dorvolio_mt_uom;
-               UPDATE dorvolio_sys_prefix_custom SET int_next = 1 WHERE var_type = 'MT-ITE';
+               UPDATE dorvolio_sys_prefix_custom SET int_next = 1, int_len = 5 WHERE var_type = 'MT-ITE';
                INSERT INTO dorvolio_mt_ite_gro (var_id, var_name) VALUES ('G1', 'Garments'); INSERT INTO dorvolio_mt_uom (var_id, var_name) VALUES ('PCS', 'Pieces')")
         Return DirectCast(MtListTests.Open("M_MT_ITE"), MT_ITE_MAIN)
     End Function
@@ -74,6 +74,12 @@ Public Class MtIteTests
                    Assert.Equal({"Cotton", "10"}, {CStr(Form.DGV2.Rows(0).Cells(1).Value), CStr(Form.DGV3.Rows(0).Cells(1).Value)})
                    Assert.Equal(1, Form.FLP.Controls.Count)
                    Assert.Equal({"1", "2"}, {CStr(Combo(Form, "Type", "1").SelectedValue), CStr(Combo(Form, "Type", "2").SelectedValue)})
+
+                   ' The next item, ITE0000, begins ITE00001's code: saving it leaves ITE00001's pictures.
+                   Query("UPDATE dorvolio_sys_prefix_custom SET int_next = 0, int_len = 4 WHERE var_type = 'MT-ITE'")
+                   FillShirt(Form)
+                   Assert.Equal({"The item: 'ITE0000' is saved successfully."}, Use(Form.M_SAVE))
+                   Assert.True(IO.File.Exists(IO.Path.Combine(CustomClass.CustomModule.AttachFolder, "MT_ITE", Thumb)))
                End Sub)
     End Sub
 

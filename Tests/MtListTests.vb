@@ -47,7 +47,15 @@ Public Class MtListTests
         Ui.Run(Sub()
                    Query("DELETE FROM " & Table)
                    Dim Form = Open(Item)
+                   ' Ticking any box marks the form changed; a save clears every box.
+                   Dim Boxes = Form.Controls.OfType(Of CheckBox).ToList
+                   For Each Box In Boxes
+                       Box.Focus() : Box.Checked = True
+                       Assert.Equal({"Do you want to save your changes?"}, Act(Menu(Form, "M_NEW"), "No"))
+                   Next
+                   Boxes.ForEach(Sub(b) b.Checked = True)
                    Assert.Equal({"The " & Noun & ": 'A1' is saved successfully."}, Add(Form, "A1", "Alpha"))
+                   Assert.All(Boxes, Sub(b) Assert.False(b.Checked))
                    Add(Form, "B1", "Beta")
                    Assert.Equal({"A1", "B1"}, Codes(Form))
                    Assert.Equal({"Please fill in the required information."}, Add(Form, "C1", ""))
@@ -70,6 +78,8 @@ Public Class MtListTests
                    Grid(Form).Rows(1).Cells(1).Value = "Bravo"
                    Assert.Equal({"The " & Noun & ": 'B1' is updated successfully."}, Act(Menu(Form, "M_SAVE")))
                    Assert.Equal("Bravo", Query("SELECT var_name FROM " & Table & " WHERE var_id = 'B1'").Rows(0)(0))
+                   Grid(Form).Rows(1).Cells(1).Value = "ALPHA"
+                   Assert.Contains(": 'alpha' is already existed.", Assert.Single(Act(Menu(Form, "M_SAVE"), "No")))
                    Grid(Form).CurrentCell = Grid(Form).Rows(0).Cells(1)
                    Act(Menu(Form, "M_DUP"))
                    Assert.Equal({"A1", "Alpha"}, {Ctl(Of TextBox)(Form, "T_ID").Text, Ctl(Of TextBox)(Form, "T_NAME").Text})
@@ -182,12 +192,15 @@ Public Class MtListTests
                    Assert.Equal("Leasing", Query("SELECT var_type FROM dorvolio_mt_pmt_term").Rows(0)(0))
 
                    DGV.CurrentCell = DGV.Rows(0).Cells(1)
+                   Dim Said As String = Nothing
                    Dim Timer = Answering(Sub(W)
                                              Dim Leasing = TryCast(W, MT.MT_PMT_TERM_SD)
                                              If Leasing Is Nothing OrElse Application.OpenForms.Count > 3 Then
-                                                 If MessageText(W) IsNot Nothing Then Click(W, "OK")
+                                                 If MessageText(W) IsNot Nothing Then Said = MessageText(W) : Click(W, "OK")
                                              ElseIf Leasing.DGV.RowCount = 1 Then
                                                  Leasing.DGV.Rows.Add(30, 50) : Leasing.DGV.Rows.Add(60, 50) : Leasing.B_SAVE.PerformClick()
+                                             ElseIf Leasing.DGV.RowCount = 3 Then
+                                                 Leasing.DGV.Rows.Add(90) : Leasing.B_SAVE.PerformClick()
                                              Else
                                                  Leasing.B_CLOSE.PerformClick()
                                              End If
@@ -195,6 +208,9 @@ Public Class MtListTests
                    Menu(Form, "M_PS").PerformClick()
                    Timer.Stop()
                    Assert.Equal({"1 30 50", "2 60 50"}, Query("SELECT CONCAT_WS(' ', int_line, int_daydue, dou_per) FROM dorvolio_mt_pmt_term_sd WHERE var_id = 'N30' ORDER BY int_line").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray)
+                   Assert.Equal("Please fill in the required information.", Said)
+                   Assert.Equal(2, Act(Menu(Form, "M_DELETE"), "Yes").Count)
+                   Assert.Empty(Rows("SELECT * FROM dorvolio_mt_pmt_term_sd"))
                End Sub)
     End Sub
 End Class

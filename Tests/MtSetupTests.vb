@@ -32,6 +32,15 @@ Public Class MtSetupTests
                    Timer.Stop()
                    Assert.Equal({"1 1 Red", "1 2 Blue"}, Rows("SELECT int_id, int_line, var_name FROM dorvolio_mt_of_list ORDER BY int_line"))
 
+                   ' Sort Order takes digits only, Description any text.
+                   Dim Typed = {"Sort Order", "Description"}.Select(Function(Column)
+                                                                       Form.DGV.CurrentCell = Form.DGV.Rows(0).Cells(Column) : Form.DGV.BeginEdit(True)
+                                                                       Dim Key As New KeyPressEventArgs("x"c)
+                                                                       Raise(Form.DGV.EditingControl, "OnKeyPress", Key)
+                                                                       Form.DGV.CancelEdit()
+                                                                       Return Key.Handled
+                                                                   End Function).ToArray
+                   Assert.Equal({True, False}, Typed)
                    Form.DGV.Rows(0).Cells("Description").Value = "Body colour"
                    Assert.Equal({"The Field Name: 'Colour' is updated successfully."}, Act(Form.M_SAVE))
                    Assert.Equal("Body colour", Query("SELECT var_desc FROM dorvolio_mt_of").Rows(0)(0))
@@ -41,7 +50,8 @@ Public Class MtSetupTests
     <Fact>
     Public Sub AFieldIsExportedImportedBackAndDeleted()
         Ui.Run(Sub()
-                   Query("DELETE FROM dorvolio_mt_of; INSERT INTO dorvolio_mt_of (int_id, var_name, var_type) VALUES (1, 'Colour', 'LIST'), (2, 'Size', 'TEXT')")
+                   Query("DELETE FROM dorvolio_mt_of; INSERT INTO dorvolio_mt_of (int_id, var_name, var_type) VALUES (1, 'Colour', 'LIST'), (2, 'Size', 'LIST');
+                          DELETE FROM dorvolio_mt_of_list; INSERT INTO dorvolio_mt_of_list VALUES (1, 1, 'Red'), (2, 1, 'Small')")
                    Dim Form = Open(Of MT_OPT)(Function(m) m.M_MT_OPT)
                    Dim File = IO.Path.Combine(IO.Path.GetTempPath, Guid.NewGuid.ToString & ".xlsx")
                    Assert.Equal({"The export is completed."}, Act(Form.M_EXPORT, File:=File))
@@ -52,6 +62,7 @@ Public Class MtSetupTests
                    Form.DGV.CurrentCell = Form.DGV.Rows(1).Cells(1)
                    Assert.Equal({"Do you want to delete the Field Name: 'Size'?", "The Field Name: 'Size' is deleted successfully."}, Act(Form.M_DELETE, "Yes"))
                    Assert.Equal({"1 Colour", "3 Weight"}, Rows("SELECT int_id, var_name FROM dorvolio_mt_of ORDER BY int_id"))
+                   Assert.Equal({"1 Red"}, Rows("SELECT int_id, var_name FROM dorvolio_mt_of_list"))
                End Sub)
     End Sub
 
@@ -117,13 +128,15 @@ Public Class MtSetupTests
                                Editor.T_NAME.Text = "Clerk"
                                Assert.True(FormRow(Editor, "MT_UOM").Cells("Print").ReadOnly)
                                FormRow(Editor, "MT_UOM").Cells("Edit").Value = True
+                               Assert.False(FormRow(Editor, "MT_OPT").Cells("Edit").ReadOnly)
+                               FormRow(Editor, "MT_OPT").Cells("Edit").Value = True
                                Editor.TC.SelectedIndex = 1
                                Editor.K_ALL.Checked = True
                                Raise(Editor.K_ALL, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
                                Editor.TC.SelectedIndex = 2
                                Editor.DGV3.Rows(0).Cells(2).Value = True
                            End Sub))
-                       Assert.Equal({"2 MT_UOM 0 1 0"}, Rows("SELECT int_id, var_modid, tin_per1, tin_per2, tin_per3 FROM dorvolio_user_per_frm WHERE int_id = 2 AND tin_per2 = 1"))
+                       Assert.Equal({"2 MT_OPT 0 1 0", "2 MT_UOM 0 1 0"}, Rows("SELECT int_id, var_modid, tin_per1, tin_per2, tin_per3 FROM dorvolio_user_per_frm WHERE int_id = 2 AND tin_per2 = 1 ORDER BY var_modid"))
                        Assert.Equal({"4", "1"}, {CStr(Query("SELECT SUM(tin_per) FROM dorvolio_user_per_rep WHERE int_id = 2").Rows(0)(0)), CStr(Query("SELECT SUM(tin_per) FROM dorvolio_user_per_oth WHERE int_id = 2").Rows(0)(0))})
 
                        Assert.Equal({"The role: 'Clerk' is updated successfully."}, EditRole(Main, Main.M_ROLE_EDIT, "Clerk",
@@ -134,7 +147,7 @@ Public Class MtSetupTests
                            End Sub))
                        Assert.Equal({"Clerk Edits units"}, Rows("SELECT var_name, var_desc FROM dorvolio_sys_role WHERE int_id = 2"))
                        Assert.Equal({"The role: 'Clerk 2' is saved successfully."}, EditRole(Main, Main.M_ROLE_COPY, "Clerk", Sub(Editor) Editor.T_NAME.Text = "Clerk 2"))
-                       Assert.Equal({"MT_POS 1 0", "MT_UOM 0 1"}, Rows("SELECT var_modid, tin_per1, tin_per2 FROM dorvolio_user_per_frm WHERE int_id = 3 AND (tin_per1 = 1 OR tin_per2 = 1) ORDER BY var_modid"))
+                       Assert.Equal({"MT_OPT 0 1", "MT_POS 1 0", "MT_UOM 0 1"}, Rows("SELECT var_modid, tin_per1, tin_per2 FROM dorvolio_user_per_frm WHERE int_id = 3 AND (tin_per1 = 1 OR tin_per2 = 1) ORDER BY var_modid"))
 
                        Query("DELETE FROM dorvolio_mt_uom; INSERT INTO dorvolio_mt_uom VALUES ('KG', 'Kilogram', '', 0); UPDATE dorvolio_sys_user SET int_roleid = 2 WHERE var_id = 'ADMIN'")
                        Main.M_MT_UOM.PerformClick()
@@ -144,6 +157,11 @@ Public Class MtSetupTests
                        Units.T_ID.Text = "" : Units.DGV.Rows(0).Cells(1).Value = "Kilo"
                        Assert.Equal({"The unit of measure: 'KG' is updated successfully."}, Act(Units.M_SAVE))
                        Assert.Equal({"KG Kilo"}, Rows("SELECT var_id, var_name FROM dorvolio_mt_uom"))
+                       Query("DELETE FROM dorvolio_mt_of_list")
+                       Using Values As New MT_OPT_VAL(1)
+                           Values.Show() : Values.DGV.Rows.Add("Red")
+                           Assert.Equal({"The list values: '1' is saved successfully."}, Use(Values.B_SAVE))
+                       End Using
                    Finally
                        Query("UPDATE dorvolio_sys_user SET int_roleid = 1 WHERE var_id = 'ADMIN'")
                    End Try

@@ -116,7 +116,7 @@ INSERT INTO dorvolio_sys_module (var_modid, int_sort, var_group, var_name, tin_p
   ('MT_UOM', 10, 'Master Tables', 'Unit of Measure', 1, 1, 1, 1, 1), ('MT_POS', 11, 'Master Tables', 'Position', 1, 1, 1, 1, 1),
   ('MT_PRI_COD', 12, 'Master Tables', 'Price Code', 1, 1, 1, 1, 1), ('MT_PMT_METH', 13, 'Master Tables', 'Payment Method', 1, 1, 1, 1, 1),
   ('MT_LOC', 14, 'Master Tables', 'Location', 1, 1, 1, 1, 1), ('MT_PMT_TERM', 15, 'Master Tables', 'Payment Term', 1, 1, 1, 1, 1),
-  ('MT_OPT', 16, 'Master Tables', 'Optional Field', 1, 0, 1, 1, 1), ('MT_PREFIX', 17, 'Master Tables', 'Number Prefix', 0, 1, 0, 0, 0);
+  ('MT_OPT', 16, 'Master Tables', 'Optional Field', 1, 1, 1, 1, 1), ('MT_PREFIX', 17, 'Master Tables', 'Number Prefix', 0, 1, 0, 0, 0);
 INSERT INTO dorvolio_user_per_frm VALUES (1, 'MT_OPT', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1), (1, 'MT_PREFIX', 1, 1, 1, 1, 1, 1, 1, 1, 1, 1);
 -- A customer is added from the job's customer lookup (MT_CUS).
 INSERT INTO dorvolio_sys_module (var_modid, int_sort, var_group, var_name, tin_per1) VALUES ('MT_CUS', 18, 'Master Tables', 'Customer', 1);

@@ -184,9 +184,8 @@ Partial Public Class MT_ITE_MAIN
         End Sub
 
         Public Function Is_Item_Image(f As String) As Boolean
-            ' Matches anywhere in the name, so it finds every picture saved with this company's
-            ' prefix whatever the item code.
-            Return Path.GetFileNameWithoutExtension(f).Contains("MAIN_ITEM_" & COM_CODE)
+            ' The pictures of this item only: "MAIN_ITEM_<code>_<variant>" and "MAIN_ITEM_<code>_P<n>".
+            Return Path.GetFileNameWithoutExtension(f).StartsWith("MAIN_ITEM_" & COM_CODE & "_")
         End Function
 
         Public Sub Add_New_Data(R As DataGridViewRow)

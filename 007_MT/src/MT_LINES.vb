@@ -14,6 +14,8 @@ Public MustInherit Class MT_LINES
     Public WithEvents B_CLOSE As New Button With {.Text = "Close"}
     Protected Key As Object
     Protected Table, KeyColumn, FormName As String
+    ''' <summary>True when no cell of a line may be left blank.</summary>
+    Protected Required As Boolean
     Private ReadOnly Fields() As String
 
     Protected Sub New(ByVal Table As String, ByVal KeyColumn As String, ByVal FormName As String, ByVal Fields() As String, ByVal Headers() As String)
@@ -42,6 +44,8 @@ Public MustInherit Class MT_LINES
         If MyPermission(FrmRep.Frm, Permission.EDIT, FormName) Then Exit Sub
         DGV.EndEdit()
         Dim Rows = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList
+        Dim Blank = Rows.SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)).FirstOrDefault(Function(c) NullOK(c.Value).Trim = "")
+        If Required AndAlso Blank IsNot Nothing Then Call Loading_Message(MSG_TYPE.WAR, MSG_KEY.INFORMATION_REQUIRED) : DGV.CurrentCell = Blank : DGV.Focus() : Exit Sub
         DeleteTable(Table, {KeyColumn, "=", Key})
         For i As Integer = 0 To Rows.Count - 1
             Dim Pairs As New List(Of Object) From {KeyColumn, Key, "int_line", i + 1}

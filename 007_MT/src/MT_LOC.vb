@@ -92,11 +92,11 @@ Public Class MT_LOC
                         Exit Sub
                     Case MsgBoxResult.No
                         Edited = False
-                        Call ClearCtrl(New Control() {T_ID, T_NAME, T_ADDR, T_DESC, K_INA}, True)
+                        Call ClearCtrl(New Control() {T_ID, T_NAME, T_ADDR, T_DESC, K_INA, K_POS}, True)
                         Ls.Clear()
                 End Select
             Else
-                Call ClearCtrl(New Control() {T_ID, T_NAME, T_ADDR, T_DESC, K_INA}, True)
+                Call ClearCtrl(New Control() {T_ID, T_NAME, T_ADDR, T_DESC, K_INA, K_POS}, True)
                 Ls.Clear()
             End If
 
@@ -183,7 +183,7 @@ Public Class MT_LOC
                 End If
                 ' These lines are reached only when the save completed. Edited stays True after
                 ' any early exit, which FormClosing relies on.
-                Call ClearCtrl(New Control() {T_ID, T_NAME, T_ADDR, T_DESC, K_INA}, True)
+                Call ClearCtrl(New Control() {T_ID, T_NAME, T_ADDR, T_DESC, K_INA, K_POS}, True)
                 Ls.Clear()
                 Edited = False
             Catch ex As Exception
@@ -237,7 +237,7 @@ Public Class MT_LOC
                     Call Loading_Message(MSG_TYPE._Information_, MSG_KEY._K001, New String() {"location", ID})
 
                     DGV.SelectedRows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) DGV.Rows.Remove(r))
-                    Call ClearCtrl(New Control() {T_ID, T_NAME, T_ADDR, T_DESC, K_INA}, True)
+                    Call ClearCtrl(New Control() {T_ID, T_NAME, T_ADDR, T_DESC, K_INA, K_POS}, True)
                     Ls.Clear()
                     Edited = False
                 End If
@@ -325,7 +325,7 @@ Public Class MT_LOC
         If sender.Focused Then Edited = True
     End Sub
 
-    Sub K_INACTIVE_CheckedChanged(sender As Object, e As EventArgs) Handles K_INA.CheckedChanged
+    Sub K_INACTIVE_CheckedChanged(sender As Object, e As EventArgs) Handles K_INA.CheckedChanged, K_POS.CheckedChanged
         If sender.Focused Then Edited = True
     End Sub
 

@@ -32,7 +32,7 @@ Public Class MT_OPT
         GridHeader(DGV, {"Field ID", "Field Name", "Type", "Parent Type", "Description", "Sort Order", "Item", "Employee", "Customer", "Vendor", "Required", "Inactive"}, {10, 20, 10, 10, 10, 20, 10, 10, 10, 10, 10, 10}, {"Item", "Employee", "Customer", "Vendor", "Required", "Inactive"}, {ColumnType.CHECK, ColumnType.CHECK, ColumnType.CHECK, ColumnType.CHECK, ColumnType.CHECK, ColumnType.CHECK})
         GridCellReadOnly(True, DGV, "Field ID", "Type", "Parent Type")
         DGV.Columns("Field ID").Visible = False
-        DGV.IsNumberIntegerIndex = {4}
+        DGV.IsNumberIntegerIndex = {5}
         DGV.IsNumberIntegerFormatIndex = {"N0"}
         ' Da(0) is keyed on int_id and is the one used when grid edits are saved. The command
         ' builder needs that key to generate its UPDATE.
@@ -191,6 +191,7 @@ Public Class MT_OPT
                 If SysInUsed("MT_OPT", pk) = True Then Exit Sub
                 If Loading_Message(MSG_TYPE.Question, MSG_KEY.Delete, "Field Name", key) = True Then
                     DeleteTable("dorvolio_mt_of", "int_id", "=", pk)
+                    DeleteTable("dorvolio_mt_of_list", "int_id", "=", pk)
                     MyLog(ModuleType.MT_OPT, ActionType.Delete, pk)
                     Loading_Message(MSG_TYPE.Success, MSG_KEY.Successfully_Deleted, "Field Name", key)
                     ' The grid row is removed only after the database delete and the log entry.

@@ -112,7 +112,7 @@ Public Class MT_PMT_METH
                         ' duplicate group is reported, and the last cell in that group is focused.
                         Dim DuplicateProduct = (From Row In DGV.Rows.Cast(Of DataGridViewRow).AsEnumerable
                                                 Where Not Row.IsNewRow
-                                                Group Row By Name = New With {.ItemId = LCase(Row.Cells(1).Value)} Into NameGroup = Group
+                                                Group Row By Name = New With {Key .ItemId = LCase(Row.Cells(1).Value)} Into NameGroup = Group
                                                 Where NameGroup.Count > 1 And Name.ItemId <> "").FirstOrDefault
                         If Not IsNothing(DuplicateProduct) Then
                             If MsgBox("The payment method description: '" & DuplicateProduct.Name.ItemId & "' is already existed." & vbNewLine & "Do you want to continue to save this description?", vbQuestion + vbYesNo + vbDefaultButton2, AppMsg) = vbNo Then

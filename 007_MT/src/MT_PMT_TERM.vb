@@ -389,6 +389,7 @@ Public Class MT_PMT_TERM
                 ' Deletion runs only when the warning message returns True.
                 If Loading_Message(MSG_TYPE.WAR, MSG_KEY.DELE3, {"payment term", COD}) Then
                     DeleteTable("dorvolio_mt_pmt_term", "var_id", "=", COD)
+                    DeleteTable("dorvolio_mt_pmt_term_sd", "var_id", "=", COD)
                     MyLog(ModuleType.MT_PMT_TERM, ActionType.DEL, COD)
                     Loading_Message(MSG_TYPE.SUC, MSG_KEY.DELE1, {"payment term", COD})
                     DGV.SelectedRows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) DGV.Rows.Remove(r))

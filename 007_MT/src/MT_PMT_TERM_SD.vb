@@ -9,7 +9,7 @@ Public Class MT_PMT_TERM_SD
 
     Public Sub New()
         MyBase.New("dorvolio_mt_pmt_term_sd", "var_id", "MT_PMT_TERM", {"int_daydue", "dou_per"}, {"Due Days", "Payment %"})
-        Text = "Leasing"
+        Text = "Leasing" : Required = True
         DGV.IsNumberIntegerIndex = {0} : DGV.IsNumberIntegerFormatIndex = {"N0"}
         DGV.IsNumberDoubleIndex = {1} : DGV.IsNumberDoubleFormatIndex = {"N2"}
     End Sub
