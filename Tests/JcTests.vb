@@ -78,8 +78,11 @@ Public Class JcTests
                    Assert.Equal({"Desk 150", "Door 70"}, History)
 
                    Dim Printed As Rep1.RPT_JC_JOB = Nothing
-                   Use(Form.M_PRINT, Work:=Sub(W) If True Then Printed = DirectCast(W, Rep1.RPT_JC_JOB_TEM) : W.Close())
-                   Assert.Equal({"JT1", "JC-JOB-TEM"}, Printed.Param.Cast(Of String).ToArray)
+                   Use(Form.M_PRINT, Work:=Sub(W) If True Then Printed = DirectCast(W, Rep1.RPT_JC_JOB_TEM) : Printed.M_PRINT.PerformClick())
+                   Assert.Equal({"JT1", "JC-JOB-TEM", "Default"}, Printed.Param.Cast(Of String).Concat({Printed.C_PRO_PRINT.Text}).ToArray)
+                   Dim Viewer = Form.MdiParent.MdiChildren.OfType(Of Rep1.CrystalView).Single
+                   Assert.EndsWith("DORVOLIO_JC_JOB.RPT", Viewer.RepPath)
+                   Viewer.Close()
 
                    Dim File = IO.Path.Combine(IO.Path.GetTempPath, "plan.txt")
                    IO.File.WriteAllText(File, "plan")

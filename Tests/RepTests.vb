@@ -35,11 +35,21 @@ Public Class RepTests
     <InlineData("SM", "AR-SM", "dorvolio_ar_sm (var_id, var_cusid) VALUES ('D1', 'C1')", "DORVOLIO_AR_SM_IN_NAME_1.RPT")>
     Public Sub ATemplateIsSavedAndThePreviewGetsItsOptionsAndPutsBackSignatureEdits(ByVal Report As String, ByVal Modid As String, ByVal Document As String, ByVal File As String)
         Ui.Run(Sub()
-                   Query("DELETE FROM dorvolio_sys_pro_pri_2; DELETE FROM dorvolio_sys_sign WHERE int_line > 0; DELETE FROM dorvolio_mt_cus; DELETE FROM dorvolio_jc_job;
+                   Query("DELETE FROM dorvolio_sys_pro_pri_2 WHERE int_line > 0; DELETE FROM dorvolio_sys_sign WHERE int_line > 0; DELETE FROM dorvolio_mt_cus; DELETE FROM dorvolio_jc_job;
                           DELETE FROM dorvolio_ap_py; DELETE FROM dorvolio_ar_sm; INSERT INTO " & Document)
                    Dim Main As New DORVOLIO.FRM_MAIN
                    Main.Show()
                    Dim Item = Function(Kind As String) DirectCast(CallByName(Main, "M_" & Kind & "_" & Report, CallType.Get), ToolStripItem)
+                   ' The shipped default template: chosen, its options open to change, its preview with a report file.
+                   Options(Item("RPT"),
+                       Sub(Form)
+                           Assert.Equal({"Default", "True"}, {Ctl(Of ComboBox)(Form, "C_PRO_PRINT").Text, CStr(Ctl(Of TabControl)(Form, "TC").Enabled)})
+                           DirectCast(CallByName(Form, "M_PRINT", CallType.Get), ToolStripItem).PerformClick()
+                       End Sub)
+                   Pump(500)
+                   Assert.EndsWith(File, Main.MdiChildren.OfType(Of CrystalView).Single.RepPath)
+                   Main.MdiChildren.OfType(Of CrystalView).Single.Close()
+                   Query("DELETE FROM dorvolio_sys_pro_pri_2 WHERE var_modid = '" & Modid & "'")
                    Assert.Equal({"The template name cannot be blank. Please specify a name."}, Options(Item("TPL"),
                        Sub(Form)
                            Dim Save = DirectCast(CallByName(Form, "M_SAVE", CallType.Get), ToolStripItem)

@@ -66,6 +66,9 @@ Public Class SchoolTests
                    Assert.Equal({"Please fill in the required information."}, Act(MtListTests.Menu(Form, "M_SAVE")))
                    Fill(Form, "A1", "Other")
                    Assert.EndsWith("already existed.", Assert.Single(Act(MtListTests.Menu(Form, "M_SAVE"))))
+                   Fill(Form, "D1", "Alpha")
+                   Assert.EndsWith(" Name: 'Alpha' is already existed.", Assert.Single(Act(MtListTests.Menu(Form, "M_SAVE"))))
+                   Assert.True(Ctl(Of TextBox)(Form, "T_NAME").Focused)
                    Assert.Equal({"A1 Alpha " & CustomClass.CustomModule.UID, "B1 Beta " & CustomClass.CustomModule.UID}, Query("SELECT CONCAT_WS(' ', var_id, var_name, var_create) FROM " & Table & " ORDER BY var_id").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray)
                End Sub)
     End Sub
@@ -192,6 +195,7 @@ Public Class SchoolTests
                    PickWith(Form.B_PRI_CODE, "RETAIL")
                    PickWith(Form.B_PRO_TYPE, "PT")
                    Assert.Equal({"Item ID", "Item Name", "UOM Code", "Grade", "Session", "1Term", "2Term", "3Term"}, Form.DGV.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.Name).ToArray)
+                   Assert.All(Form.DGV.Columns.Cast(Of DataGridViewColumn), Sub(c) Assert.True(c.Width >= 60, c.Name))
                    For Each Item In {"FEE", "BOOK"}
                        Form.DGV.CurrentCell = Form.DGV.Rows(Form.DGV.Rows.Add()).Cells(0)
                        PickWith(Form.DGV, Item)

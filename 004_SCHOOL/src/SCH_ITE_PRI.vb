@@ -47,7 +47,7 @@ Public Class SCH_ITE_PRI
                 Dim dgvColAmount As New DataGridViewTextBoxColumn()
                 dgvColAmount.Name = i & "Term"
                 dgvColAmount.HeaderText = "Price for " & i & " Term"
-                dgvColAmount.Width = 120
+                dgvColAmount.FillWeight = 15
                 ' A Double value type lets the N2 format apply. The same style object is shared by
                 ' all term columns and their headers.
                 dgvColAmount.ValueType = GetType(Double)

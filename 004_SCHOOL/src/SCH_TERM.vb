@@ -97,8 +97,8 @@ Public Class SCH_TERM
                 Return True
             End If
             If Exist("sch_term", "var_id", New Object() {"var_name", "=", T_NAME.Text.Trim},
-         New String() {"Term Name", T_ID.Text.Trim}, True) Then
-                T_ID.Focus()
+         New String() {"Term Name", T_NAME.Text.Trim}, True) Then
+                T_NAME.Focus()
                 Return True
             End If
             If T_NAME.Text.Trim = "" Then

@@ -28,6 +28,12 @@ INSERT INTO dorvolio_sys_sign (var_id, int_line, int_sortor, var_desc1, var_desc
   ('AR-CS', 0, 1, 'Prepared by', ''), ('JC-JOB', 0, 1, 'Prepared by', ''),
   ('AP-PY', 0, 1, 'Prepared by', ''), ('AR-PY', 0, 1, 'Received by', '');
 
+-- The default print template of each module (line 0, as its signature lines): the standard
+-- report, the first paper, header, type and numbering, options the user may change.
+INSERT INTO dorvolio_sys_pro_pri_2 VALUES ('AR-CS', 0, 'Default', '0|0|1|0|0|0|1|0||-1', 1),
+  ('JC-JOB', 0, 'Default', '0|0|0|0|0|0|0|0||-1', 1), ('JC-JOB-TEM', 0, 'Default', '0|0|0|0|0|0|0|0||-1', 1),
+  ('AP-PY', 0, 'Default', '0|0|0|0|0|0|0|0|0|0||-1', 1), ('AR-SM', 0, 'Default', '0|0|0|0|0|0|0||-1', 1);
+
 -- A client's own report files (File/RPT/CUSTOM/var_id) for a module.
 CREATE TABLE dorvolio_sys_custom_rep (
   var_id VARCHAR(100) NOT NULL,
