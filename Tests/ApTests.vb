@@ -103,12 +103,14 @@ Public Class ApTests
         Ui.Run(Sub()
                    Seed()
                    Query("INSERT INTO dorvolio_ap_ret (var_id, var_venid, dou_net) VALUES ('R1', 'V1', 40), ('R2', 'V2', 5); INSERT INTO dorvolio_ap_dn (var_id, var_venid, dou_net) VALUES ('D1', 'V1', 15);
-                          INSERT INTO dorvolio_ap_py (var_id, var_venid, var_type, dou_net) VALUES ('P1', 'V1', 'Prepayment', 60), ('P2', 'V1', 'Apply to Purchase Invoice', 70)")
+                          INSERT INTO dorvolio_ap_py (var_id, var_venid, var_type, dou_net) VALUES ('P1', 'V1', 'Prepayment', 60), ('P2', 'V1', 'Apply to Purchase Invoice', 70);
+                          DELETE FROM dorvolio_ap_py_app; INSERT INTO dorvolio_ap_py_app (var_id, int_line, var_num, var_doctype, var_docid, dou_app) VALUES ('P2', 1, 'PI1', 'Purchase Return', 'R1', 15)")
                    Dim Form = DirectCast(MtListTests.Open("M_AP_RF"), AP_RF)
                    Form.T_CUS.Text = "V1"
-                   For Each Kind In {New With {.Index = 0, .Id = "R1", .Amount = "40"}, New With {.Index = 1, .Id = "D1", .Amount = "15"}, New With {.Index = 2, .Id = "P1", .Amount = "60"}}
+                   ' Open amount and balance: the amount less what a payment applied of the document.
+                   For Each Kind In {New With {.Index = 0, .Id = "R1", .Amount = "40 25 25"}, New With {.Index = 1, .Id = "D1", .Amount = "15 15 15"}, New With {.Index = 2, .Id = "P1", .Amount = "60 60 60"}}
                        Form.C_TYPE.SelectedIndex = Kind.Index
-                       Assert.Equal({Kind.Id & " " & Kind.Amount}, Form.DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value & " " & r.Cells(5).Value))
+                       Assert.Equal({Kind.Id & " " & Kind.Amount}, Form.DGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(" ", r.Cells(0).Value, r.Cells(5).Value, r.Cells(6).Value, r.Cells(7).Value)))
                        Raise(Form.DGV, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 0))
                        Dim Shown = DirectCast(Form.MdiParent.ActiveMdiChild, AP_VIEW)
                        Assert.Equal({Kind.Id, "V1"}, {Shown.T_ID.Text, Shown.T_VEN.Text})

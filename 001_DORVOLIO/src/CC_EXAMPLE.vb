@@ -3,7 +3,7 @@ Imports CustomClass
 ''' <summary>
 ''' The example of the CustomClass dialogs and tiles that no form opens yet (Help menu): the
 ''' discount of an amount (SYS_DISC), a purchase return of a vendor applied to its invoices
-''' (APP_DOC), and the POS tiles.
+''' (APP_DOC), the POS tiles with the items of an item group, and a checked combo box.
 ''' </summary>
 Public Class CC_EXAMPLE
     Inherits Form
@@ -11,6 +11,8 @@ Public Class CC_EXAMPLE
     Public T_VEN As New TextBox With {.Text = "V1"}
     Public T_DOC As New TextBox With {.Text = "RET-1"}
     Public T_AMT As New TextBox With {.Text = "100"}
+    Public T_GRO As New TextBox With {.Text = "DRINK"}
+    Public C_CHK As New CheckedComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
     Public WithEvents B_DISC As New Button With {.Text = "Discount", .AutoSize = True}
     Public WithEvents B_APP As New Button With {.Text = "Apply Document", .AutoSize = True}
     Public WithEvents B_TILES As New Button With {.Text = "Tiles", .AutoSize = True}
@@ -19,9 +21,11 @@ Public Class CC_EXAMPLE
         Text = "CustomClass Example"
         Dim Panel As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .FlowDirection = FlowDirection.TopDown}
         Panel.Controls.AddRange({New Label With {.Text = "Vendor"}, T_VEN, New Label With {.Text = "Return No"}, T_DOC,
-                                 New Label With {.Text = "Amount"}, T_AMT, B_DISC, B_APP, B_TILES})
+                                 New Label With {.Text = "Amount"}, T_AMT, New Label With {.Text = "Item Group"}, T_GRO,
+                                 New Label With {.Text = "Payment Methods"}, C_CHK, B_DISC, B_APP, B_TILES})
+        C_CHK.Items.AddRange({"Cash", "Card", "Transfer"})
         Controls.Add(Panel)
-        Size = New Size(300, 360)
+        Size = New Size(300, 460)
     End Sub
 
     Sub Button_Click(sender As Object, e As EventArgs) Handles B_DISC.Click, B_APP.Click, B_TILES.Click
@@ -47,6 +51,7 @@ Public Class CC_EXAMPLE
             Tiles.Controls.AddRange({Outlets, Items, TakeAway, Groups})
             Tiles.MdiParent = F
             Tiles.Show()
+            Items.LOAD_DATA(T_GRO.Text.Trim) : TakeAway.LOAD_DATA()
         End If
     End Sub
 End Class

@@ -211,7 +211,7 @@ CREATE TABLE dorvolio_ap_py (var_id VARCHAR(50) NOT NULL PRIMARY KEY, var_prefix
   tin_inactive TINYINT(1) NOT NULL DEFAULT 0, var_accid VARCHAR(50), var_venid VARCHAR(50), var_claid VARCHAR(50), var_ref VARCHAR(100),
   var_desc VARCHAR(2000), var_pmttype VARCHAR(100), var_pmtref VARCHAR(100), var_create VARCHAR(50), dat_create DATETIME, dat_date DATETIME,
   dou_disc DOUBLE, dou_app DOUBLE, dou_amt DOUBLE, dou_net DOUBLE, tin_paid INT NOT NULL DEFAULT 0, dou_rate DOUBLE, dou_rate1 DOUBLE,
-  dou_funapp DOUBLE, dou_fundisc DOUBLE, dou_funamt DOUBLE, dou_funnet DOUBLE, dou_funar DOUBLE);
+  dou_funapp DOUBLE, dou_fundisc DOUBLE, dou_funamt DOUBLE, dou_funnet DOUBLE, dou_funar DOUBLE, dat_modify DATETIME);
 CREATE TABLE dorvolio_ar_py LIKE dorvolio_ap_py;
 ALTER TABLE dorvolio_ar_py CHANGE var_venid var_cusid VARCHAR(50);
 CREATE TABLE dorvolio_ap_py_det (var_id VARCHAR(50) NOT NULL, int_line INT NOT NULL, var_docid VARCHAR(50), var_claid VARCHAR(50), var_desc VARCHAR(2000),
@@ -287,13 +287,14 @@ BEGIN
   END IF;
 END //
 
--- Before the lines of payment P2 (P1 AP-PY or AR-PY) are written again, the invoices it applied are open again.
+-- Before the lines of payment P2 (P1 AP-PY or AR-PY) are written again, the invoices it applied that
+-- were paid are Posted again; a Posted or Open invoice keeps its status.
 CREATE PROCEDURE DORVOLIO_PRO_UPDATE_PMT_STATUS(IN P1 VARCHAR(20), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
 BEGIN
   IF P1 = 'AP-PY' THEN
-    UPDATE dorvolio_ap_in SET var_status = 'Open' WHERE var_id IN (SELECT var_docid FROM dorvolio_ap_py_det WHERE var_id = P2);
+    UPDATE dorvolio_ap_in SET var_status = 'Posted', tin_paid = 0 WHERE var_status = 'Paid' AND var_id IN (SELECT var_docid FROM dorvolio_ap_py_det WHERE var_id = P2);
   ELSE
-    UPDATE dorvolio_ar_in SET var_status = 'Open' WHERE var_id IN (SELECT var_docid FROM dorvolio_ar_py_det WHERE var_id = P2);
+    UPDATE dorvolio_ar_in SET var_status = 'Posted' WHERE var_status = 'Paid' AND var_id IN (SELECT var_docid FROM dorvolio_ar_py_det WHERE var_id = P2);
   END IF;
 END //
 

@@ -51,7 +51,7 @@ CREATE PROCEDURE DORVOLIO_PRO_DIALOG_MT_VEN(IN P1 VARCHAR(100), IN P2 VARCHAR(10
 -- The payments that apply purchase document P1.
 CREATE PROCEDURE DORVOLIO_PRO_DIALOG_AP_IN_PAY(IN P1 VARCHAR(100))
   SELECT A.var_id AS `Payment No`, P.dat_date AS `Date`, A.dou_app AS `Applied` FROM dorvolio_ap_py_app A LEFT JOIN dorvolio_ap_py P ON P.var_id = A.var_id
-  WHERE A.var_docid = P1 ORDER BY A.var_id //
+  WHERE A.var_num = P1 ORDER BY A.var_id //
 -- The lines of purchase document P1 in the grid's column order of its type P2.
 CREATE PROCEDURE DORVOLIO_PRO_LOAD_AP_IN(IN P1 VARCHAR(50), IN P2 VARCHAR(50))
 BEGIN
@@ -62,13 +62,15 @@ BEGIN
   END IF;
 END //
 -- The purchase returns, debit notes or prepayments (P1) of vendor P2 that refund P3 may apply, in
--- the grid's column order; then what P3 applies.
+-- the grid's column order (open amount and balance: the amount less what payments applied of it);
+-- then what P3 applies.
 CREATE PROCEDURE DORVOLIO_PRO_LOAD_AP_RF(IN P1 VARCHAR(50), IN P2 VARCHAR(50), IN P3 VARCHAR(50))
 BEGIN
-  SELECT D.var_id, D.dat_date, D.var_ref, D.var_cur, D.dou_rate, D.dou_net, D.dou_net, D.dou_net, 0, 0, D.var_desc, NULL
+  SELECT D.var_id, D.dat_date, D.var_ref, D.var_cur, D.dou_rate, D.dou_net, D.dou_net - COALESCE(A.app, 0), D.dou_net - COALESCE(A.app, 0), 0, 0, D.var_desc, NULL
   FROM (SELECT 'Purchase Return' AS kind, var_id, var_venid, dat_date, var_ref, var_cur, dou_rate, dou_net, var_desc FROM dorvolio_ap_ret
         UNION ALL SELECT 'Debit Note', var_id, var_venid, dat_date, var_ref, var_cur, dou_rate, dou_net, var_desc FROM dorvolio_ap_dn
         UNION ALL SELECT 'Prepayment', var_id, var_venid, dat_date, var_ref, var_cur, dou_rate, dou_net, var_desc FROM dorvolio_ap_py WHERE var_type = 'Prepayment') D
+    LEFT JOIN (SELECT var_doctype, var_docid, SUM(dou_app) AS app FROM dorvolio_ap_py_app GROUP BY var_doctype, var_docid) A ON A.var_doctype = D.kind AND A.var_docid = D.var_id
   WHERE D.kind = P1 AND D.var_venid = P2 ORDER BY D.dat_date, D.var_id;
   SELECT var_id, var_num, var_docid, dou_app FROM dorvolio_ap_py_app WHERE var_id = P3;
 END //
