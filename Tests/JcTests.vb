@@ -79,7 +79,8 @@ Public Class JcTests
 
                    Dim Printed As Rep1.RPT_JC_JOB = Nothing
                    Use(Form.M_PRINT, Work:=Sub(W) If True Then Printed = DirectCast(W, Rep1.RPT_JC_JOB_TEM) : Printed.M_PRINT.PerformClick())
-                   Assert.Equal({"JT1", "JC-JOB-TEM", "Default"}, Printed.Param.Cast(Of String).Concat({Printed.C_PRO_PRINT.Text}).ToArray)
+                   Assert.Equal({"JT1", "JC-JOB-TEM"}, Printed.Param.Cast(Of String).ToArray)
+                   Assert.Equal("Default", Printed.C_PRO_PRINT.Text)
                    Dim Viewer = Form.MdiParent.MdiChildren.OfType(Of Rep1.CrystalView).Single
                    Assert.EndsWith("DORVOLIO_JC_JOB.RPT", Viewer.RepPath)
                    Viewer.Close()

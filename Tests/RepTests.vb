@@ -2,24 +2,6 @@ Imports Rep1
 
 ''' <summary>The print options of the four reports, opened from the main window's Reports menu.</summary>
 Public Class RepTests
-    ''' <summary>Clicks Item and hands the options window to Work once; messages are answered OK and recorded, a list picks its first row.</summary>
-    Private Shared Function Options(ByVal Item As ToolStripItem, ByVal Work As Action(Of Form)) As List(Of String)
-        Dim Messages As New List(Of String), Done As Boolean
-        Dim Timer = Answering(Sub(W)
-                                  Dim Pick = TryCast(W, CustomClass.DIALOG)
-                                  If MessageText(W) IsNot Nothing Then
-                                      Messages.Add(MessageText(W)) : Click(W, "OK")
-                                  ElseIf Pick IsNot Nothing AndAlso Pick.dgv.RowCount > 0 Then
-                                      Pick.dgv.Rows(0).Selected = True : Pick.B_OK.PerformClick()
-                                  ElseIf W.Name.StartsWith("RPT_") AndAlso Not Done AndAlso Application.OpenForms.Count = 2 Then
-                                      Done = True : Work(W)
-                                  End If
-                              End Sub)
-        Item.PerformClick()
-        Timer.Stop()
-        Return Messages
-    End Function
-
     Private Shared Function Ctl(Of T As Control)(ByVal Form As Form, ByVal Name As String) As T
         Return DirectCast(Form.Controls.Find(Name, True).FirstOrDefault, T)
     End Function
@@ -41,17 +23,16 @@ Public Class RepTests
                    Main.Show()
                    Dim Item = Function(Kind As String) DirectCast(CallByName(Main, "M_" & Kind & "_" & Report, CallType.Get), ToolStripItem)
                    ' The shipped default template: chosen, its options open to change, its preview with a report file.
-                   Options(Item("RPT"),
-                       Sub(Form)
+                   Use(Item("RPT"), Work:=Sub(Form)
                            Assert.Equal({"Default", "True"}, {Ctl(Of ComboBox)(Form, "C_PRO_PRINT").Text, CStr(Ctl(Of TabControl)(Form, "TC").Enabled)})
                            DirectCast(CallByName(Form, "M_PRINT", CallType.Get), ToolStripItem).PerformClick()
                        End Sub)
                    Pump(500)
-                   Assert.EndsWith(File, Main.MdiChildren.OfType(Of CrystalView).Single.RepPath)
-                   Main.MdiChildren.OfType(Of CrystalView).Single.Close()
+                   Dim Viewer = Main.MdiChildren.OfType(Of CrystalView).Single
+                   Assert.EndsWith(File, Viewer.RepPath)
+                   Viewer.Close()
                    Query("DELETE FROM dorvolio_sys_pro_pri_2 WHERE var_modid = '" & Modid & "'")
-                   Assert.Equal({"The template name cannot be blank. Please specify a name."}, Options(Item("TPL"),
-                       Sub(Form)
+                   Assert.Equal({"The template name cannot be blank. Please specify a name."}, Use(Item("TPL"), Work:=Sub(Form)
                            Dim Save = DirectCast(CallByName(Form, "M_SAVE", CallType.Get), ToolStripItem)
                            Save.PerformClick()
                            Ctl(Of ComboBox)(Form, "C_PRO_PRINT").Text = "Short"
@@ -63,8 +44,7 @@ Public Class RepTests
                    Assert.Equal("Short", Query("SELECT var_name FROM dorvolio_sys_pro_pri_2 WHERE var_modid = '" & Modid & "' AND int_line = 1").Rows(0)(0))
                    Assert.Equal("Prepared by E1", Sign(Modid))
 
-                   Options(Item("RPT"),
-                       Sub(Form)
+                   Use(Item("RPT"), Work:=Sub(Form)
                            Assert.Equal({"Short", "2"}, {Ctl(Of ComboBox)(Form, "C_PRO_PRINT").Text, CStr(Ctl(Of ComboBox)(Form, "C_HEADER").SelectedIndex)})
                            Dim DGV = Ctl(Of DataGridView)(Form, "DGV")
                            Assert.Equal("E1", DGV.Rows(0).Cells("Employee ID").Value)
@@ -73,7 +53,7 @@ Public Class RepTests
                            DirectCast(CallByName(Form, "M_PRINT", CallType.Get), ToolStripItem).PerformClick()
                        End Sub)
                    Pump(500)
-                   Dim Viewer = Main.MdiChildren.OfType(Of CrystalView).Single
+                   Viewer = Main.MdiChildren.OfType(Of CrystalView).Single
                    Assert.EndsWith(File, Viewer.RepPath)
                    Assert.Equal({"D1", "2"}, {CStr(Viewer.Value(0)), CStr(Viewer.Value(1))})
                    Assert.Equal("1", CStr(Viewer.Value.Last))

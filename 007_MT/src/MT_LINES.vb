@@ -44,8 +44,8 @@ Public MustInherit Class MT_LINES
         If MyPermission(FrmRep.Frm, Permission.EDIT, FormName) Then Exit Sub
         DGV.EndEdit()
         Dim Rows = DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList
-        Dim Blank = Rows.SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)).FirstOrDefault(Function(c) NullOK(c.Value).Trim = "")
-        If Required AndAlso Blank IsNot Nothing Then Call Loading_Message(MSG_TYPE.WAR, MSG_KEY.INFORMATION_REQUIRED) : DGV.CurrentCell = Blank : DGV.Focus() : Exit Sub
+        Dim Blank = If(Required, Rows.SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)).FirstOrDefault(Function(c) NullOK(c.Value).Trim = ""), Nothing)
+        If Blank IsNot Nothing Then Call Loading_Message(MSG_TYPE.WAR, MSG_KEY.INFORMATION_REQUIRED) : DGV.CurrentCell = Blank : DGV.Focus() : Exit Sub
         DeleteTable(Table, {KeyColumn, "=", Key})
         For i As Integer = 0 To Rows.Count - 1
             Dim Pairs As New List(Of Object) From {KeyColumn, Key, "int_line", i + 1}
