@@ -7,7 +7,7 @@ Public Class ApTests
     Private Shared Sub Seed()
         Query("DELETE FROM dorvolio_ap_in; DELETE FROM dorvolio_ap_in_det; DELETE FROM dorvolio_ap_pr; DELETE FROM dorvolio_ap_pr_det; DELETE FROM dorvolio_mt_ven;
                DELETE FROM dorvolio_mt_cla; DELETE FROM dorvolio_cb_car; DELETE FROM dorvolio_mt_emp; DELETE FROM dorvolio_mt_pmt_term; DELETE FROM dorvolio_mt_ite;
-               DELETE FROM dorvolio_mt_ite_uom; DELETE FROM dorvolio_mt_loc; DELETE FROM dorvolio_ap_ret; DELETE FROM dorvolio_ap_dn; DELETE FROM dorvolio_ap_py;
+               DELETE FROM dorvolio_mt_ite_uom; DELETE FROM dorvolio_mt_loc; DELETE FROM dorvolio_ap_ret; DELETE FROM dorvolio_sys_config WHERE var_id = 'RECEIVE'; DELETE FROM dorvolio_ap_dn; DELETE FROM dorvolio_ap_py;
                UPDATE dorvolio_sys_prefix SET int_next = 1 WHERE var_modid IN ('AP-IN', 'AP-PR');
                INSERT INTO dorvolio_mt_ven VALUES ('V1', 'Paper Co', 'N30', 'USD', 0), ('V2', 'Closed Co', 'N30', 'USD', 1);
                INSERT INTO dorvolio_mt_pmt_term (var_id, var_name, int_daydue) VALUES ('N30', 'Net 30', 30);
@@ -95,6 +95,14 @@ Public Class ApTests
                    Assert.Equal({"The purchase request: 'PR00001' is saved successfully."}, Use(Form.M_SAVE))
                    Assert.Equal({"1 ITE 1 IT1 100 100 0 0 0", "2 ITE 2 IT1 10 10 0 0 0", "3 TXD 2 IT1 5 0 5 0 0", "4 TXV 2 IT1 11 0 0 11 0", "5 TXW 2 IT1 3 0 0 0 3"},
                                 Rows("SELECT int_line, var_type, int_poline, var_itemid, dou_amount, dou_funsub, dou_fundisdol, dou_funtaxdol, dou_funtaxdol1 FROM dorvolio_ap_pr_det ORDER BY int_line"))
+                   ' With RECEIVE set to FALSE a saved line keeps its item, location and unit, and orders no less.
+                   Query("INSERT INTO dorvolio_sys_config VALUES ('RECEIVE', 'FALSE'); INSERT INTO dorvolio_mt_loc (var_id, var_name) VALUES ('L2', 'Shop')")
+                   R2.Cells("dgvtxt_locnum").Value = "L2"
+                   Assert.Equal({"PO Line does not exist!"}, Use(Form.M_SAVE))
+                   R2.Cells("dgvtxt_locnum").Value = "L1" : R2.Cells("dgvtxt_orderqty").Value = "0"
+                   Assert.Equal({"The Qty is not valid."}, Use(Form.M_SAVE))
+                   R2.Cells("dgvtxt_orderqty").Value = "3"
+                   Assert.Equal({"The purchase request: 'PR00001' is updated successfully."}, Use(Form.M_SAVE))
                End Sub)
     End Sub
 

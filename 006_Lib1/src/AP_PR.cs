@@ -163,11 +163,11 @@ namespace Lib1
                     // was saved before.
                     if (table.Rows.Count > 0)
                     {
-                        // Loads the detail lines already stored for this document, so the grid can
+                        // Loads the item lines already stored for this document, so the grid can
                         // be compared with them. The first four selected columns form the lookup
-                        // key.
+                        // key, which the tax lines after the last item line share with it.
                         table = GetTable("dorvolio_ap_pr_det T1", "T1.int_poline, T1.var_itemid, T1.var_locid, T1.var_uomid, T1.dou_orderqty, T1.dou_orderfoc",
-                                         "T1.int_line", new object[] { "var_id", "=", T_ID.Text.Trim() }, null, null);
+                                         "T1.int_line", new object[] { "var_id", "=", T_ID.Text.Trim(), "AND", "T1.var_type", "=", "ITE" }, null, null);
 
                         table.PrimaryKey = new[] { table.Columns[0], table.Columns[1], table.Columns[2], table.Columns[3] };
 
@@ -183,6 +183,7 @@ namespace Lib1
 
                         if (e != null)
                         {
+                            Loading_Message(CustomModule.MSG_TYPE.Warning, CustomModule.MSG_KEY.Datanot, new[] { "PO Line" });
                             DGV.CurrentCell = e;
                             return true;
                         }
@@ -203,6 +204,7 @@ namespace Lib1
 
                         if (e != null)
                         {
+                            Loading_Message(CustomModule.MSG_TYPE.Warning, CustomModule.MSG_KEY.INVALID, new[] { "Qty" });
                             DGV.CurrentCell = e;
                             return true;
                         }
