@@ -125,7 +125,7 @@ namespace IE
 				[System.Runtime.CompilerServices.SpecialName]
 				public void aql(DataRow r)
 				{
-					aqh.apv.BeginInvoke(new a(aqm));
+					aqh.apv.BeginInvoke(new MethodInvoker(aqm));
 					aqh.apu = checked(aqh.apu + 1);
 					bool exists = !Information.IsNothing(aqh.apo.Tables[6].Rows.Find(new object[] {
 						RuntimeHelpers.GetObjectValue(r["int_id"]),
@@ -394,7 +394,7 @@ namespace IE
 			[System.Runtime.CompilerServices.SpecialName]
 			public void aru(DataRow r)
 			{
-				arh.BeginInvoke(new a(arv));
+				arh.BeginInvoke(new MethodInvoker(arv));
 				arf = checked(arf + 1);
 				r.SetAdded();
 				System.Threading.Thread.Sleep(1);

@@ -145,7 +145,7 @@ namespace IE
         private void CloseForm(string Action)
         {
             EndProcess();
-            BeginInvoke(new a(() =>
+            BeginInvoke(new MethodInvoker(() =>
             {
                 Interaction.MsgBox("The " + Action + " is completed.", MsgBoxStyle.Information, CustomModule.AppMsg);
                 DialogResult = DialogResult.OK;

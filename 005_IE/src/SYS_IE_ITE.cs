@@ -217,7 +217,7 @@ namespace IE
                 gs0.cmi = gs0.cmh.Rows.Count;
                 gs0.cmj = 1;
 
-                this.BeginInvoke(new a(gs0.cmm));
+                this.BeginInvoke(new MethodInvoker(gs0.cmm));
 
                 // Accepting the changes resets every row to Unchanged. The loop then marks only
                 // the rows that should be written. With R_1 checked, existing ids become Modified
@@ -227,7 +227,7 @@ namespace IE
 
                 foreach (DataRow x in gs0.cmh.Rows)
                 {
-                    this.BeginInvoke(new a(gs0.cmn));
+                    this.BeginInvoke(new MethodInvoker(gs0.cmn));
                     gs0.cmj++;
 
                     if (R_1.Checked)
@@ -251,14 +251,14 @@ namespace IE
                 var objSQL = new MySqlCommandBuilder(Da[0]);
                 this.Da[0].Update(gs0.cmh);
 
-                this.BeginInvoke(new a(gs0.cmo));
+                this.BeginInvoke(new MethodInvoker(gs0.cmo));
                 CloseForm("import");
             }
             catch (Exception ex)
             {
                 // UI cleanup is posted to the form's thread because this method runs on a worker
                 // thread.
-                this.BeginInvoke(new a(aft));
+                this.BeginInvoke(new MethodInvoker(aft));
                 EndProcess();
                 Interaction.MsgBox("Error: " + ex.Message, MsgBoxStyle.Critical, CustomModule.AppMsg);
             }
