@@ -154,7 +154,7 @@ namespace IE
 
         internal class ItemImportClosure
         {
-            public j<i<object>, IEnumerable<DataRow>> group;
+            public CodeGroup group;
 
             public int recordCount;
 
@@ -207,7 +207,7 @@ namespace IE
         internal class VendorGroupImportClosure
         {
             public DataSet dataSet;
-            public j<i<object>, IEnumerable<DataRow>> group;
+            public CodeGroup group;
             public int recordCount;
             public int rowIndex;
             public SYS_IE form;
@@ -279,7 +279,7 @@ namespace IE
         internal class CustomerGroupImportClosure
         {
             public DataSet dataSet;
-            public j<i<object>, IEnumerable<DataRow>> group;
+            public CodeGroup group;
             public int recordCount;
             public int rowIndex;
             public SYS_IE form;
@@ -366,7 +366,7 @@ namespace IE
 
             public string all;
 
-            public j<i<object>, IEnumerable<DataRow>> alm;
+            public CodeGroup alm;
 
             public int aln;
 

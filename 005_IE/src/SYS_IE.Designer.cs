@@ -2,7 +2,7 @@ namespace IE
 {
     public partial class SYS_IE : System.Windows.Forms.Form
     {
-        private sealed class ItemKey
+        internal sealed class ItemKey
         {
             public ItemKey(object itemCode) { ItemCode = itemCode; }
 
@@ -16,7 +16,7 @@ namespace IE
             public override int GetHashCode() => ItemCode == null ? 0 : ItemCode.GetHashCode();
         }
 
-        private sealed class CodeGroup
+        internal sealed class CodeGroup
         {
             public CodeGroup(ItemKey name, System.Collections.Generic.IEnumerable<System.Data.DataRow> nameGroup) {
                 Name = name;
