@@ -256,7 +256,7 @@ namespace IE
 					}
 				}
 				calc.asj = aqu.Rows.Cast<DataRow>().Where(calc.asz).ToList();
-				calc.asm = calc.asj.Where(SYS_IE.lp).LastOrDefault();
+				calc.asm = calc.asj.Where(SYS_IE.IsDiscountLine).LastOrDefault();
 				calc.asl = CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(rowScope.asf["Exchange Rate"]), arb);
 				calc.asj.ForEach(new Action<DataRow>(calc.ata));
 				calc.asu = CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(rowScope.asf["VAT %"]), CustomModule.P_DEC_PER_SYS);
@@ -278,7 +278,7 @@ namespace IE
 				calc.asj.ForEach(new Action<DataRow>(calc.atb));
 				if (calc.asg != 0d)
 				{
-					DataRow discountRow = aqs.Rows.Cast<DataRow>().Where(SYS_IE.lr).LastOrDefault();
+					DataRow discountRow = aqs.Rows.Cast<DataRow>().Where(SYS_IE.IsDiscountLine).LastOrDefault();
 					if (!Information.IsNothing(discountRow))
 					{
 						discountRow["dou_fundisdol"] = CustomModule.ToDouble(Operators.AddObject(discountRow["dou_fundisdol"], calc.asg), checked((int)Math.Round(aqy)));
@@ -287,12 +287,12 @@ namespace IE
 				}
 				if (calc.ash != 0d)
 				{
-					DataRow taxRow = aqs.Rows.Cast<DataRow>().Where(SYS_IE.ls).LastOrDefault();
+					DataRow taxRow = aqs.Rows.Cast<DataRow>().Where(SYS_IE.IsVatLine).LastOrDefault();
 					if (!Information.IsNothing(taxRow)) taxRow["dou_funtaxdol"] = CustomModule.ToDouble(Operators.AddObject(taxRow["dou_funtaxdol"], calc.ash), checked((int)Math.Round(aqy)));
 				}
 				if (calc.asi != 0d)
 				{
-					DataRow whtRow = aqs.Rows.Cast<DataRow>().Where(SYS_IE.lt).LastOrDefault();
+					DataRow whtRow = aqs.Rows.Cast<DataRow>().Where(SYS_IE.IsWhtLine).LastOrDefault();
 					if (!Information.IsNothing(whtRow)) whtRow["dou_funtaxdol1"] = CustomModule.ToDouble(Operators.AddObject(whtRow["dou_funtaxdol1"], calc.asi), checked((int)Math.Round(aqy)));
 				}
 				aqt.Rows.Add(new object[] {
