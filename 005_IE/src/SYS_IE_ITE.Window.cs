@@ -158,47 +158,47 @@ namespace IE
             IsProcess = false;
         }
 
-        private void aft()
+        private void ShowImportFailed()
         {
             lblLoading.Text = "Operation not completed. There are some errors in excel file.";
             pbPro.Value = 0;
             btnOK.Enabled = true;
         }
 
-        /// <summary>Item import state: the rows read from the sheet (cmh), their count and index.</summary>
-        internal class gs
+        /// <summary>Item import state: the rows read from the sheet, their count and index.</summary>
+        internal class ImportClosure
         {
-            public SYS_IE_ITE cmk;
-            public DataTable cmh;
-            public int cmi, cmj;
+            public SYS_IE_ITE form;
+            public DataTable table;
+            public int recordCount, rowIndex;
 
-            public void cml(DataRow r)
+            public void AddSheetRow(DataRow r)
             {
-                DataRow row = cmh.NewRow();
-                for (int c = 0; c < Math.Min(cmh.Columns.Count, r.Table.Columns.Count); c++)
+                DataRow row = table.NewRow();
+                for (int c = 0; c < Math.Min(table.Columns.Count, r.Table.Columns.Count); c++)
                 {
                     row[c] = CustomModule.NullOK(r[c]) == "" ? DBNull.Value : r[c];
                 }
 
-                cmh.Rows.Add(row);
+                table.Rows.Add(row);
             }
 
-            public void cmm()
+            public void ResetProgress()
             {
-                cmk.pbPro.Value = 0;
-                cmk.pbPro.Maximum = cmi;
+                form.pbPro.Value = 0;
+                form.pbPro.Maximum = recordCount;
             }
 
-            public void cmn()
+            public void ReportProgress()
             {
-                cmk.lblLoading.Text = "Now importing item " + Math.Min(cmj, cmi) + " of " + cmi + " records";
-                if (cmk.pbPro.Value < cmk.pbPro.Maximum) cmk.pbPro.Value++;
+                form.lblLoading.Text = "Now importing item " + Math.Min(rowIndex, recordCount) + " of " + recordCount + " records";
+                if (form.pbPro.Value < form.pbPro.Maximum) form.pbPro.Value++;
             }
 
-            public void cmo()
+            public void CompleteProgress()
             {
-                cmk.lblLoading.Text = "Imported " + cmi + " items.";
-                cmk.pbPro.Value = cmk.pbPro.Maximum;
+                form.lblLoading.Text = "Imported " + recordCount + " items.";
+                form.pbPro.Value = form.pbPro.Maximum;
             }
         }
     }

@@ -194,41 +194,41 @@ namespace IE
 
         public void IMP_GENERAL()
         {
-            SYS_IE_ITE.gs gs0;
+            SYS_IE_ITE.ImportClosure closure;
             DataSet Ds;
 
             try
             {
-                gs0 = new gs();
-                gs0.cmk = this;
+                closure = new ImportClosure();
+                closure.form = this;
 
                 Ds = CustomModule.GetProcedure("DORVOLIO_PRO_IMP_EXP_1", "P1", FN.ToString());
                 // The key is set on column 0 so that Rows.Find can look up each imported row by
                 // its id.
                 Ds.Tables[0].PrimaryKey = new[] { Ds.Tables[0].Columns[0] };
 
-                gs0.cmh = this.Ds.Tables[0].Copy();
+                closure.table = this.Ds.Tables[0].Copy();
 
                 DataTable dt = ExcelToDatatable(FilePath, "SHEET1");
 
-                // Each Excel row is passed to gs0.cml, which fills gs0.cmh.
-                dt.Rows.Cast<DataRow>().ToList().ForEach(new Action<DataRow>(gs0.cml));
+                // Each Excel row is passed to closure.AddSheetRow, which fills closure.table.
+                dt.Rows.Cast<DataRow>().ToList().ForEach(new Action<DataRow>(closure.AddSheetRow));
 
-                gs0.cmi = gs0.cmh.Rows.Count;
-                gs0.cmj = 1;
+                closure.recordCount = closure.table.Rows.Count;
+                closure.rowIndex = 1;
 
-                this.BeginInvoke(new MethodInvoker(gs0.cmm));
+                this.BeginInvoke(new MethodInvoker(closure.ResetProgress));
 
                 // Accepting the changes resets every row to Unchanged. The loop then marks only
                 // the rows that should be written. With R_1 checked, existing ids become Modified
                 // and new ids become Added. Otherwise only new ids are Added, and existing ones
                 // are left unchanged and skipped.
-                gs0.cmh.AcceptChanges();
+                closure.table.AcceptChanges();
 
-                foreach (DataRow x in gs0.cmh.Rows)
+                foreach (DataRow x in closure.table.Rows)
                 {
-                    this.BeginInvoke(new MethodInvoker(gs0.cmn));
-                    gs0.cmj++;
+                    this.BeginInvoke(new MethodInvoker(closure.ReportProgress));
+                    closure.rowIndex++;
 
                     if (R_1.Checked)
                     {
@@ -249,16 +249,16 @@ namespace IE
                 // The command builder produces the INSERT and UPDATE commands for Da[0]. It must
                 // exist before Update is called, even though the variable itself is never read.
                 var objSQL = new MySqlCommandBuilder(Da[0]);
-                this.Da[0].Update(gs0.cmh);
+                this.Da[0].Update(closure.table);
 
-                this.BeginInvoke(new MethodInvoker(gs0.cmo));
+                this.BeginInvoke(new MethodInvoker(closure.CompleteProgress));
                 CloseForm("import");
             }
             catch (Exception ex)
             {
                 // UI cleanup is posted to the form's thread because this method runs on a worker
                 // thread.
-                this.BeginInvoke(new MethodInvoker(aft));
+                this.BeginInvoke(new MethodInvoker(ShowImportFailed));
                 EndProcess();
                 Interaction.MsgBox("Error: " + ex.Message, MsgBoxStyle.Critical, CustomModule.AppMsg);
             }
