@@ -15,38 +15,38 @@ namespace IE
 
     public partial class SYS_IE : Form
     {
-        internal partial class d
+        internal partial class GroupExportClosure
         {
-            public bool MatchesGroup1(DataRow r) => Operators.ConditionalCompareObjectEqual(r["var_group1"], this.aiu, false);
+            public bool MatchesGroup1(DataRow r) => Operators.ConditionalCompareObjectEqual(r["var_group1"], this.firstGroup, false);
 
-            public bool MatchesGroup2(DataRow r) => Operators.ConditionalCompareObjectEqual(r["var_group1"], this.aiv, false);
+            public bool MatchesGroup2(DataRow r) => Operators.ConditionalCompareObjectEqual(r["var_group1"], this.secondGroup, false);
 
-            public bool MatchesGroup3(DataRow r) => Operators.ConditionalCompareObjectEqual(r["var_group1"], this.aiw, false);
+            public bool MatchesGroup3(DataRow r) => Operators.ConditionalCompareObjectEqual(r["var_group1"], this.thirdGroup, false);
 
-            public bool MatchesGroup4(DataRow r) => Operators.ConditionalCompareObjectEqual(r["var_group1"], this.aiw, false);
+            public bool MatchesGroup4(DataRow r) => Operators.ConditionalCompareObjectEqual(r["var_group1"], this.thirdGroup, false);
 
-            public bool MatchesGroup5(DataRow r) => Operators.ConditionalCompareObjectEqual(r["var_group1"], this.aix, false);
+            public bool MatchesGroup5(DataRow r) => Operators.ConditionalCompareObjectEqual(r["var_group1"], this.fourthGroup, false);
 
             public void ResetProgress()
             {
-                this.aiy.pbPro.Value = 0;
-                this.aiy.pbPro.Maximum = this.ais;
+                this.form.pbPro.Value = 0;
+                this.form.pbPro.Maximum = this.recordCount;
             }
 
             public void ReportExportProgress()
             {
-                this.aiy.lblLoading.Text = "Now exporting " + this.aiy.ProgressValue + " " + Conversions.ToString(checked(this.ait - 1)) + " of " + Conversions.ToString(this.ais) + " records";
-                this.aiy.lblPer.Text = ((double)checked((this.ait - 1) * 100) / (double)this.ais).ToString("0.##") + " %";
-                ProgressBar pbPro = this.aiy.pbPro;
+                this.form.lblLoading.Text = "Now exporting " + this.form.ProgressValue + " " + Conversions.ToString(checked(this.rowIndex - 1)) + " of " + Conversions.ToString(this.recordCount) + " records";
+                this.form.lblPer.Text = ((double)checked((this.rowIndex - 1) * 100) / (double)this.recordCount).ToString("0.##") + " %";
+                ProgressBar pbPro = this.form.pbPro;
                 int num = checked(pbPro.Value + 1);
                 pbPro.Value = num;
             }
 
             public void CompleteExportProgress()
             {
-                this.aiy.lblLoading.Text = "Now exporting " + this.aiy.ProgressValue + " " + Conversions.ToString(checked(this.ait - 1)) + " of " + Conversions.ToString(this.ais) + " records";
-                this.aiy.lblPer.Text = ((double)checked((this.ait - 1) * 100) / (double)this.ais).ToString("0.##") + " %";
-                this.aiy.pbPro.Value = this.aiy.pbPro.Maximum;
+                this.form.lblLoading.Text = "Now exporting " + this.form.ProgressValue + " " + Conversions.ToString(checked(this.rowIndex - 1)) + " of " + Conversions.ToString(this.recordCount) + " records";
+                this.form.lblPer.Text = ((double)checked((this.rowIndex - 1) * 100) / (double)this.recordCount).ToString("0.##") + " %";
+                this.form.pbPro.Value = this.form.pbPro.Maximum;
             }
         }
 
@@ -348,98 +348,98 @@ namespace IE
             }
         }
 
-        internal partial class n
+        internal partial class ItemGroupImportClosure
         {
-            public DataSet ale;
+            public DataSet dataSet;
 
-            public string alf;
+            public string account1Caption;
 
-            public string alg;
+            public string account2Caption;
 
-            public string alh;
+            public string account3Caption;
 
-            public string ali;
+            public string account4Caption;
 
-            public string alj;
+            public string account5Caption;
 
-            public string[] alk;
+            public string[] booleanValues;
 
-            public string all;
+            public string unknownAccountColumn;
 
-            public CodeGroup alm;
+            public CodeGroup group;
 
-            public int aln;
+            public int recordCount;
 
-            public int alo;
+            public int rowIndex;
 
-            public SYS_IE alp;
+            public SYS_IE form;
 
             [DebuggerNonUserCode]
-            public n()
+            public ItemGroupImportClosure()
             {
             }
 
             [DebuggerNonUserCode]
-            public n(n other)
+            public ItemGroupImportClosure(ItemGroupImportClosure other)
             {
                 if (other != null)
                 {
-                    this.ali = other.ali;
-                    this.alm = other.alm;
-                    this.alh = other.alh;
-                    this.aln = other.aln;
-                    this.alp = other.alp;
-                    this.alg = other.alg;
-                    this.ale = other.ale;
-                    this.alo = other.alo;
-                    this.alf = other.alf;
-                    this.alj = other.alj;
-                    this.alk = other.alk;
-                    this.all = other.all;
+                    this.account4Caption = other.account4Caption;
+                    this.group = other.group;
+                    this.account3Caption = other.account3Caption;
+                    this.recordCount = other.recordCount;
+                    this.form = other.form;
+                    this.account2Caption = other.account2Caption;
+                    this.dataSet = other.dataSet;
+                    this.rowIndex = other.rowIndex;
+                    this.account1Caption = other.account1Caption;
+                    this.account5Caption = other.account5Caption;
+                    this.booleanValues = other.booleanValues;
+                    this.unknownAccountColumn = other.unknownAccountColumn;
                 }
             }
 
-            public bool HasUnknownGroupType(DataRow r) => Information.IsNothing(this.ale.Tables[3].Rows.Find(RuntimeHelpers.GetObjectValue(r["Item Group Type"])));
+            public bool HasUnknownGroupType(DataRow r) => Information.IsNothing(this.dataSet.Tables[3].Rows.Find(RuntimeHelpers.GetObjectValue(r["Item Group Type"])));
 
-            public bool BelongsToGroup(DataRow r) => Operators.ConditionalCompareObjectEqual(Strings.UCase(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Item Group Name"]))), this.alm.Name.ItemCode, false);
+            public bool BelongsToGroup(DataRow r) => Operators.ConditionalCompareObjectEqual(Strings.UCase(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Item Group Name"]))), this.group.Name.ItemCode, false);
 
-            public bool HasInvalidShowOnPos(DataRow r) => !this.alk.Contains<string>(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Show on POS"])));
+            public bool HasInvalidShowOnPos(DataRow r) => !this.booleanValues.Contains<string>(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Show on POS"])));
 
-            public bool HasInvalidInactive(DataRow r) => !this.alk.Contains<string>(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Inactive"])));
+            public bool HasInvalidInactive(DataRow r) => !this.booleanValues.Contains<string>(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Inactive"])));
 
             public void ReadAccountCaption(DataRow r)
             {
-                object obj2 = r["var_id"];
-                if (Operators.ConditionalCompareObjectEqual(obj2, "AC1", false))
+                object id = r["var_id"];
+                if (Operators.ConditionalCompareObjectEqual(id, "AC1", false))
                 {
-                    this.alf = Conversions.ToString(r["var_name"]);
+                    this.account1Caption = Conversions.ToString(r["var_name"]);
                 }
-                else if (Operators.ConditionalCompareObjectEqual(obj2, "AC2", false))
+                else if (Operators.ConditionalCompareObjectEqual(id, "AC2", false))
                 {
-                    this.alg = Conversions.ToString(r["var_name"]);
+                    this.account2Caption = Conversions.ToString(r["var_name"]);
                 }
-                else if (Operators.ConditionalCompareObjectEqual(obj2, "AC3", false))
+                else if (Operators.ConditionalCompareObjectEqual(id, "AC3", false))
                 {
-                    this.alh = Conversions.ToString(r["var_name"]);
+                    this.account3Caption = Conversions.ToString(r["var_name"]);
                 }
-                else if (Operators.ConditionalCompareObjectEqual(obj2, "AC4", false))
+                else if (Operators.ConditionalCompareObjectEqual(id, "AC4", false))
                 {
-                    this.ali = Conversions.ToString(r["var_name"]);
+                    this.account4Caption = Conversions.ToString(r["var_name"]);
                 }
-                else if (Operators.ConditionalCompareObjectEqual(obj2, "AC5", false))
+                else if (Operators.ConditionalCompareObjectEqual(id, "AC5", false))
                 {
-                    this.alj = Conversions.ToString(r["var_name"]);
+                    this.account5Caption = Conversions.ToString(r["var_name"]);
                 }
             }
 
             public bool HasUnknownAccount(DataRow r)
             {
-                string[] array = new string[] { "Inventory (Asset)", "Sale", "Sale Return", "Cost of Goods Sold (COGS)", this.alf, this.alg, this.alh, this.ali, this.alj, "Inventory Adjustment Expense", "Internal Usage Expense", "Unearned Revenue", "Deferred Discount", "Accumulated Depreciation", "Depreciation Expense" };
+                string[] array = new string[] { "Inventory (Asset)", "Sale", "Sale Return", "Cost of Goods Sold (COGS)", this.account1Caption, this.account2Caption, this.account3Caption, this.account4Caption, this.account5Caption, "Inventory Adjustment Expense", "Internal Usage Expense", "Unearned Revenue", "Deferred Discount", "Accumulated Depreciation", "Depreciation Expense" };
                 foreach (string column in array)
                 {
-                    if (Operators.CompareString(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r[column])), "", false) != 0 && Information.IsNothing(this.ale.Tables[1].Rows.Find(RuntimeHelpers.GetObjectValue(r[column]))))
+                    if (Operators.CompareString(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r[column])), "", false) != 0 && Information.IsNothing(this.dataSet.Tables[1].Rows.Find(RuntimeHelpers.GetObjectValue(r[column]))))
                     {
-                        this.all = column;
+                        this.unknownAccountColumn = column;
                         return true;
                     }
                 }

@@ -7,11 +7,11 @@ namespace IE
     public partial class SYS_IE
     {
         /// <summary>Export by var_group1: record count and index, the group keys, the form.</summary>
-        internal partial class d
+        internal partial class GroupExportClosure
         {
-            public int ais, ait;
-            public object aiu, aiv, aiw, aix;
-            public SYS_IE aiy;
+            public int recordCount, rowIndex;
+            public object firstGroup, secondGroup, thirdGroup, fourthGroup;
+            public SYS_IE form;
         }
 
         /// <summary>Employee import: last typed column, lookups, record count and index, the form.</summary>
