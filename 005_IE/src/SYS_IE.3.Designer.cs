@@ -14,15 +14,15 @@ namespace IE
 {
 	public partial class SYS_IE : Form
 	{
-		internal partial class ab
+		internal partial class EmployeeImportClosure
 		{
 			[System.Runtime.CompilerServices.SpecialName]
-			public void aqb(DataRow r)
+			public void AddEmployeeRow(DataRow r)
 			{
-				DataRow newRow = apv.Ds.Tables[0].NewRow();
-				for (int i = 0; i <= apn; i++)
+				DataRow newRow = form.Ds.Tables[0].NewRow();
+				for (int i = 0; i <= lastColumn; i++)
 				{
-					Type columnType = apv.Ds.Tables[0].Columns[i].DataType;
+					Type columnType = form.Ds.Tables[0].Columns[i].DataType;
 					if (columnType == typeof(DateTime) || columnType == typeof(TimeSpan))
 					{
 						newRow[i] = RuntimeHelpers.GetObjectValue(Information.IsDate(RuntimeHelpers.GetObjectValue(r[i])) ? r[i] : DBNull.Value);
@@ -36,102 +36,102 @@ namespace IE
 						newRow[i] = RuntimeHelpers.GetObjectValue(r[i]);
 					}
 				}
-				DataRow existing = apo.Tables[0].Rows.Find(RuntimeHelpers.GetObjectValue(r["Employee ID"]));
+				DataRow existing = dataSet.Tables[0].Rows.Find(RuntimeHelpers.GetObjectValue(r["Employee ID"]));
 				if (Information.IsNothing(existing))
 				{
-					newRow[checked(apn + 1)] = (object)(CustomModule.UID);
-					newRow[checked(apn + 2)] = (object)(CustomModule.UID);
-					newRow[checked(apn + 3)] = DateAndTime.Now;
-					newRow[checked(apn + 4)] = DateAndTime.Now;
+					newRow[checked(lastColumn + 1)] = (object)(CustomModule.UID);
+					newRow[checked(lastColumn + 2)] = (object)(CustomModule.UID);
+					newRow[checked(lastColumn + 3)] = DateAndTime.Now;
+					newRow[checked(lastColumn + 4)] = DateAndTime.Now;
 				} else
 				{
-					newRow[checked(apn + 1)] = RuntimeHelpers.GetObjectValue(existing["var_create"]);
-					newRow[checked(apn + 2)] = (object)(CustomModule.UID);
-					newRow[checked(apn + 3)] = RuntimeHelpers.GetObjectValue(existing["dat_create"]);
-					newRow[checked(apn + 4)] = DateAndTime.Now;
+					newRow[checked(lastColumn + 1)] = RuntimeHelpers.GetObjectValue(existing["var_create"]);
+					newRow[checked(lastColumn + 2)] = (object)(CustomModule.UID);
+					newRow[checked(lastColumn + 3)] = RuntimeHelpers.GetObjectValue(existing["dat_create"]);
+					newRow[checked(lastColumn + 4)] = DateAndTime.Now;
 				}
-				apv.Ds.Tables[0].Rows.Add(newRow);
+				form.Ds.Tables[0].Rows.Add(newRow);
 			}
 			[global::System.Runtime.CompilerServices.SpecialName]
-			public void aqc()
+			public void ResetProgress()
 			{
-				apv.pbPro.Value = 0;
-				apv.pbPro.Maximum = apt;
+				form.pbPro.Value = 0;
+				form.pbPro.Maximum = recordCount;
 			}
 			[global::System.Runtime.CompilerServices.SpecialName]
-			public void aqd()
+			public void ReportProgress()
 			{
-				Label loading = apv.lblLoading;
+				Label loading = form.lblLoading;
 				loading.Text = string.Concat(new string[] {
 					"Now importing ",
-					apv.ProgressValue,
+					form.ProgressValue,
 					" ",
-					Conversions.ToString(checked(apu - 1)),
+					Conversions.ToString(checked(rowIndex - 1)),
 					" of ",
-					Conversions.ToString(apt),
+					Conversions.ToString(recordCount),
 					" records"
 				});
-				apv.lblPer.Text = ((double)checked((apu - 1) * 100) / (double)apt).ToString("0.##") + " %";
-				ProgressBar progress = apv.pbPro;
+				form.lblPer.Text = ((double)checked((rowIndex - 1) * 100) / (double)recordCount).ToString("0.##") + " %";
+				ProgressBar progress = form.pbPro;
 				progress.Value = checked(progress.Value + 1);
 			}
 			[global::System.Runtime.CompilerServices.SpecialName]
-			public void aqe()
+			public void CompleteProgress()
 			{
-				Label loading = apv.lblLoading;
+				Label loading = form.lblLoading;
 				loading.Text = string.Concat(new string[] {
 					"Now importing ",
-					apv.ProgressValue,
+					form.ProgressValue,
 					" ",
-					Conversions.ToString(checked(apu - 1)),
+					Conversions.ToString(checked(rowIndex - 1)),
 					" of ",
-					Conversions.ToString(apt),
+					Conversions.ToString(recordCount),
 					" records"
 				});
-				apv.lblPer.Text = ((double)checked((apu - 1) * 100) / (double)apt).ToString("0.##") + " %";
-				apv.pbPro.Value = apv.pbPro.Maximum;
+				form.lblPer.Text = ((double)checked((rowIndex - 1) * 100) / (double)recordCount).ToString("0.##") + " %";
+				form.pbPro.Value = form.pbPro.Maximum;
 			}
-			internal class ac
+			internal class EmployeeFieldClosure
 			{
-				public DataTable aqf;
-				public List<string> aqg;
-				public SYS_IE.ab aqh;
+				public DataTable sheet;
+				public List<string> fieldColumns;
+				public SYS_IE.EmployeeImportClosure parent;
 				[DebuggerNonUserCode()]
-				public ac()
+				public EmployeeFieldClosure()
 				{
 				}
 				[DebuggerNonUserCode()]
-				public ac(SYS_IE.ab.ac other)
+				public EmployeeFieldClosure(SYS_IE.EmployeeImportClosure.EmployeeFieldClosure other)
 				{
-					if (other != null) {aqf = other.aqf; aqg = other.aqg;}
+					if (other != null) {sheet = other.sheet; fieldColumns = other.fieldColumns;}
 				}
 				[System.Runtime.CompilerServices.SpecialName]
-				public bool aqi(DataColumn c) => 
-				aqf.Columns.IndexOf(c) > 1;
+				public bool IsFieldColumn(DataColumn c) => 
+				sheet.Columns.IndexOf(c) > 1;
 				[System.Runtime.CompilerServices.SpecialName]
-				public void aqj(DataRow r)
+				public void AddFieldValues(DataRow r)
 				{
-					SYS_IE.ab.ac.ad scope = new SYS_IE.ab.ac.ad();
-					scope.aqo = r;
-					scope.aqp = this;
-					aqg.ForEach(new Action<string>(scope.aqq));
+					SYS_IE.EmployeeImportClosure.EmployeeFieldClosure.EmployeeFieldRowClosure scope = new SYS_IE.EmployeeImportClosure.EmployeeFieldClosure.EmployeeFieldRowClosure();
+					scope.row = r;
+					scope.parent = this;
+					fieldColumns.ForEach(new Action<string>(scope.AddFieldValue));
 				}
 				[System.Runtime.CompilerServices.SpecialName]
-				public void aqk()
+				public void ResetProgress()
 				{
-					aqh.apv.pbPro.Value = 0;
-					aqh.apv.pbPro.Maximum = aqh.apt;
+					parent.form.pbPro.Value = 0;
+					parent.form.pbPro.Maximum = parent.recordCount;
 				}
 				[System.Runtime.CompilerServices.SpecialName]
-				public void aql(DataRow r)
+				public void MarkRowState(DataRow r)
 				{
-					aqh.apv.BeginInvoke(new MethodInvoker(aqm));
-					aqh.apu = checked(aqh.apu + 1);
-					bool exists = !Information.IsNothing(aqh.apo.Tables[6].Rows.Find(new object[] {
+					parent.form.BeginInvoke(new MethodInvoker(ReportProgress));
+					parent.rowIndex = checked(parent.rowIndex + 1);
+					bool exists = !Information.IsNothing(parent.dataSet.Tables[6].Rows.Find(new object[] {
 						RuntimeHelpers.GetObjectValue(r["int_id"]),
 						RuntimeHelpers.GetObjectValue(r["var_num"])
 					}));
-					if (aqh.apv.R_1.Checked)
+					if (parent.form.R_1.Checked)
 					{
 						if (exists) r.SetModified(); else
 						{
@@ -144,183 +144,183 @@ namespace IE
 					System.Threading.Thread.Sleep(1);
 				}
 				[System.Runtime.CompilerServices.SpecialName]
-				public void aqm()
+				public void ReportProgress()
 				{
-					Label loading = aqh.apv.lblLoading;
+					Label loading = parent.form.lblLoading;
 					loading.Text = string.Concat(new string[] {
 						"Now importing ",
-						aqh.apv.ProgressValue,
+						parent.form.ProgressValue,
 						" ",
-						Conversions.ToString(checked(aqh.apu - 1)),
+						Conversions.ToString(checked(parent.rowIndex - 1)),
 						" of ",
-						Conversions.ToString(aqh.apt),
+						Conversions.ToString(parent.recordCount),
 						" records"
 					});
-					aqh.apv.lblPer.Text = ((double)checked((aqh.apu - 1) * 100) / (double)aqh.apt).ToString("0.##") + " %";
-					ProgressBar progress = aqh.apv.pbPro;
+					parent.form.lblPer.Text = ((double)checked((parent.rowIndex - 1) * 100) / (double)parent.recordCount).ToString("0.##") + " %";
+					ProgressBar progress = parent.form.pbPro;
 					progress.Value = checked(progress.Value + 1);
 				}
 				[System.Runtime.CompilerServices.SpecialName]
-				public void aqn()
+				public void CompleteProgress()
 				{
-					Label loading = aqh.apv.lblLoading;
+					Label loading = parent.form.lblLoading;
 					loading.Text = string.Concat(new string[] {
 						"Now importing ",
-						aqh.apv.ProgressValue,
+						parent.form.ProgressValue,
 						" ",
-						Conversions.ToString(checked(aqh.apu - 1)),
+						Conversions.ToString(checked(parent.rowIndex - 1)),
 						" of ",
-						Conversions.ToString(aqh.apt),
+						Conversions.ToString(parent.recordCount),
 						" records"
 					});
-					aqh.apv.lblPer.Text = ((double)checked((aqh.apu - 1) * 100) / (double)aqh.apt).ToString("0.##") + " %";
-					aqh.apv.pbPro.Value = aqh.apv.pbPro.Maximum;
+					parent.form.lblPer.Text = ((double)checked((parent.rowIndex - 1) * 100) / (double)parent.recordCount).ToString("0.##") + " %";
+					parent.form.pbPro.Value = parent.form.pbPro.Maximum;
 				}
-				internal class ad
+				internal class EmployeeFieldRowClosure
 				{
-					public DataRow aqo;
-					public SYS_IE.ab.ac aqp;
+					public DataRow row;
+					public SYS_IE.EmployeeImportClosure.EmployeeFieldClosure parent;
 					[DebuggerNonUserCode()]
-					public ad()
+					public EmployeeFieldRowClosure()
 					{
 					}
 					[DebuggerNonUserCode()]
-					public ad(SYS_IE.ab.ac.ad other)
+					public EmployeeFieldRowClosure(SYS_IE.EmployeeImportClosure.EmployeeFieldClosure.EmployeeFieldRowClosure other)
 					{
-						if (other != null) {aqo = other.aqo; aqp = other.aqp;}
+						if (other != null) {row = other.row; parent = other.parent;}
 					}
 					[System.Runtime.CompilerServices.SpecialName]
-					public void aqq(string s)
+					public void AddFieldValue(string s)
 					{
-						DataRow field = aqp.aqh.apo.Tables[5].Rows.Find(s);
+						DataRow field = parent.parent.dataSet.Tables[5].Rows.Find(s);
 						if (!Information.IsNothing(field))
 						{
 							object[] values = new object[4];
 							values[0] = RuntimeHelpers.GetObjectValue(field[0]);
 							values[1] = "MT_EMP";
-							values[2] = RuntimeHelpers.GetObjectValue(aqo["Employee ID"]);
-							values[3] = RuntimeHelpers.GetObjectValue(aqo[s]);
-							aqp.aqh.apv.Ds.Tables[1].Rows.Add(values);
+							values[2] = RuntimeHelpers.GetObjectValue(row["Employee ID"]);
+							values[3] = RuntimeHelpers.GetObjectValue(row[s]);
+							parent.parent.form.Ds.Tables[1].Rows.Add(values);
 						}
 					}
 				}
 			}
 		}
-		internal partial class ae
+		internal partial class RequestImportClosure
 		{
 			public DataTable aqr;
-			public DataTable aqs;
-			public DataTable aqt;
-			public DataTable aqu;
-			public DataTable aqv;
-			public DataSet aqw;
-			public double aqx;
-			public double aqy;
-			public int aqz;
+			public DataTable lines;
+			public DataTable headers;
+			public DataTable sheetLines;
+			public DataTable sheetHeaders;
+			public DataSet dataSet;
+			public double amountDecimals;
+			public double funDecimals;
+			public int costDecimals;
 			public int ara;
-			public int arb;
-			public string[] arc;
-			public DataRow ard;
-			public int are;
-			public int arf;
-			public DataRow arg;
-			public SYS_IE arh;
+			public int rateDecimals;
+			public string[] types;
+			public DataRow currency;
+			public int recordCount;
+			public int rowIndex;
+			public DataRow employee;
+			public SYS_IE form;
 			[DebuggerNonUserCode()]
-			public ae(SYS_IE.ae other)
+			public RequestImportClosure(SYS_IE.RequestImportClosure other)
 			{
-				if (other != null) {aqt = other.aqt; arb = other.arb; ara = other.ara; ard = other.ard; aqz = other.aqz; aqv = other.aqv; aqw = other.aqw; aqr = other.aqr; arf = other.arf; arg = other.arg; aqx = other.aqx; arc = other.arc; aqs = other.aqs; arh = other.arh; aqy = other.aqy; aqu = other.aqu; are = other.are;}
+				if (other != null) {headers = other.headers; rateDecimals = other.rateDecimals; ara = other.ara; currency = other.currency; costDecimals = other.costDecimals; sheetHeaders = other.sheetHeaders; dataSet = other.dataSet; aqr = other.aqr; rowIndex = other.rowIndex; employee = other.employee; amountDecimals = other.amountDecimals; types = other.types; lines = other.lines; form = other.form; funDecimals = other.funDecimals; sheetLines = other.sheetLines; recordCount = other.recordCount;}
 			}
 			[DebuggerNonUserCode()]
-			public ae()
+			public RequestImportClosure()
 			{
 			}
 			[System.Runtime.CompilerServices.SpecialName]
-			public void ari(DataRow r)
+			public void AddDocument(DataRow r)
 			{
-				SYS_IE.ae.ah rowScope = new SYS_IE.ae.ah();
-				rowScope.asf = r;
-				SYS_IE.ae.ah.ai calc = new SYS_IE.ae.ah.ai();
-				calc.asy = this;
-				calc.asx = rowScope;
+				SYS_IE.RequestImportClosure.RequestRowClosure rowScope = new SYS_IE.RequestImportClosure.RequestRowClosure();
+				rowScope.row = r;
+				SYS_IE.RequestImportClosure.RequestRowClosure.RequestTotalsClosure calc = new SYS_IE.RequestImportClosure.RequestRowClosure.RequestTotalsClosure();
+				calc.parent = this;
+				calc.header = rowScope;
 				string currencyId = null;
-				arg = aqw.Tables[1].Rows.Find(RuntimeHelpers.GetObjectValue(rowScope.asf["Employee ID"]));
-				if (!Information.IsNothing(arg))
+				employee = dataSet.Tables[1].Rows.Find(RuntimeHelpers.GetObjectValue(rowScope.row["Employee ID"]));
+				if (!Information.IsNothing(employee))
 				{
-					currencyId = Conversions.ToString(arg["var_cur"]);
-					ard = aqw.Tables[7].Rows.Find(currencyId);
-					if (!Information.IsNothing(ard))
+					currencyId = Conversions.ToString(employee["var_cur"]);
+					currency = dataSet.Tables[7].Rows.Find(currencyId);
+					if (!Information.IsNothing(currency))
 					{
-						aqz = Conversions.ToInteger(ard["int_cost"]);
-						aqx = Conversions.ToDouble(ard["int_amt"]);
-						arb = Conversions.ToInteger(ard["int_rate"]);
+						costDecimals = Conversions.ToInteger(currency["int_cost"]);
+						amountDecimals = Conversions.ToDouble(currency["int_amt"]);
+						rateDecimals = Conversions.ToInteger(currency["int_rate"]);
 					}
 				}
-				calc.asj = aqu.Rows.Cast<DataRow>().Where(calc.asz).ToList();
-				calc.asm = calc.asj.Where(SYS_IE.IsDiscountLine).LastOrDefault();
-				calc.asl = CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(rowScope.asf["Exchange Rate"]), arb);
-				calc.asj.ForEach(new Action<DataRow>(calc.ata));
-				calc.asu = CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(rowScope.asf["VAT %"]), CustomModule.P_DEC_PER_SYS);
-				calc.asw = CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(rowScope.asf["WHT %"]), CustomModule.P_DEC_PER_SYS);
-				calc.ast = checked(CustomModule.ToDouble(CustomModule.ToDouble(calc.asr - calc.aso, (int)Math.Round(aqx)) * calc.asu / 100d, (int)Math.Round(aqx)));
-				calc.asv = checked(CustomModule.ToDouble(CustomModule.ToDouble(calc.ass - calc.asp, (int)Math.Round(aqx)) * calc.asw / 100d, (int)Math.Round(aqx)));
-				double net = CustomModule.ToDouble(calc.asq - calc.asn + calc.ast - calc.asv, checked((int)Math.Round(aqx)));
-				double funSub = CustomModule.ToDouble(calc.asq * calc.asl, checked((int)Math.Round(aqy)));
-				double funDiscount = CustomModule.ToDouble(calc.asn * calc.asl, checked((int)Math.Round(aqy)));
-				double funTax = CustomModule.ToDouble(calc.ast * calc.asl, checked((int)Math.Round(aqy)));
-				double funWht = CustomModule.ToDouble(calc.asv * calc.asl, checked((int)Math.Round(aqy)));
-				double funNet = CustomModule.ToDouble(net * calc.asl, checked((int)Math.Round(aqy)));
-				calc.asg = funDiscount;
-				calc.ash = funTax;
-				calc.asi = funWht;
-				calc.asr = calc.ast;
-				calc.ass = calc.asv;
-				calc.ask = 1;
-				calc.asj.ForEach(new Action<DataRow>(calc.atb));
-				if (calc.asg != 0d)
+				calc.documentLines = sheetLines.Rows.Cast<DataRow>().Where(calc.IsLineOfHeader).ToList();
+				calc.lastDiscountLine = calc.documentLines.Where(SYS_IE.IsDiscountLine).LastOrDefault();
+				calc.rate = CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(rowScope.row["Exchange Rate"]), rateDecimals);
+				calc.documentLines.ForEach(new Action<DataRow>(calc.AddAmounts));
+				calc.vatPercent = CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(rowScope.row["VAT %"]), CustomModule.P_DEC_PER_SYS);
+				calc.whtPercent = CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(rowScope.row["WHT %"]), CustomModule.P_DEC_PER_SYS);
+				calc.vat = checked(CustomModule.ToDouble(CustomModule.ToDouble(calc.vatBase - calc.vatBaseDiscount, (int)Math.Round(amountDecimals)) * calc.vatPercent / 100d, (int)Math.Round(amountDecimals)));
+				calc.wht = checked(CustomModule.ToDouble(CustomModule.ToDouble(calc.whtBase - calc.whtBaseDiscount, (int)Math.Round(amountDecimals)) * calc.whtPercent / 100d, (int)Math.Round(amountDecimals)));
+				double net = CustomModule.ToDouble(calc.subTotal - calc.discountTotal + calc.vat - calc.wht, checked((int)Math.Round(amountDecimals)));
+				double funSub = CustomModule.ToDouble(calc.subTotal * calc.rate, checked((int)Math.Round(funDecimals)));
+				double funDiscount = CustomModule.ToDouble(calc.discountTotal * calc.rate, checked((int)Math.Round(funDecimals)));
+				double funTax = CustomModule.ToDouble(calc.vat * calc.rate, checked((int)Math.Round(funDecimals)));
+				double funWht = CustomModule.ToDouble(calc.wht * calc.rate, checked((int)Math.Round(funDecimals)));
+				double funNet = CustomModule.ToDouble(net * calc.rate, checked((int)Math.Round(funDecimals)));
+				calc.funDiscount = funDiscount;
+				calc.funVat = funTax;
+				calc.funWht = funWht;
+				calc.vatBase = calc.vat;
+				calc.whtBase = calc.wht;
+				calc.lineNumber = 1;
+				calc.documentLines.ForEach(new Action<DataRow>(calc.AddLine));
+				if (calc.funDiscount != 0d)
 				{
-					DataRow discountRow = aqs.Rows.Cast<DataRow>().Where(SYS_IE.IsDiscountLine).LastOrDefault();
+					DataRow discountRow = lines.Rows.Cast<DataRow>().Where(SYS_IE.IsDiscountLine).LastOrDefault();
 					if (!Information.IsNothing(discountRow))
 					{
-						discountRow["dou_fundisdol"] = CustomModule.ToDouble(Operators.AddObject(discountRow["dou_fundisdol"], calc.asg), checked((int)Math.Round(aqy)));
-						discountRow["dou_funnet"] = CustomModule.ToDouble(Operators.SubtractObject(discountRow["dou_funsub"], discountRow["dou_fundisdol"]), checked((int)Math.Round(aqy)));
+						discountRow["dou_fundisdol"] = CustomModule.ToDouble(Operators.AddObject(discountRow["dou_fundisdol"], calc.funDiscount), checked((int)Math.Round(funDecimals)));
+						discountRow["dou_funnet"] = CustomModule.ToDouble(Operators.SubtractObject(discountRow["dou_funsub"], discountRow["dou_fundisdol"]), checked((int)Math.Round(funDecimals)));
 					}
 				}
-				if (calc.ash != 0d)
+				if (calc.funVat != 0d)
 				{
-					DataRow taxRow = aqs.Rows.Cast<DataRow>().Where(SYS_IE.IsVatLine).LastOrDefault();
-					if (!Information.IsNothing(taxRow)) taxRow["dou_funtaxdol"] = CustomModule.ToDouble(Operators.AddObject(taxRow["dou_funtaxdol"], calc.ash), checked((int)Math.Round(aqy)));
+					DataRow taxRow = lines.Rows.Cast<DataRow>().Where(SYS_IE.IsVatLine).LastOrDefault();
+					if (!Information.IsNothing(taxRow)) taxRow["dou_funtaxdol"] = CustomModule.ToDouble(Operators.AddObject(taxRow["dou_funtaxdol"], calc.funVat), checked((int)Math.Round(funDecimals)));
 				}
-				if (calc.asi != 0d)
+				if (calc.funWht != 0d)
 				{
-					DataRow whtRow = aqs.Rows.Cast<DataRow>().Where(SYS_IE.IsWhtLine).LastOrDefault();
-					if (!Information.IsNothing(whtRow)) whtRow["dou_funtaxdol1"] = CustomModule.ToDouble(Operators.AddObject(whtRow["dou_funtaxdol1"], calc.asi), checked((int)Math.Round(aqy)));
+					DataRow whtRow = lines.Rows.Cast<DataRow>().Where(SYS_IE.IsWhtLine).LastOrDefault();
+					if (!Information.IsNothing(whtRow)) whtRow["dou_funtaxdol1"] = CustomModule.ToDouble(Operators.AddObject(whtRow["dou_funtaxdol1"], calc.funWht), checked((int)Math.Round(funDecimals)));
 				}
-				aqt.Rows.Add(new object[] {
-					RuntimeHelpers.GetObjectValue(rowScope.asf["Entry No"]),
-					RuntimeHelpers.GetObjectValue(rowScope.asf["Type"]),
-					RuntimeHelpers.GetObjectValue(rowScope.asf["Employee ID"]),
-					RuntimeHelpers.GetObjectValue(rowScope.asf["Class ID"]),
+				headers.Rows.Add(new object[] {
+					RuntimeHelpers.GetObjectValue(rowScope.row["Entry No"]),
+					RuntimeHelpers.GetObjectValue(rowScope.row["Type"]),
+					RuntimeHelpers.GetObjectValue(rowScope.row["Employee ID"]),
+					RuntimeHelpers.GetObjectValue(rowScope.row["Class ID"]),
 					"",
-					RuntimeHelpers.GetObjectValue(rowScope.asf["Reference"]),
-					RuntimeHelpers.GetObjectValue(rowScope.asf["Remark"]),
+					RuntimeHelpers.GetObjectValue(rowScope.row["Reference"]),
+					RuntimeHelpers.GetObjectValue(rowScope.row["Remark"]),
 					"",
 					"",
 					CustomModule.UID,
 					CustomModule.UID,
 					DateAndTime.Now,
 					DateAndTime.Now,
-					Conversions.ToDate(rowScope.asf["Date (dd-MMM-YYYY)"]),
-					Conversions.ToDate(rowScope.asf["Date (dd-MMM-YYYY)"]),
-					calc.asq,
-					CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(rowScope.asf["Discount %"]), CustomModule.P_DEC_PER_SYS),
-					calc.asn,
-					calc.asu,
-					calc.asr,
-					calc.asw,
-					calc.ass,
+					Conversions.ToDate(rowScope.row["Date (dd-MMM-YYYY)"]),
+					Conversions.ToDate(rowScope.row["Date (dd-MMM-YYYY)"]),
+					calc.subTotal,
+					CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(rowScope.row["Discount %"]), CustomModule.P_DEC_PER_SYS),
+					calc.discountTotal,
+					calc.vatPercent,
+					calc.vatBase,
+					calc.whtPercent,
+					calc.whtBase,
 					net,
 					currencyId,
-					calc.asl,
+					calc.rate,
 					funSub,
 					funDiscount,
 					funTax,
@@ -329,122 +329,122 @@ namespace IE
 				});
 			}
 			[System.Runtime.CompilerServices.SpecialName]
-			public bool arj(DataRow r)
+			public bool IsDeletedEntry(DataRow r)
 			{
-				SYS_IE.ae.aj scope = new SYS_IE.ae.aj();
-				scope.atc = r;
-				bool inImport = !Information.IsNothing(aqw.Tables[0].Rows.Cast<DataRow>().Where(scope.atd).FirstOrDefault());
-				return inImport & !Information.IsNothing(aqw.Tables[0].Rows.Find(new object[] {
-					RuntimeHelpers.GetObjectValue(scope.atc["Entry No"]),
+				SYS_IE.RequestImportClosure.DeletedEntryClosure scope = new SYS_IE.RequestImportClosure.DeletedEntryClosure();
+				scope.row = r;
+				bool inImport = !Information.IsNothing(dataSet.Tables[0].Rows.Cast<DataRow>().Where(scope.IsSameEntry).FirstOrDefault());
+				return inImport & !Information.IsNothing(dataSet.Tables[0].Rows.Find(new object[] {
+					RuntimeHelpers.GetObjectValue(scope.row["Entry No"]),
 					"Deleted"
 				}));
 			}
 			[System.Runtime.CompilerServices.SpecialName]
-			public bool ark(DataRow r) => 
-			!arc.Contains(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Type"])));
+			public bool HasInvalidType(DataRow r) => 
+			!types.Contains(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Type"])));
 			[System.Runtime.CompilerServices.SpecialName]
-			public bool arl(DataRow r) => 
-			Information.IsNothing(aqw.Tables[1].Rows.Find(RuntimeHelpers.GetObjectValue(r["Employee ID"])));
+			public bool HasUnknownEmployee(DataRow r) => 
+			Information.IsNothing(dataSet.Tables[1].Rows.Find(RuntimeHelpers.GetObjectValue(r["Employee ID"])));
 			[System.Runtime.CompilerServices.SpecialName]
-			public bool arm(DataRow r) => 
-			Information.IsNothing(aqw.Tables[2].Rows.Find(RuntimeHelpers.GetObjectValue(r["Class ID"])));
+			public bool HasUnknownClass1(DataRow r) => 
+			Information.IsNothing(dataSet.Tables[2].Rows.Find(RuntimeHelpers.GetObjectValue(r["Class ID"])));
 			[System.Runtime.CompilerServices.SpecialName]
-			public bool arn(DataRow r)
+			public bool HasUnknownLocation(DataRow r)
 			{
-				SYS_IE.ae.ak scope = new SYS_IE.ae.ak();
-				scope.ate = r;
-				return !Information.IsNothing(aqv.Rows.Cast<DataRow>().Where(scope.atf).FirstOrDefault()) & Information.IsNothing(aqw.Tables[4].Rows.Find(RuntimeHelpers.GetObjectValue(scope.ate["Location ID"])));
+				SYS_IE.RequestImportClosure.LocationCheckClosure scope = new SYS_IE.RequestImportClosure.LocationCheckClosure();
+				scope.row = r;
+				return !Information.IsNothing(sheetHeaders.Rows.Cast<DataRow>().Where(scope.IsSameEntry).FirstOrDefault()) & Information.IsNothing(dataSet.Tables[4].Rows.Find(RuntimeHelpers.GetObjectValue(scope.row["Location ID"])));
 			}
 			[System.Runtime.CompilerServices.SpecialName]
-			public bool aro(DataRow r) => 
-			Information.IsNothing(aqw.Tables[2].Rows.Find(RuntimeHelpers.GetObjectValue(r["Class ID"])));
+			public bool HasUnknownClass2(DataRow r) => 
+			Information.IsNothing(dataSet.Tables[2].Rows.Find(RuntimeHelpers.GetObjectValue(r["Class ID"])));
 			[System.Runtime.CompilerServices.SpecialName]
-			public bool arp(DataRow r) => 
-			Operators.CompareString(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Vendor ID"])), "", false) != 0 & Information.IsNothing(aqw.Tables[9].Rows.Find(RuntimeHelpers.GetObjectValue(r["Vendor ID"])));
+			public bool HasUnknownVendor(DataRow r) => 
+			Operators.CompareString(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Vendor ID"])), "", false) != 0 & Information.IsNothing(dataSet.Tables[9].Rows.Find(RuntimeHelpers.GetObjectValue(r["Vendor ID"])));
 			[System.Runtime.CompilerServices.SpecialName]
-			public bool arq(DataRow r)
+			public bool HasUnknownItem(DataRow r)
 			{
-				SYS_IE.ae.al scope = new SYS_IE.ae.al();
-				scope.atg = r;
-				return !Information.IsNothing(aqv.Rows.Cast<DataRow>().Where(scope.ath).FirstOrDefault()) & Information.IsNothing(aqw.Tables[5].Rows.Find(RuntimeHelpers.GetObjectValue(scope.atg["Item ID"])));
+				SYS_IE.RequestImportClosure.ItemCheckClosure scope = new SYS_IE.RequestImportClosure.ItemCheckClosure();
+				scope.row = r;
+				return !Information.IsNothing(sheetHeaders.Rows.Cast<DataRow>().Where(scope.IsSameEntry).FirstOrDefault()) & Information.IsNothing(dataSet.Tables[5].Rows.Find(RuntimeHelpers.GetObjectValue(scope.row["Item ID"])));
 			}
 			[System.Runtime.CompilerServices.SpecialName]
-			public bool arr(DataRow r)
+			public bool HasUnknownUom(DataRow r)
 			{
-				SYS_IE.ae.am scope = new SYS_IE.ae.am();
-				scope.ati = r;
-				bool inImport = !Information.IsNothing(aqv.Rows.Cast<DataRow>().Where(scope.atj).FirstOrDefault());
-				return inImport & Information.IsNothing(aqw.Tables[6].Rows.Find(new object[] {
-					RuntimeHelpers.GetObjectValue(scope.ati["Item ID"]),
-					RuntimeHelpers.GetObjectValue(scope.ati["Uom ID"])
+				SYS_IE.RequestImportClosure.UomCheckClosure scope = new SYS_IE.RequestImportClosure.UomCheckClosure();
+				scope.row = r;
+				bool inImport = !Information.IsNothing(sheetHeaders.Rows.Cast<DataRow>().Where(scope.IsSameEntry).FirstOrDefault());
+				return inImport & Information.IsNothing(dataSet.Tables[6].Rows.Find(new object[] {
+					RuntimeHelpers.GetObjectValue(scope.row["Item ID"]),
+					RuntimeHelpers.GetObjectValue(scope.row["Uom ID"])
 				}));
 			}
 			[System.Runtime.CompilerServices.SpecialName]
-			public void ars()
+			public void ResetProgress1()
 			{
-				arh.pbPro.Value = 0;
-				arh.pbPro.Maximum = are;
+				form.pbPro.Value = 0;
+				form.pbPro.Maximum = recordCount;
 			}
 			[System.Runtime.CompilerServices.SpecialName]
-			public void art()
+			public void ResetProgress2()
 			{
-				arh.pbPro.Value = 0;
-				arh.pbPro.Maximum = are;
+				form.pbPro.Value = 0;
+				form.pbPro.Maximum = recordCount;
 			}
 			[System.Runtime.CompilerServices.SpecialName]
-			public void aru(DataRow r)
+			public void MarkAdded(DataRow r)
 			{
-				arh.BeginInvoke(new MethodInvoker(arv));
-				arf = checked(arf + 1);
+				form.BeginInvoke(new MethodInvoker(ReportProgress));
+				rowIndex = checked(rowIndex + 1);
 				r.SetAdded();
 				System.Threading.Thread.Sleep(1);
 			}
 			[System.Runtime.CompilerServices.SpecialName]
-			public void arv()
+			public void ReportProgress()
 			{
-				if (arh.pbPro.Value < checked(are - 1))
+				if (form.pbPro.Value < checked(recordCount - 1))
 				{
-					Label loading = arh.lblLoading;
+					Label loading = form.lblLoading;
 					loading.Text = string.Concat(new string[] {
 						"Now importing ",
-						arh.ProgressValue,
+						form.ProgressValue,
 						" ",
-						Conversions.ToString(checked(arf - 1)),
+						Conversions.ToString(checked(rowIndex - 1)),
 						" of ",
-						Conversions.ToString(are),
+						Conversions.ToString(recordCount),
 						" records"
 					});
-					arh.lblPer.Text = ((double)checked((arf - 1) * 100) / (double)are).ToString("0.##") + " %";
-					ProgressBar progress = arh.pbPro;
+					form.lblPer.Text = ((double)checked((rowIndex - 1) * 100) / (double)recordCount).ToString("0.##") + " %";
+					ProgressBar progress = form.pbPro;
 					progress.Value = checked(progress.Value + 1);
 				}
 			}
 			[System.Runtime.CompilerServices.SpecialName]
-			public void arw()
+			public void CompleteProgress()
 			{
-				Label loading = arh.lblLoading;
+				Label loading = form.lblLoading;
 				loading.Text = string.Concat(new string[] {
 					"Now importing ",
-					arh.ProgressValue,
+					form.ProgressValue,
 					" ",
-					Conversions.ToString(checked(arf - 1)),
+					Conversions.ToString(checked(rowIndex - 1)),
 					" of ",
-					Conversions.ToString(are),
+					Conversions.ToString(recordCount),
 					" records"
 				});
-				arh.lblPer.Text = ((double)checked((arf - 1) * 100) / (double)are).ToString("0.##") + " %";
-				arh.pbPro.Value = arh.pbPro.Maximum;
+				form.lblPer.Text = ((double)checked((rowIndex - 1) * 100) / (double)recordCount).ToString("0.##") + " %";
+				form.pbPro.Value = form.pbPro.Maximum;
 			}
 			internal partial class af
 			{
 				public string arx;
-				public SYS_IE.ae ary;
+				public SYS_IE.RequestImportClosure ary;
 				[DebuggerNonUserCode()]
 				public af()
 				{
 				}
 				[DebuggerNonUserCode()]
-				public af(SYS_IE.ae.af other)
+				public af(SYS_IE.RequestImportClosure.af other)
 				{
 					if (other != null) arx = other.arx;
 				}

@@ -15,87 +15,87 @@ namespace IE
         }
 
         /// <summary>Employee import: last typed column, lookups, record count and index, the form.</summary>
-        internal partial class ab
+        internal partial class EmployeeImportClosure
         {
-            public int apn, apt, apu;
-            public DataSet apo;
-            public SYS_IE apv;
+            public int lastColumn, recordCount, rowIndex;
+            public DataSet dataSet;
+            public SYS_IE form;
         }
 
         /// <summary>Purchase request import: the scopes of one document and of one sheet row.</summary>
-        internal partial class ae
+        internal partial class RequestImportClosure
         {
             private static bool SameEntry(DataRow x, DataRow y) => CustomModule.NullOK(x["Entry No"]) == CustomModule.NullOK(y["Entry No"]);
 
-            internal class ah
+            internal class RequestRowClosure
             {
-                public DataRow asf;
+                public DataRow row;
 
-                /// <summary>Sums of one document's lines (asq sub-total, asn discount, asr/aso and ass/asp the VAT and WHT bases and their discounts).</summary>
-                internal class ai
+                /// <summary>Sums of one document's lines: the sub-total, the discount, the VAT and WHT bases and their discounts.</summary>
+                internal class RequestTotalsClosure
                 {
-                    public ae asy;
-                    public ah asx;
-                    public double asg, ash, asi, asl, asn, aso, asp, asq, asr, ass, ast, asu, asv, asw;
-                    public int ask;
-                    public List<DataRow> asj;
-                    public DataRow asm;
+                    public RequestImportClosure parent;
+                    public RequestRowClosure header;
+                    public double funDiscount, funVat, funWht, rate, discountTotal, vatBaseDiscount, whtBaseDiscount, subTotal, vatBase, whtBase, vat, vatPercent, wht, whtPercent;
+                    public int lineNumber;
+                    public List<DataRow> documentLines;
+                    public DataRow lastDiscountLine;
 
-                    public bool asz(DataRow r) => SameEntry(r, asx.asf);
+                    public bool IsLineOfHeader(DataRow r) => SameEntry(r, header.row);
 
-                    public void ata(DataRow r)
+                    public void AddAmounts(DataRow r)
                     {
-                        double amount = CustomModule.ToDouble(r["Amount"], (int)System.Math.Round(asy.aqx));
-                        double discount = CustomModule.ToDouble(amount * CustomModule.ToDouble(asx.asf["Discount %"], CustomModule.P_DEC_PER_SYS) / 100d, (int)System.Math.Round(asy.aqx));
-                        asq += amount;
-                        asn += discount;
-                        asr += amount;
-                        aso += discount;
-                        ass += amount;
-                        asp += discount;
+                        double amount = CustomModule.ToDouble(r["Amount"], (int)System.Math.Round(parent.amountDecimals));
+                        double discount = CustomModule.ToDouble(amount * CustomModule.ToDouble(header.row["Discount %"], CustomModule.P_DEC_PER_SYS) / 100d, (int)System.Math.Round(parent.amountDecimals));
+                        subTotal += amount;
+                        discountTotal += discount;
+                        vatBase += amount;
+                        vatBaseDiscount += discount;
+                        whtBase += amount;
+                        whtBaseDiscount += discount;
                     }
 
-                    public void atb(DataRow r)
+                    public void AddLine(DataRow r)
                     {
-                        DataRow line = asy.aqs.NewRow();
-                        foreach (DataColumn c in asy.aqs.Columns)
+                        DataRow line = parent.lines.NewRow();
+                        foreach (DataColumn c in parent.lines.Columns)
                         {
                             if (r.Table.Columns.Contains(c.ColumnName)) line[c] = r[c.ColumnName];
                         }
 
-                        if (asy.aqs.Columns.Contains("int_line")) line["int_line"] = ask;
-                        ask++;
-                        asy.aqs.Rows.Add(line);
+                        if (parent.lines.Columns.Contains("int_line")) line["int_line"] = lineNumber;
+                        lineNumber++;
+                        parent.lines.Rows.Add(line);
                     }
                 }
             }
 
-            internal class aj
+            internal class DeletedEntryClosure
             {
-                public DataRow atc;
+                public DataRow row;
 
-                public bool atd(DataRow r) => CustomModule.NullOK(r[0]) == CustomModule.NullOK(atc["Entry No"]);
+                public bool IsSameEntry(DataRow r) => CustomModule.NullOK(r[0]) == CustomModule.NullOK(row["Entry No"]);
             }
 
-            internal class ak
+            internal class LocationCheckClosure
             {
-                public DataRow ate;
+                public DataRow row;
 
-                public bool atf(DataRow r) => SameEntry(r, ate);
+                public bool IsSameEntry(DataRow r) => SameEntry(r, row);
             }
 
-            internal class al
+            internal class ItemCheckClosure
             {
-                public DataRow atg;
+                public DataRow row;
 
-                public bool ath(DataRow r) => SameEntry(r, atg);
+                public bool IsSameEntry(DataRow r) => SameEntry(r, row);
             }
 
-            internal class am
+            internal class UomCheckClosure
             {
-                public DataRow ati;
+                public DataRow row;
 
-                public bool atj(DataRow r) => SameEntry(r, ati);
+                public bool IsSameEntry(DataRow r) => SameEntry(r, row);
             }
         }
     }
