@@ -37,9 +37,7 @@ namespace IE
             {
                 this.form.lblLoading.Text = "Now exporting " + this.form.ProgressValue + " " + Conversions.ToString(checked(this.rowIndex - 1)) + " of " + Conversions.ToString(this.recordCount) + " records";
                 this.form.lblPer.Text = ((double)checked((this.rowIndex - 1) * 100) / (double)this.recordCount).ToString("0.##") + " %";
-                ProgressBar pbPro = this.form.pbPro;
-                int num = checked(pbPro.Value + 1);
-                pbPro.Value = num;
+                this.form.pbPro.Value = checked(this.form.pbPro.Value + 1);
             }
 
             public void CompleteExportProgress()
@@ -139,14 +137,12 @@ namespace IE
                     {
                         this.parent.form.lblLoading.Text = "Now exporting " + this.parent.form.ProgressValue + " " + Conversions.ToString(checked(this.parent.rowIndex - 1)) + " of " + Conversions.ToString(this.parent.recordCount) + " records";
                         this.parent.form.lblPer.Text = (((double)checked((this.parent.rowIndex - 1) * 100) / (double)this.parent.recordCount).ToString("0.##") + " %");
-                        ProgressBar pbPro = this.parent.form.pbPro;
-                        int num = checked(pbPro.Value + 1);
-                        pbPro.Value = num;
+                        this.parent.form.pbPro.Value = checked(this.parent.form.pbPro.Value + 1);
                     }
 
                     public void WriteCell(DataColumn c)
                     {
-                        this.sheet.worksheet.SetValue(this.parent.rowIndex, checked(this.parent.dataSet.Tables[this.parent.tableIndex].Columns.IndexOf(c) + 1), RuntimeHelpers.GetObjectValue(this.row[c.ColumnName]));
+                        this.sheet.worksheet.SetValue(this.parent.rowIndex, checked(this.parent.dataSet.Tables[this.parent.tableIndex].Columns.IndexOf(c) + 1), this.row[c.ColumnName]);
                     }
                 }
             }
@@ -179,7 +175,7 @@ namespace IE
                 }
             }
 
-            public bool BelongsToGroup(DataRow r) => Operators.ConditionalCompareObjectEqual(Strings.UCase(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r[1]))), this.group.Name.ItemCode, false);
+            public bool BelongsToGroup(DataRow r) => Operators.ConditionalCompareObjectEqual(Strings.UCase(CustomModule.NullOK(r[1])), this.group.Name.ItemCode, false);
 
             public void ResetProgress()
             {
@@ -191,9 +187,7 @@ namespace IE
             {
                 this.form.lblLoading.Text = "Now importing " + this.form.ProgressValue + " " + Conversions.ToString(checked(this.rowIndex - 1)) + " of " + Conversions.ToString(this.recordCount) + " records";
                 this.form.lblPer.Text = ((double)checked((this.rowIndex - 1) * 100) / (double)this.recordCount).ToString("0.##") + " %";
-                ProgressBar pbPro = this.form.pbPro;
-                int num = checked(pbPro.Value + 1);
-                pbPro.Value = num;
+                this.form.pbPro.Value = checked(this.form.pbPro.Value + 1);
             }
 
             public void CompleteProgress()
@@ -230,9 +224,9 @@ namespace IE
             {
             }
 
-            public bool BelongsToGroup(DataRow r) => Operators.ConditionalCompareObjectEqual(Strings.UCase(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Vendor Group Name"]))), this.group.Name.ItemCode, false);
+            public bool BelongsToGroup(DataRow r) => Operators.ConditionalCompareObjectEqual(Strings.UCase(CustomModule.NullOK(r["Vendor Group Name"])), this.group.Name.ItemCode, false);
 
-            public bool HasUnknownPayableAccount(DataRow r) => !(Operators.CompareString(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Payable Account"])).Trim(), "", false) == 0) & Information.IsNothing(this.dataSet.Tables[1].Rows.Find(RuntimeHelpers.GetObjectValue(r["Payable Account"])));
+            public bool HasUnknownPayableAccount(DataRow r) => !(Operators.CompareString(CustomModule.NullOK(r["Payable Account"]).Trim(), "", false) == 0) & Information.IsNothing(this.dataSet.Tables[1].Rows.Find(r["Payable Account"]));
 
             public void ResetProgress()
             {
@@ -244,16 +238,14 @@ namespace IE
             {
                 this.form.lblLoading.Text = "Now importing " + this.form.ProgressValue + " " + Conversions.ToString(checked(this.rowIndex - 1)) + " of " + Conversions.ToString(this.recordCount) + " records";
                 this.form.lblPer.Text = ((double)checked((this.rowIndex - 1) * 100) / (double)this.recordCount).ToString("0.##") + " %";
-                ProgressBar pbPro = this.form.pbPro;
-                int num = checked(pbPro.Value + 1);
-                pbPro.Value = num;
+                this.form.pbPro.Value = checked(this.form.pbPro.Value + 1);
             }
 
             public void MarkRowState(DataRow r)
             {
                 if (this.form.R_1.Checked)
                 {
-                    if (!Information.IsNothing(this.dataSet.Tables[2].Rows.Find(new object[] { RuntimeHelpers.GetObjectValue(r["var_type"]), RuntimeHelpers.GetObjectValue(r["var_groupid"]), RuntimeHelpers.GetObjectValue(r["var_subgroupid"]) })))
+                    if (!Information.IsNothing(this.dataSet.Tables[2].Rows.Find(new object[] { r["var_type"], r["var_groupid"], r["var_subgroupid"] })))
                     {
                         r.SetModified();
                     }
@@ -262,7 +254,7 @@ namespace IE
                         r.SetAdded();
                     }
                 }
-                else if (Information.IsNothing(this.dataSet.Tables[2].Rows.Find(new object[] { RuntimeHelpers.GetObjectValue(r["var_type"]), RuntimeHelpers.GetObjectValue(r["var_groupid"]), RuntimeHelpers.GetObjectValue(r["var_subgroupid"]) })))
+                else if (Information.IsNothing(this.dataSet.Tables[2].Rows.Find(new object[] { r["var_type"], r["var_groupid"], r["var_subgroupid"] })))
                 {
                     r.SetAdded();
                 }
@@ -302,9 +294,9 @@ namespace IE
             {
             }
 
-            public bool BelongsToGroup(DataRow r) => Operators.ConditionalCompareObjectEqual(Strings.UCase(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Customer Group Name"]))), this.group.Name.ItemCode, false);
+            public bool BelongsToGroup(DataRow r) => Operators.ConditionalCompareObjectEqual(Strings.UCase(CustomModule.NullOK(r["Customer Group Name"])), this.group.Name.ItemCode, false);
 
-            public bool HasUnknownReceivableAccount(DataRow r) => !(Operators.CompareString(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Receivable Account"])).Trim(), "", false) == 0) & Information.IsNothing(this.dataSet.Tables[1].Rows.Find(RuntimeHelpers.GetObjectValue(r["Receivable Account"])));
+            public bool HasUnknownReceivableAccount(DataRow r) => !(Operators.CompareString(CustomModule.NullOK(r["Receivable Account"]).Trim(), "", false) == 0) & Information.IsNothing(this.dataSet.Tables[1].Rows.Find(r["Receivable Account"]));
 
             public void ResetProgress()
             {
@@ -316,16 +308,14 @@ namespace IE
             {
                 this.form.lblLoading.Text = "Now importing " + this.form.ProgressValue + " " + Conversions.ToString(checked(this.rowIndex - 1)) + " of " + Conversions.ToString(this.recordCount) + " records";
                 this.form.lblPer.Text = ((double)checked((this.rowIndex - 1) * 100) / (double)this.recordCount).ToString("0.##") + " %";
-                ProgressBar pbPro = this.form.pbPro;
-                int num = checked(pbPro.Value + 1);
-                pbPro.Value = num;
+                this.form.pbPro.Value = checked(this.form.pbPro.Value + 1);
             }
 
             public void MarkRowState(DataRow r)
             {
                 if (this.form.R_1.Checked)
                 {
-                    if (!Information.IsNothing(this.dataSet.Tables[2].Rows.Find(new object[] { RuntimeHelpers.GetObjectValue(r["var_type"]), RuntimeHelpers.GetObjectValue(r["var_groupid"]), RuntimeHelpers.GetObjectValue(r["var_subgroupid"]) })))
+                    if (!Information.IsNothing(this.dataSet.Tables[2].Rows.Find(new object[] { r["var_type"], r["var_groupid"], r["var_subgroupid"] })))
                     {
                         r.SetModified();
                     }
@@ -334,7 +324,7 @@ namespace IE
                         r.SetAdded();
                     }
                 }
-                else if (Information.IsNothing(this.dataSet.Tables[2].Rows.Find(new object[] { RuntimeHelpers.GetObjectValue(r["var_type"]), RuntimeHelpers.GetObjectValue(r["var_groupid"]), RuntimeHelpers.GetObjectValue(r["var_subgroupid"]) })))
+                else if (Information.IsNothing(this.dataSet.Tables[2].Rows.Find(new object[] { r["var_type"], r["var_groupid"], r["var_subgroupid"] })))
                 {
                     r.SetAdded();
                 }
@@ -399,13 +389,13 @@ namespace IE
                 }
             }
 
-            public bool HasUnknownGroupType(DataRow r) => Information.IsNothing(this.dataSet.Tables[3].Rows.Find(RuntimeHelpers.GetObjectValue(r["Item Group Type"])));
+            public bool HasUnknownGroupType(DataRow r) => Information.IsNothing(this.dataSet.Tables[3].Rows.Find(r["Item Group Type"]));
 
-            public bool BelongsToGroup(DataRow r) => Operators.ConditionalCompareObjectEqual(Strings.UCase(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Item Group Name"]))), this.group.Name.ItemCode, false);
+            public bool BelongsToGroup(DataRow r) => Operators.ConditionalCompareObjectEqual(Strings.UCase(CustomModule.NullOK(r["Item Group Name"])), this.group.Name.ItemCode, false);
 
-            public bool HasInvalidShowOnPos(DataRow r) => !this.booleanValues.Contains<string>(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Show on POS"])));
+            public bool HasInvalidShowOnPos(DataRow r) => !this.booleanValues.Contains<string>(CustomModule.NullOK(r["Show on POS"]));
 
-            public bool HasInvalidInactive(DataRow r) => !this.booleanValues.Contains<string>(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Inactive"])));
+            public bool HasInvalidInactive(DataRow r) => !this.booleanValues.Contains<string>(CustomModule.NullOK(r["Inactive"]));
 
             public void ReadAccountCaption(DataRow r)
             {
@@ -437,7 +427,7 @@ namespace IE
                 string[] array = new string[] { "Inventory (Asset)", "Sale", "Sale Return", "Cost of Goods Sold (COGS)", this.account1Caption, this.account2Caption, this.account3Caption, this.account4Caption, this.account5Caption, "Inventory Adjustment Expense", "Internal Usage Expense", "Unearned Revenue", "Deferred Discount", "Accumulated Depreciation", "Depreciation Expense" };
                 foreach (string column in array)
                 {
-                    if (Operators.CompareString(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r[column])), "", false) != 0 && Information.IsNothing(this.dataSet.Tables[1].Rows.Find(RuntimeHelpers.GetObjectValue(r[column]))))
+                    if (Operators.CompareString(CustomModule.NullOK(r[column]), "", false) != 0 && Information.IsNothing(this.dataSet.Tables[1].Rows.Find(r[column])))
                     {
                         this.unknownAccountColumn = column;
                         return true;

@@ -25,29 +25,29 @@ namespace IE
 					Type columnType = form.Ds.Tables[0].Columns[i].DataType;
 					if (columnType == typeof(DateTime) || columnType == typeof(TimeSpan))
 					{
-						newRow[i] = RuntimeHelpers.GetObjectValue(Information.IsDate(RuntimeHelpers.GetObjectValue(r[i])) ? r[i] : DBNull.Value);
+						newRow[i] = Information.IsDate(r[i]) ? r[i] : DBNull.Value;
 					}
 					else if (columnType == typeof(int) || columnType == typeof(double) || columnType == typeof(decimal))
 					{
-						newRow[i] = RuntimeHelpers.GetObjectValue(Versioned.IsNumeric(RuntimeHelpers.GetObjectValue(r[i])) ? r[i] : (object)0);
+						newRow[i] = Versioned.IsNumeric(r[i]) ? r[i] : (object)0;
 					}
 					else
 					{
-						newRow[i] = RuntimeHelpers.GetObjectValue(r[i]);
+						newRow[i] = r[i];
 					}
 				}
-				DataRow existing = dataSet.Tables[0].Rows.Find(RuntimeHelpers.GetObjectValue(r["Employee ID"]));
+				DataRow existing = dataSet.Tables[0].Rows.Find(r["Employee ID"]);
 				if (Information.IsNothing(existing))
 				{
-					newRow[checked(lastColumn + 1)] = (object)(CustomModule.UID);
-					newRow[checked(lastColumn + 2)] = (object)(CustomModule.UID);
+					newRow[checked(lastColumn + 1)] = CustomModule.UID;
+					newRow[checked(lastColumn + 2)] = CustomModule.UID;
 					newRow[checked(lastColumn + 3)] = DateAndTime.Now;
 					newRow[checked(lastColumn + 4)] = DateAndTime.Now;
 				} else
 				{
-					newRow[checked(lastColumn + 1)] = RuntimeHelpers.GetObjectValue(existing["var_create"]);
-					newRow[checked(lastColumn + 2)] = (object)(CustomModule.UID);
-					newRow[checked(lastColumn + 3)] = RuntimeHelpers.GetObjectValue(existing["dat_create"]);
+					newRow[checked(lastColumn + 1)] = existing["var_create"];
+					newRow[checked(lastColumn + 2)] = CustomModule.UID;
+					newRow[checked(lastColumn + 3)] = existing["dat_create"];
 					newRow[checked(lastColumn + 4)] = DateAndTime.Now;
 				}
 				form.Ds.Tables[0].Rows.Add(newRow);
@@ -61,8 +61,7 @@ namespace IE
 			[global::System.Runtime.CompilerServices.SpecialName]
 			public void ReportProgress()
 			{
-				Label loading = form.lblLoading;
-				loading.Text = string.Concat(new string[] {
+				form.lblLoading.Text = string.Concat(new string[] {
 					"Now importing ",
 					form.ProgressValue,
 					" ",
@@ -72,14 +71,12 @@ namespace IE
 					" records"
 				});
 				form.lblPer.Text = ((double)checked((rowIndex - 1) * 100) / (double)recordCount).ToString("0.##") + " %";
-				ProgressBar progress = form.pbPro;
-				progress.Value = checked(progress.Value + 1);
+				form.pbPro.Value = checked(form.pbPro.Value + 1);
 			}
 			[global::System.Runtime.CompilerServices.SpecialName]
 			public void CompleteProgress()
 			{
-				Label loading = form.lblLoading;
-				loading.Text = string.Concat(new string[] {
+				form.lblLoading.Text = string.Concat(new string[] {
 					"Now importing ",
 					form.ProgressValue,
 					" ",
@@ -128,8 +125,8 @@ namespace IE
 					parent.form.BeginInvoke(new MethodInvoker(ReportProgress));
 					parent.rowIndex = checked(parent.rowIndex + 1);
 					bool exists = !Information.IsNothing(parent.dataSet.Tables[6].Rows.Find(new object[] {
-						RuntimeHelpers.GetObjectValue(r["int_id"]),
-						RuntimeHelpers.GetObjectValue(r["var_num"])
+						r["int_id"],
+						r["var_num"]
 					}));
 					if (parent.form.R_1.Checked)
 					{
@@ -146,8 +143,7 @@ namespace IE
 				[System.Runtime.CompilerServices.SpecialName]
 				public void ReportProgress()
 				{
-					Label loading = parent.form.lblLoading;
-					loading.Text = string.Concat(new string[] {
+					parent.form.lblLoading.Text = string.Concat(new string[] {
 						"Now importing ",
 						parent.form.ProgressValue,
 						" ",
@@ -157,14 +153,12 @@ namespace IE
 						" records"
 					});
 					parent.form.lblPer.Text = ((double)checked((parent.rowIndex - 1) * 100) / (double)parent.recordCount).ToString("0.##") + " %";
-					ProgressBar progress = parent.form.pbPro;
-					progress.Value = checked(progress.Value + 1);
+					parent.form.pbPro.Value = checked(parent.form.pbPro.Value + 1);
 				}
 				[System.Runtime.CompilerServices.SpecialName]
 				public void CompleteProgress()
 				{
-					Label loading = parent.form.lblLoading;
-					loading.Text = string.Concat(new string[] {
+					parent.form.lblLoading.Text = string.Concat(new string[] {
 						"Now importing ",
 						parent.form.ProgressValue,
 						" ",
@@ -196,10 +190,10 @@ namespace IE
 						if (!Information.IsNothing(field))
 						{
 							object[] values = new object[4];
-							values[0] = RuntimeHelpers.GetObjectValue(field[0]);
+							values[0] = field[0];
 							values[1] = "MT_EMP";
-							values[2] = RuntimeHelpers.GetObjectValue(row["Employee ID"]);
-							values[3] = RuntimeHelpers.GetObjectValue(row[s]);
+							values[2] = row["Employee ID"];
+							values[3] = row[s];
 							parent.parent.form.Ds.Tables[1].Rows.Add(values);
 						}
 					}
@@ -243,7 +237,7 @@ namespace IE
 				calc.parent = this;
 				calc.header = rowScope;
 				string currencyId = null;
-				employee = dataSet.Tables[1].Rows.Find(RuntimeHelpers.GetObjectValue(rowScope.row["Employee ID"]));
+				employee = dataSet.Tables[1].Rows.Find(rowScope.row["Employee ID"]);
 				if (!Information.IsNothing(employee))
 				{
 					currencyId = Conversions.ToString(employee["var_cur"]);
@@ -257,10 +251,10 @@ namespace IE
 				}
 				calc.documentLines = sheetLines.Rows.Cast<DataRow>().Where(calc.IsLineOfHeader).ToList();
 				calc.lastDiscountLine = calc.documentLines.Where(SYS_IE.IsDiscountLine).LastOrDefault();
-				calc.rate = CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(rowScope.row["Exchange Rate"]), rateDecimals);
+				calc.rate = CustomModule.ToDouble(rowScope.row["Exchange Rate"], rateDecimals);
 				calc.documentLines.ForEach(new Action<DataRow>(calc.AddAmounts));
-				calc.vatPercent = CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(rowScope.row["VAT %"]), CustomModule.P_DEC_PER_SYS);
-				calc.whtPercent = CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(rowScope.row["WHT %"]), CustomModule.P_DEC_PER_SYS);
+				calc.vatPercent = CustomModule.ToDouble(rowScope.row["VAT %"], CustomModule.P_DEC_PER_SYS);
+				calc.whtPercent = CustomModule.ToDouble(rowScope.row["WHT %"], CustomModule.P_DEC_PER_SYS);
 				calc.vat = checked(CustomModule.ToDouble(CustomModule.ToDouble(calc.vatBase - calc.vatBaseDiscount, (int)Math.Round(amountDecimals)) * calc.vatPercent / 100d, (int)Math.Round(amountDecimals)));
 				calc.wht = checked(CustomModule.ToDouble(CustomModule.ToDouble(calc.whtBase - calc.whtBaseDiscount, (int)Math.Round(amountDecimals)) * calc.whtPercent / 100d, (int)Math.Round(amountDecimals)));
 				double net = CustomModule.ToDouble(calc.subTotal - calc.discountTotal + calc.vat - calc.wht, checked((int)Math.Round(amountDecimals)));
@@ -296,13 +290,13 @@ namespace IE
 					if (!Information.IsNothing(whtRow)) whtRow["dou_funtaxdol1"] = CustomModule.ToDouble(Operators.AddObject(whtRow["dou_funtaxdol1"], calc.funWht), checked((int)Math.Round(funDecimals)));
 				}
 				headers.Rows.Add(new object[] {
-					RuntimeHelpers.GetObjectValue(rowScope.row["Entry No"]),
-					RuntimeHelpers.GetObjectValue(rowScope.row["Type"]),
-					RuntimeHelpers.GetObjectValue(rowScope.row["Employee ID"]),
-					RuntimeHelpers.GetObjectValue(rowScope.row["Class ID"]),
+					rowScope.row["Entry No"],
+					rowScope.row["Type"],
+					rowScope.row["Employee ID"],
+					rowScope.row["Class ID"],
 					"",
-					RuntimeHelpers.GetObjectValue(rowScope.row["Reference"]),
-					RuntimeHelpers.GetObjectValue(rowScope.row["Remark"]),
+					rowScope.row["Reference"],
+					rowScope.row["Remark"],
 					"",
 					"",
 					CustomModule.UID,
@@ -312,7 +306,7 @@ namespace IE
 					Conversions.ToDate(rowScope.row["Date (dd-MMM-YYYY)"]),
 					Conversions.ToDate(rowScope.row["Date (dd-MMM-YYYY)"]),
 					calc.subTotal,
-					CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(rowScope.row["Discount %"]), CustomModule.P_DEC_PER_SYS),
+					CustomModule.ToDouble(rowScope.row["Discount %"], CustomModule.P_DEC_PER_SYS),
 					calc.discountTotal,
 					calc.vatPercent,
 					calc.vatBase,
@@ -335,38 +329,38 @@ namespace IE
 				scope.row = r;
 				bool inImport = !Information.IsNothing(dataSet.Tables[0].Rows.Cast<DataRow>().Where(scope.IsSameEntry).FirstOrDefault());
 				return inImport & !Information.IsNothing(dataSet.Tables[0].Rows.Find(new object[] {
-					RuntimeHelpers.GetObjectValue(scope.row["Entry No"]),
+					scope.row["Entry No"],
 					"Deleted"
 				}));
 			}
 			[System.Runtime.CompilerServices.SpecialName]
 			public bool HasInvalidType(DataRow r) => 
-			!types.Contains(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Type"])));
+			!types.Contains(CustomModule.NullOK(r["Type"]));
 			[System.Runtime.CompilerServices.SpecialName]
 			public bool HasUnknownEmployee(DataRow r) => 
-			Information.IsNothing(dataSet.Tables[1].Rows.Find(RuntimeHelpers.GetObjectValue(r["Employee ID"])));
+			Information.IsNothing(dataSet.Tables[1].Rows.Find(r["Employee ID"]));
 			[System.Runtime.CompilerServices.SpecialName]
 			public bool HasUnknownClass1(DataRow r) => 
-			Information.IsNothing(dataSet.Tables[2].Rows.Find(RuntimeHelpers.GetObjectValue(r["Class ID"])));
+			Information.IsNothing(dataSet.Tables[2].Rows.Find(r["Class ID"]));
 			[System.Runtime.CompilerServices.SpecialName]
 			public bool HasUnknownLocation(DataRow r)
 			{
 				SYS_IE.RequestImportClosure.LocationCheckClosure scope = new SYS_IE.RequestImportClosure.LocationCheckClosure();
 				scope.row = r;
-				return !Information.IsNothing(sheetHeaders.Rows.Cast<DataRow>().Where(scope.IsSameEntry).FirstOrDefault()) & Information.IsNothing(dataSet.Tables[4].Rows.Find(RuntimeHelpers.GetObjectValue(scope.row["Location ID"])));
+				return !Information.IsNothing(sheetHeaders.Rows.Cast<DataRow>().Where(scope.IsSameEntry).FirstOrDefault()) & Information.IsNothing(dataSet.Tables[4].Rows.Find(scope.row["Location ID"]));
 			}
 			[System.Runtime.CompilerServices.SpecialName]
 			public bool HasUnknownClass2(DataRow r) => 
-			Information.IsNothing(dataSet.Tables[2].Rows.Find(RuntimeHelpers.GetObjectValue(r["Class ID"])));
+			Information.IsNothing(dataSet.Tables[2].Rows.Find(r["Class ID"]));
 			[System.Runtime.CompilerServices.SpecialName]
 			public bool HasUnknownVendor(DataRow r) => 
-			Operators.CompareString(CustomModule.NullOK(RuntimeHelpers.GetObjectValue(r["Vendor ID"])), "", false) != 0 & Information.IsNothing(dataSet.Tables[9].Rows.Find(RuntimeHelpers.GetObjectValue(r["Vendor ID"])));
+			Operators.CompareString(CustomModule.NullOK(r["Vendor ID"]), "", false) != 0 & Information.IsNothing(dataSet.Tables[9].Rows.Find(r["Vendor ID"]));
 			[System.Runtime.CompilerServices.SpecialName]
 			public bool HasUnknownItem(DataRow r)
 			{
 				SYS_IE.RequestImportClosure.ItemCheckClosure scope = new SYS_IE.RequestImportClosure.ItemCheckClosure();
 				scope.row = r;
-				return !Information.IsNothing(sheetHeaders.Rows.Cast<DataRow>().Where(scope.IsSameEntry).FirstOrDefault()) & Information.IsNothing(dataSet.Tables[5].Rows.Find(RuntimeHelpers.GetObjectValue(scope.row["Item ID"])));
+				return !Information.IsNothing(sheetHeaders.Rows.Cast<DataRow>().Where(scope.IsSameEntry).FirstOrDefault()) & Information.IsNothing(dataSet.Tables[5].Rows.Find(scope.row["Item ID"]));
 			}
 			[System.Runtime.CompilerServices.SpecialName]
 			public bool HasUnknownUom(DataRow r)
@@ -375,8 +369,8 @@ namespace IE
 				scope.row = r;
 				bool inImport = !Information.IsNothing(sheetHeaders.Rows.Cast<DataRow>().Where(scope.IsSameEntry).FirstOrDefault());
 				return inImport & Information.IsNothing(dataSet.Tables[6].Rows.Find(new object[] {
-					RuntimeHelpers.GetObjectValue(scope.row["Item ID"]),
-					RuntimeHelpers.GetObjectValue(scope.row["Uom ID"])
+					scope.row["Item ID"],
+					scope.row["Uom ID"]
 				}));
 			}
 			[System.Runtime.CompilerServices.SpecialName]
@@ -404,8 +398,7 @@ namespace IE
 			{
 				if (form.pbPro.Value < checked(recordCount - 1))
 				{
-					Label loading = form.lblLoading;
-					loading.Text = string.Concat(new string[] {
+					form.lblLoading.Text = string.Concat(new string[] {
 						"Now importing ",
 						form.ProgressValue,
 						" ",
@@ -415,15 +408,13 @@ namespace IE
 						" records"
 					});
 					form.lblPer.Text = ((double)checked((rowIndex - 1) * 100) / (double)recordCount).ToString("0.##") + " %";
-					ProgressBar progress = form.pbPro;
-					progress.Value = checked(progress.Value + 1);
+					form.pbPro.Value = checked(form.pbPro.Value + 1);
 				}
 			}
 			[System.Runtime.CompilerServices.SpecialName]
 			public void CompleteProgress()
 			{
-				Label loading = form.lblLoading;
-				loading.Text = string.Concat(new string[] {
+				form.lblLoading.Text = string.Concat(new string[] {
 					"Now importing ",
 					form.ProgressValue,
 					" ",

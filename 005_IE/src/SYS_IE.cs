@@ -14,41 +14,41 @@ namespace IE
     {
         private static double yk(System.Data.DataRow r)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(r.Field<object>("KHR")));
+            return Convert.ToDouble(r.Field<object>("KHR"));
         }
 
         private static double yl(System.Data.DataRow r)
         {
             // Reads the field as object rather than Field<double>, so a decimal or integer
             // Tax_On_Salary column converts without an unboxing cast error.
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(r.Field<object>("Tax_On_Salary")));
+            return Convert.ToDouble(r.Field<object>("Tax_On_Salary"));
         }
 
         private static int ym(System.Data.DataRow r)
         {
             // Conversions.ToInteger rounds fractional values to the nearest even integer (2.5
             // gives 2, 3.5 gives 4), so a fractional Spouse count is rounded, not truncated.
-            return Conversions.ToInteger(RuntimeHelpers.GetObjectValue(r.Field<object>("Spouse")));
+            return Conversions.ToInteger(r.Field<object>("Spouse"));
         }
 
         private static int yn(System.Data.DataRow r)
         {
             // Children uses the same rounding as Spouse. A value outside the int range throws
             // OverflowException.
-            return Conversions.ToInteger(RuntimeHelpers.GetObjectValue(r.Field<object>("Children")));
+            return Conversions.ToInteger(r.Field<object>("Children"));
         }
 
         private static double yo(System.Data.DataRow r)
         {
             // Allowance is read as object and converted, so it must not be DBNull.
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(r.Field<object>("Allowance")));
+            return Convert.ToDouble(r.Field<object>("Allowance"));
         }
 
         private static double yp(System.Data.DataRow r)
         {
             // Salary_Tax_Calculation_Base follows the same rule: any numeric column type is
             // accepted, but null is not.
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(r.Field<object>("Salary_Tax_Calculation_Base")));
+            return Convert.ToDouble(r.Field<object>("Salary_Tax_Calculation_Base"));
         }
 
         private static bool yq(System.Data.DataRow C_EMP)
@@ -70,87 +70,87 @@ namespace IE
         {
             // Spouse is read as a double here, but ym reads it as an int. The double path keeps
             // fractions.
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(SPOUSE.Field<object>("Spouse")));
+            return Convert.ToDouble(SPOUSE.Field<object>("Spouse"));
         }
 
         private static double yt(System.Data.DataRow SPOUSE)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(SPOUSE.Field<object>("Spouse")));
+            return Convert.ToDouble(SPOUSE.Field<object>("Spouse"));
         }
 
         private static double yu(System.Data.DataRow CHILDREN)
         {
             // Children is converted to double without rounding, unlike yn.
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(CHILDREN.Field<object>("Children")));
+            return Convert.ToDouble(CHILDREN.Field<object>("Children"));
         }
 
         private static double yv(System.Data.DataRow CHILDREN)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(CHILDREN.Field<object>("Children")));
+            return Convert.ToDouble(CHILDREN.Field<object>("Children"));
         }
 
         private static double yw(System.Data.DataRow USD)
         {
             // USD must be convertible to double. DBNull throws.
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(USD.Field<object>("USD")));
+            return Convert.ToDouble(USD.Field<object>("USD"));
         }
 
         private static double yx(System.Data.DataRow USD)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(USD.Field<object>("USD")));
+            return Convert.ToDouble(USD.Field<object>("USD"));
         }
 
         private static double yy(System.Data.DataRow KHR)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(KHR.Field<object>("KHR")));
+            return Convert.ToDouble(KHR.Field<object>("KHR"));
         }
 
         private static double yz(System.Data.DataRow KHR)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(KHR.Field<object>("KHR")));
+            return Convert.ToDouble(KHR.Field<object>("KHR"));
         }
 
         private static double za(System.Data.DataRow ALLOWANCE)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(ALLOWANCE.Field<object>("Allowance")));
+            return Convert.ToDouble(ALLOWANCE.Field<object>("Allowance"));
         }
 
         private static double zb(System.Data.DataRow ALLOWANCE)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(ALLOWANCE.Field<object>("Allowance")));
+            return Convert.ToDouble(ALLOWANCE.Field<object>("Allowance"));
         }
 
         private static double zc(System.Data.DataRow STCB)
         {
             // Reads the salary tax base with no rounding.
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(STCB.Field<object>("Salary_Tax_Calculation_Base")));
+            return Convert.ToDouble(STCB.Field<object>("Salary_Tax_Calculation_Base"));
         }
 
         private static double zd(System.Data.DataRow STCB)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(STCB.Field<object>("Salary_Tax_Calculation_Base")));
+            return Convert.ToDouble(STCB.Field<object>("Salary_Tax_Calculation_Base"));
         }
 
         private static double ze(System.Data.DataRow TOS)
         {
             // Tax_On_Salary helpers zf through zh and zo through zr read the same column the same
             // way.
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(TOS.Field<object>("Tax_On_Salary")));
+            return Convert.ToDouble(TOS.Field<object>("Tax_On_Salary"));
         }
 
         private static double zf(System.Data.DataRow TOS)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(TOS.Field<object>("Tax_On_Salary")));
+            return Convert.ToDouble(TOS.Field<object>("Tax_On_Salary"));
         }
 
         private static double zg(System.Data.DataRow TOS)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(TOS.Field<object>("Tax_On_Salary")));
+            return Convert.ToDouble(TOS.Field<object>("Tax_On_Salary"));
         }
 
         private static double zh(System.Data.DataRow TOS)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(TOS.Field<object>("Tax_On_Salary")));
+            return Convert.ToDouble(TOS.Field<object>("Tax_On_Salary"));
         }
 
         private static bool zi(System.Data.DataRow C_EMP)
@@ -168,43 +168,43 @@ namespace IE
         {
             // This reads USD by name, even though the parameter name suggests the same rows that
             // zi tests by position.
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(C_EMP.Field<object>("USD")));
+            return Convert.ToDouble(C_EMP.Field<object>("USD"));
         }
 
         private static double zl(System.Data.DataRow USD)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(USD.Field<object>("USD")));
+            return Convert.ToDouble(USD.Field<object>("USD"));
         }
 
         private static double zm(System.Data.DataRow C_EMP)
         {
             // Reads KHR by name with the same null rule as yk.
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(C_EMP.Field<object>("KHR")));
+            return Convert.ToDouble(C_EMP.Field<object>("KHR"));
         }
 
         private static double zn(System.Data.DataRow KHR)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(KHR.Field<object>("KHR")));
+            return Convert.ToDouble(KHR.Field<object>("KHR"));
         }
 
         private static double zo(System.Data.DataRow TOS)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(TOS.Field<object>("Tax_On_Salary")));
+            return Convert.ToDouble(TOS.Field<object>("Tax_On_Salary"));
         }
 
         private static double zp(System.Data.DataRow TOS)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(TOS.Field<object>("Tax_On_Salary")));
+            return Convert.ToDouble(TOS.Field<object>("Tax_On_Salary"));
         }
 
         private static double zq(System.Data.DataRow TOS)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(TOS.Field<object>("Tax_On_Salary")));
+            return Convert.ToDouble(TOS.Field<object>("Tax_On_Salary"));
         }
 
         private static double zr(System.Data.DataRow TOS)
         {
-            return Convert.ToDouble(RuntimeHelpers.GetObjectValue(TOS.Field<object>("Tax_On_Salary")));
+            return Convert.ToDouble(TOS.Field<object>("Tax_On_Salary"));
         }
 
         private static double zs(System.Data.DataRow r)
@@ -244,12 +244,12 @@ namespace IE
         {
             // Taxable_Value is rounded to an int with even rounding, so any cents are lost before
             // summing. For example, 1234.5 becomes 1234 and 1235.5 becomes 1236.
-            return Conversions.ToInteger(RuntimeHelpers.GetObjectValue(r.Field<object>("Taxable_Value")));
+            return Conversions.ToInteger(r.Field<object>("Taxable_Value"));
         }
 
         private static int zz(System.Data.DataRow r)
         {
-            return Conversions.ToInteger(RuntimeHelpers.GetObjectValue(r.Field<object>("Taxable_Value")));
+            return Conversions.ToInteger(r.Field<object>("Taxable_Value"));
         }
 
         private static double aaa(System.Data.DataRow r)
@@ -265,12 +265,12 @@ namespace IE
         private static int aac(System.Data.DataRow r)
         {
             // Taxable_Value is rounded to int with the same rules as zy.
-            return Conversions.ToInteger(RuntimeHelpers.GetObjectValue(r.Field<object>("Taxable_Value")));
+            return Conversions.ToInteger(r.Field<object>("Taxable_Value"));
         }
 
         private static int aad(System.Data.DataRow r)
         {
-            return Conversions.ToInteger(RuntimeHelpers.GetObjectValue(r.Field<object>("Taxable_Value")));
+            return Conversions.ToInteger(r.Field<object>("Taxable_Value"));
         }
 
         private static double aae(System.Data.DataRow r)
@@ -287,12 +287,12 @@ namespace IE
         private static int aag(System.Data.DataRow r)
         {
             // Integer rounding of KHR drops fractions, unlike yk, which keeps them as a double.
-            return Conversions.ToInteger(RuntimeHelpers.GetObjectValue(r.Field<object>("KHR")));
+            return Conversions.ToInteger(r.Field<object>("KHR"));
         }
 
         private static int aah(System.Data.DataRow r)
         {
-            return Conversions.ToInteger(RuntimeHelpers.GetObjectValue(r.Field<object>("KHR")));
+            return Conversions.ToInteger(r.Field<object>("KHR"));
         }
 
         private static double aai(System.Data.DataRow r)
@@ -321,7 +321,7 @@ namespace IE
             // Late-bound VB equality with binary text comparison, so a Type column stored as a
             // number or a numeric string both match 1. Predicates aam through acj pair a Type test
             // with a KHR or KHR1 reader for grouping declaration lines by type 1 to 5.
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 1, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 1, false);
         }
 
         private static double aan(System.Data.DataRow r)
@@ -333,7 +333,7 @@ namespace IE
 
         private static bool aao(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 1, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 1, false);
         }
 
         private static double aap(System.Data.DataRow r)
@@ -344,7 +344,7 @@ namespace IE
         private static bool aaq(System.Data.DataRow s)
         {
             // Selects Type 2 lines.
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 2, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 2, false);
         }
 
         private static double aar(System.Data.DataRow r)
@@ -354,7 +354,7 @@ namespace IE
 
         private static bool aas(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 2, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 2, false);
         }
 
         private static double aat(System.Data.DataRow r)
@@ -365,7 +365,7 @@ namespace IE
         private static bool aau(System.Data.DataRow s)
         {
             // Selects Type 3 lines.
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 3, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 3, false);
         }
 
         private static double aav(System.Data.DataRow r)
@@ -375,7 +375,7 @@ namespace IE
 
         private static bool aaw(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 3, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 3, false);
         }
 
         private static double aax(System.Data.DataRow r)
@@ -386,7 +386,7 @@ namespace IE
         private static bool aay(System.Data.DataRow s)
         {
             // Selects Type 4 lines.
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 4, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 4, false);
         }
 
         private static double aaz(System.Data.DataRow r)
@@ -396,7 +396,7 @@ namespace IE
 
         private static bool aba(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 4, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 4, false);
         }
 
         private static double abb(System.Data.DataRow r)
@@ -407,7 +407,7 @@ namespace IE
         private static bool abc(System.Data.DataRow s)
         {
             // Selects Type 5 lines.
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 5, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 5, false);
         }
 
         private static double abd(System.Data.DataRow r)
@@ -417,7 +417,7 @@ namespace IE
 
         private static bool abe(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 5, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 5, false);
         }
 
         private static double abf(System.Data.DataRow r)
@@ -439,7 +439,7 @@ namespace IE
         private static bool abi(System.Data.DataRow s)
         {
             // The second Type grouping sums the KHR column instead of KHR1.
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 1, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 1, false);
         }
 
         private static double abj(System.Data.DataRow r)
@@ -451,7 +451,7 @@ namespace IE
 
         private static bool abk(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 1, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 1, false);
         }
 
         private static double abl(System.Data.DataRow r)
@@ -461,7 +461,7 @@ namespace IE
 
         private static bool abm(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 2, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 2, false);
         }
 
         private static double abn(System.Data.DataRow r)
@@ -471,7 +471,7 @@ namespace IE
 
         private static bool abo(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 2, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 2, false);
         }
 
         private static double abp(System.Data.DataRow r)
@@ -481,7 +481,7 @@ namespace IE
 
         private static bool abq(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 3, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 3, false);
         }
 
         private static double abr(System.Data.DataRow r)
@@ -491,7 +491,7 @@ namespace IE
 
         private static bool abs(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 3, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 3, false);
         }
 
         private static double abt(System.Data.DataRow r)
@@ -501,7 +501,7 @@ namespace IE
 
         private static bool abu(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 4, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 4, false);
         }
 
         private static double abv(System.Data.DataRow r)
@@ -511,7 +511,7 @@ namespace IE
 
         private static bool abw(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 4, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 4, false);
         }
 
         private static double abx(System.Data.DataRow r)
@@ -521,7 +521,7 @@ namespace IE
 
         private static bool aby(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 5, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 5, false);
         }
 
         private static double abz(System.Data.DataRow r)
@@ -531,7 +531,7 @@ namespace IE
 
         private static bool aca(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 5, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 5, false);
         }
 
         private static double acb(System.Data.DataRow r)
@@ -553,7 +553,7 @@ namespace IE
         private static bool ace(System.Data.DataRow s)
         {
             // The third Type grouping returns to KHR1.
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 1, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 1, false);
         }
 
         private static double acf(System.Data.DataRow r)
@@ -563,7 +563,7 @@ namespace IE
 
         private static bool acg(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 1, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 1, false);
         }
 
         private static double ach(System.Data.DataRow r)
@@ -573,7 +573,7 @@ namespace IE
 
         private static bool aci(System.Data.DataRow s)
         {
-            return Operators.ConditionalCompareObjectEqual(RuntimeHelpers.GetObjectValue(s.Field<object>("Type")), 2, false);
+            return Operators.ConditionalCompareObjectEqual(s.Field<object>("Type"), 2, false);
         }
 
         private static double acj(System.Data.DataRow r)

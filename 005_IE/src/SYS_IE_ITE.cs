@@ -247,8 +247,8 @@ namespace IE
                 IsUpdateDatabase = true;
 
                 // The command builder produces the INSERT and UPDATE commands for Da[0]. It must
-                // exist before Update is called, even though the variable itself is never read.
-                var objSQL = new MySqlCommandBuilder(Da[0]);
+                // exist before Update is called.
+                new MySqlCommandBuilder(Da[0]);
                 this.Da[0].Update(closure.table);
 
                 this.BeginInvoke(new MethodInvoker(closure.CompleteProgress));

@@ -47,9 +47,9 @@ namespace Lib1
             [SpecialName()]
             public void AddRow(DataGridViewRow r)
             {
-                AmountTotal = CustomClass.CustomModule.ToDouble(AmountTotal + CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[5].Value), Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR);
-                AppliedTotal = CustomClass.CustomModule.ToDouble(AppliedTotal + CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[8].Value), Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR);
-                AdjustTotal = CustomClass.CustomModule.ToDouble(AdjustTotal + CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[9].Value), Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR);
+                AmountTotal = CustomClass.CustomModule.ToDouble(AmountTotal + CustomClass.CustomModule.ToDouble(r.Cells[5].Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR);
+                AppliedTotal = CustomClass.CustomModule.ToDouble(AppliedTotal + CustomClass.CustomModule.ToDouble(r.Cells[8].Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR);
+                AdjustTotal = CustomClass.CustomModule.ToDouble(AdjustTotal + CustomClass.CustomModule.ToDouble(r.Cells[9].Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR);
             }
         }
 
@@ -142,8 +142,8 @@ namespace Lib1
                 DataRowCollection o = Table.Rows;
                 // The lookup key has two parts: the row key from column 0 and the trimmed text of
                 // T_CUS.
-                var c = new object[] { RuntimeHelpers.GetObjectValue(r.Cells[0].Value), Owner.T_CUS.Text.Trim() };
-                return e & Information.IsNothing(o.Find(c)) & CustomClass.CustomModule.ToDouble(CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[8].Value), Owner.P_DEC_AMT_FOR) + CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[9].Value), Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR) > 0d;
+                var c = new object[] { r.Cells[0].Value, Owner.T_CUS.Text.Trim() };
+                return e & Information.IsNothing(o.Find(c)) & CustomClass.CustomModule.ToDouble(CustomClass.CustomModule.ToDouble(r.Cells[8].Value, Owner.P_DEC_AMT_FOR) + CustomClass.CustomModule.ToDouble(r.Cells[9].Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR) > 0d;
             }
 
             /// <summary>
@@ -153,11 +153,11 @@ namespace Lib1
             [SpecialName()]
             public bool ExceedsListedAmount(DataGridViewRow r)
             {
-                DataRow c = Table.Rows.Find(RuntimeHelpers.GetObjectValue(r.Cells[0].Value));
+                DataRow c = Table.Rows.Find(r.Cells[0].Value);
                 if (Information.IsNothing(c))
                     return true;
                 else
-                    return !r.IsNewRow & CustomClass.CustomModule.ToDouble(CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[8].Value), Owner.P_DEC_AMT_FOR) + CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[9].Value), Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR) > CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(c[5]), Owner.P_DEC_AMT_FOR);
+                    return !r.IsNewRow & CustomClass.CustomModule.ToDouble(CustomClass.CustomModule.ToDouble(r.Cells[8].Value, Owner.P_DEC_AMT_FOR) + CustomClass.CustomModule.ToDouble(r.Cells[9].Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR) > CustomClass.CustomModule.ToDouble(c[5], Owner.P_DEC_AMT_FOR);
             }
 
             internal class TempRowMatcher
@@ -206,7 +206,7 @@ namespace Lib1
                 // If no DT_TEMP row matches, the sum is 0, so any non-zero applied amount counts
                 // as changed.
                 double e = Owner.DT_TEMP.Rows.Cast<DataRow>().Where(c.MatchesTempRow).Sum(new Func<DataRow, double>(AP_RF.AppliedValue));
-                return !c.Row.IsNewRow & !(CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(c.Row.Cells[8].Value), Owner.P_DEC_AMT_FOR) == CustomClass.CustomModule.ToDouble(e, Owner.P_DEC_AMT_FOR));
+                return !c.Row.IsNewRow & !(CustomClass.CustomModule.ToDouble(c.Row.Cells[8].Value, Owner.P_DEC_AMT_FOR) == CustomClass.CustomModule.ToDouble(e, Owner.P_DEC_AMT_FOR));
             }
         }
 
@@ -246,7 +246,7 @@ namespace Lib1
 
                         // The stored record is looked up by the grid key. If none exists, nothing
                         // opens.
-                        retTable = CustomClass.CustomModule.GetTable("dorvolio_ap_ret T", "T.var_id", null, new object[] { "T.var_id", "=", RuntimeHelpers.GetObjectValue(row.Cells[0].Value) }, null, null);
+                        retTable = CustomClass.CustomModule.GetTable("dorvolio_ap_ret T", "T.var_id", null, new object[] { "T.var_id", "=", row.Cells[0].Value }, null, null);
                         if (retTable.Rows.Count > 0)
                         {
                             // An open AP_RET child is reused, so double-clicking again does not
@@ -282,7 +282,7 @@ namespace Lib1
                             return;
                         }
 
-                        dnTable = CustomClass.CustomModule.GetTable("dorvolio_ap_dn T", "T.var_id", null, new object[] { "T.var_id", "=", RuntimeHelpers.GetObjectValue(row.Cells[0].Value) }, null, null);
+                        dnTable = CustomClass.CustomModule.GetTable("dorvolio_ap_dn T", "T.var_id", null, new object[] { "T.var_id", "=", row.Cells[0].Value }, null, null);
                         if (dnTable.Rows.Count > 0)
                         {
                             dnChild = CustomClass.CustomModule.GetChild("AP_DN", "AP_DN");
@@ -314,7 +314,7 @@ namespace Lib1
                             return;
                         }
 
-                        pyTable = CustomClass.CustomModule.GetTable("dorvolio_ap_py T", "T.var_id", null, new object[] { "T.var_id", "=", RuntimeHelpers.GetObjectValue(row.Cells[0].Value) }, null, null);
+                        pyTable = CustomClass.CustomModule.GetTable("dorvolio_ap_py T", "T.var_id", null, new object[] { "T.var_id", "=", row.Cells[0].Value }, null, null);
                         if (pyTable.Rows.Count > 0)
                         {
                             pyChild = CustomClass.CustomModule.GetChild("AP_PY", "AP_PY");
@@ -373,8 +373,8 @@ namespace Lib1
             [SpecialName()]
             public void AddRow(DataGridViewRow r)
             {
-                AppliedTotal += CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[8].Value), Owner.P_DEC_AMT_FOR);
-                AdjustTotal += CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[9].Value), Owner.P_DEC_AMT_FOR);
+                AppliedTotal += CustomClass.CustomModule.ToDouble(r.Cells[8].Value, Owner.P_DEC_AMT_FOR);
+                AdjustTotal += CustomClass.CustomModule.ToDouble(r.Cells[9].Value, Owner.P_DEC_AMT_FOR);
             }
         }
 
@@ -475,13 +475,13 @@ namespace Lib1
         [SpecialName()]
         private bool HasBalance(DataGridViewRow r)
         {
-            return !r.IsNewRow & CustomClass.CustomModule.ToDouble(CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[8].Value), P_DEC_AMT_FOR) + CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[9].Value), P_DEC_AMT_FOR), P_DEC_AMT_FOR) > 0d;
+            return !r.IsNewRow & CustomClass.CustomModule.ToDouble(CustomClass.CustomModule.ToDouble(r.Cells[8].Value, P_DEC_AMT_FOR) + CustomClass.CustomModule.ToDouble(r.Cells[9].Value, P_DEC_AMT_FOR), P_DEC_AMT_FOR) > 0d;
         }
 
         [SpecialName()]
         private double RowBalance(DataGridViewRow r)
         {
-            return CustomClass.CustomModule.ToDouble(CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[8].Value), P_DEC_AMT_FOR) + CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[9].Value), P_DEC_AMT_FOR), P_DEC_AMT_FOR);
+            return CustomClass.CustomModule.ToDouble(CustomClass.CustomModule.ToDouble(r.Cells[8].Value, P_DEC_AMT_FOR) + CustomClass.CustomModule.ToDouble(r.Cells[9].Value, P_DEC_AMT_FOR), P_DEC_AMT_FOR);
         }
 
         [SpecialName()]
@@ -519,7 +519,7 @@ namespace Lib1
             [SpecialName()]
             public bool MatchesBalance(DataGridViewRow r)
             {
-                return CustomClass.CustomModule.ToDouble(CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[5].Value), Owner.P_DEC_AMT_FOR) - CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[8].Value), Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR) == CustomClass.CustomModule.ToDouble(Values[0], Owner.P_DEC_AMT_FOR);
+                return CustomClass.CustomModule.ToDouble(CustomClass.CustomModule.ToDouble(r.Cells[5].Value, Owner.P_DEC_AMT_FOR) - CustomClass.CustomModule.ToDouble(r.Cells[8].Value, Owner.P_DEC_AMT_FOR), Owner.P_DEC_AMT_FOR) == CustomClass.CustomModule.ToDouble(Values[0], Owner.P_DEC_AMT_FOR);
             }
         }
 
@@ -542,7 +542,7 @@ namespace Lib1
         [SpecialName()]
         private bool HasNonZeroBalance(DataGridViewRow r)
         {
-            return !r.IsNewRow & !(CustomClass.CustomModule.ToDouble(CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[8].Value), P_DEC_AMT_FOR) + CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[9].Value), P_DEC_AMT_FOR), P_DEC_AMT_FOR) == 0d);
+            return !r.IsNewRow & !(CustomClass.CustomModule.ToDouble(CustomClass.CustomModule.ToDouble(r.Cells[8].Value, P_DEC_AMT_FOR) + CustomClass.CustomModule.ToDouble(r.Cells[9].Value, P_DEC_AMT_FOR), P_DEC_AMT_FOR) == 0d);
         }
 
         [SpecialName()]
@@ -619,13 +619,13 @@ namespace Lib1
             {
                 // Checked arithmetic makes an overflowing counter throw instead of wrapping.
                 Counter = checked(Counter + 1);
-                Applied = CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[8].Value), Owner.P_DEC_AMT_FOR);
-                Adjust = CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[9].Value), Owner.P_DEC_AMT_FOR);
+                Applied = CustomClass.CustomModule.ToDouble(r.Cells[8].Value, Owner.P_DEC_AMT_FOR);
+                Adjust = CustomClass.CustomModule.ToDouble(r.Cells[9].Value, Owner.P_DEC_AMT_FOR);
                 Total = CustomClass.CustomModule.ToDouble(Adjust + Applied, Owner.P_DEC_AMT_FOR);
-                DataRow c = RateTable.Rows.Find(RuntimeHelpers.GetObjectValue(r.Cells[0].Value));
+                DataRow c = RateTable.Rows.Find(r.Cells[0].Value);
                 // A document with no row in RateTable falls back to a rate of 1, so its functional
                 // amount equals its foreign amount.
-                RowRate = Information.IsNothing(c) ? 1d : CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(c[1]), Owner.P_DEC_RATE_FOR);
+                RowRate = Information.IsNothing(c) ? 1d : CustomClass.CustomModule.ToDouble(c[1], Owner.P_DEC_RATE_FOR);
                 // Functional total uses this row's own rate, rounded to P_DEC_AMT_FUN. For
                 // example, applied 40.00 plus adjust 10.00 gives Total 50.00, and at a row rate of
                 // 1.25 FunTotal is 62.50.
@@ -639,7 +639,7 @@ namespace Lib1
                 FunAdjust = CustomClass.CustomModule.ToDouble(Adjust * Rate, Owner.P_DEC_AMT_FUN);
                 // The line number is the grid index plus one, so report rows are numbered from 1
                 // in grid order, including any rows skipped by the caller's filter.
-                Owner.Ds.Tables[0].Rows.Add(DocumentId, checked(r.Index + 1), RuntimeHelpers.GetObjectValue(r.Cells[0].Value), RuntimeHelpers.GetObjectValue(r.Cells[7].Value), Applied, Adjust, FunApplied, FunAdjust);
+                Owner.Ds.Tables[0].Rows.Add(DocumentId, checked(r.Index + 1), r.Cells[0].Value, r.Cells[7].Value, Applied, Adjust, FunApplied, FunAdjust);
             }
 
             /// <summary>
@@ -669,7 +669,7 @@ namespace Lib1
         [SpecialName()]
         private bool HasZeroBalance(DataGridViewRow r)
         {
-            return !r.IsNewRow & CustomClass.CustomModule.ToDouble(CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[8].Value), P_DEC_AMT_FOR) + CustomClass.CustomModule.ToDouble(RuntimeHelpers.GetObjectValue(r.Cells[9].Value), P_DEC_AMT_FOR), P_DEC_AMT_FOR) == 0d;
+            return !r.IsNewRow & CustomClass.CustomModule.ToDouble(CustomClass.CustomModule.ToDouble(r.Cells[8].Value, P_DEC_AMT_FOR) + CustomClass.CustomModule.ToDouble(r.Cells[9].Value, P_DEC_AMT_FOR), P_DEC_AMT_FOR) == 0d;
         }
     }
 }
