@@ -19,7 +19,7 @@ Partial Class JC_JOB
 
     ' The fields of the job, its tasks (GB1) and the sixteen amounts (GB2: budget, actual, billable
     ' and invoice, each by item, account, text and in total). The controls the code names are
-    ' declared in JC_JOB.vb and JC_JOB.2.vb.
+    ' declared in JC_JOB.vb and JC_JOB.Handlers.vb.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.MAIN = New System.Windows.Forms.MenuStrip()
