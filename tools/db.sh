@@ -21,5 +21,5 @@ if [ "${1:-}" = "--reset" ] || ! sql -e "USE dorvolio" 2>/dev/null; then
     CREATE USER IF NOT EXISTS 'dorvolio'@'localhost' IDENTIFIED BY 'dorvolio';
     CREATE USER IF NOT EXISTS 'dorvolio'@'127.0.0.1' IDENTIFIED BY 'dorvolio';
     GRANT ALL ON dorvolio.* TO 'dorvolio'@'localhost'; GRANT ALL ON dorvolio.* TO 'dorvolio'@'127.0.0.1';"
-  for f in "$root"/0*/sql/*.sql; do sql dorvolio < "$f"; done
+  for part in CustomClass Lib5 SCHOOL IE Lib1 MT POS Rep1; do for f in "$root/$part"/sql/*.sql; do sql dorvolio < "$f"; done; done
 fi

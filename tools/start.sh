@@ -5,5 +5,5 @@ set -euo pipefail
 root=$(cd "$(dirname "$0")/.." && pwd)
 cd "$root"
 bash tools/db.sh
-dotnet build 001_DORVOLIO/src/DORVOLIO.vbproj -nologo -v q
-MONO_IOMAP=all exec mono 001_DORVOLIO/src/bin/Debug/net48/DORVOLIO.exe
+dotnet build DORVOLIO/src/DORVOLIO.vbproj -nologo -v q
+MONO_IOMAP=all exec mono DORVOLIO/src/bin/Debug/net48/DORVOLIO.exe
