@@ -10,7 +10,6 @@ namespace IE
     using System.Data;
     using System.Diagnostics;
     using System.Linq;
-    using System.Runtime.CompilerServices;
     using System.Windows.Forms;
 
     public partial class SYS_IE : Form
