@@ -467,7 +467,6 @@ Public Class APP_DOC
                                                  "var_desc", Me.T_DESC.Text.Trim, _
                                                  "var_pmttype", Me.T_METH.Text.Trim, _
                                                  "var_pmtref", Me.T_METH_REF.Text.Trim, _
-                                                 "var_create", CustomClass.CustomModule.UID, _
                                                  "dat_modify", Now, _
                                                  "dat_date", Me.D_DATE.Value.Date.Add(Now.TimeOfDay), _
                                                  "dou_app", ToDouble(Me.L_7.Text.Trim, Me.P_DEC_AMT_FOR), _
@@ -549,7 +548,6 @@ Public Class APP_DOC
                                                  "var_desc", Me.T_DESC.Text.Trim, _
                                                  "var_pmttype", Me.T_METH.Text.Trim, _
                                                  "var_pmtref", Me.T_METH_REF.Text.Trim, _
-                                                 "var_create", CustomClass.CustomModule.UID, _
                                                  "dat_modify", Now, _
                                                  "dat_date", Me.D_DATE.Value.Date.Add(Now.TimeOfDay), _
                                                  "dou_app", ToDouble(Me.L_7.Text.Trim, Me.P_DEC_AMT_FOR), _
