@@ -70,7 +70,7 @@ Public Class CTR_ITE
             AddHandler itm.Click, AddressOf MYCLICK
             ' Insertion order matters: the page handler maps each tile to the data row with the
             ' same Controls index.
-            TBL.Controls.Add(itm, i - 1, 0)
+            TBL.Controls.Add(itm, (i - 1) Mod COL_COUNT, (i - 1) \ COL_COUNT)
         Next
 
     End Sub
