@@ -46,7 +46,7 @@ Public Class CTR_OTL_GRO
 
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -78,7 +78,7 @@ Public Class CTR_OTL_GRO
             Dim CTR_1 As MyOtlGroup = TBL.Controls(0)
             If CTR_1.Visible = True Then CTR_1.Performclick()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
