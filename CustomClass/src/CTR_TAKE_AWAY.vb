@@ -56,7 +56,7 @@ Public Class CTR_TAKE_AWAY
             CTR.Text = "ITE_" & i
             CTR.Image = Nothing
             CTR.Dock = DockStyle.Fill
-            TBL.Controls.Add(CTR, i - 1, 0)
+            TBL.Controls.Add(CTR, (i - 1) Mod COL_COUNT, (i - 1) \ COL_COUNT)
 
         Next
         ' With a single page the pager is hidden and 10px of bottom padding replaces it.
