@@ -83,7 +83,7 @@ Public Class SYS_DISC
 
         If sender Is T_PER Then
             ' A subtotal of 250 at 10 percent gives 25.00 with 2 amount decimals.
-            T_DOL.Text = ToDoubleFormat((P_AMT * ((ToDouble(T_PER.Text.Trim, P_DEC_PER_SYS) / 100))), P_DEC_AMT)
+            T_DOL.Text = ToDoubleFormat((P_AMT * ((ToDouble(T_PER.Text.Trim, P_DEC_PER) / 100))), P_DEC_AMT)
         Else
             ' A 25 discount on 250 gives back 10 percent.
             T_PER.Text = ToDouble((ToDouble(T_DOL.Text.Trim, P_DEC_AMT) * 100) / P_AMT, P_DEC_PER)
