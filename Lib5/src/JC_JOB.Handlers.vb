@@ -230,5 +230,6 @@ Partial Public Class JC_JOB
 
         ' The history opens modally, so this form waits until it is closed.
         A.ShowDialog()
+        A.Dispose()
     End Sub
 End Class
