@@ -444,8 +444,10 @@ Public Class SCH_ITE_PRI
                     DgvR.Cells("Item ID").Value = dr.Cells(0).Value
                     DgvR.Cells("Item Name").Value = dr.Cells(1).Value
                     Dim MyArr As List(Of Object) = MyDefUomAndPrice(DgvR.Cells("Item ID").Value, "")
-                    Dim R1 As DataRow = TryCast(MyArr(0), DataRow)
-                    DgvR.Cells("UOM Code").Value = R1("DEF_UOM")
+                    If MyArr.Count > 0 Then
+                        Dim R1 As DataRow = TryCast(MyArr(0), DataRow)
+                        DgvR.Cells("UOM Code").Value = R1("DEF_UOM")
+                    End If
                     F1.Close()
                 Case CTRL_KEYPRESS.T_UOM_CODE
                     Dim DgvR As DataGridViewRow = Me.DGV.Rows(Me.DGV.CurrentCell.RowIndex)
@@ -485,7 +487,7 @@ Public Class SCH_ITE_PRI
                                     Dim cols As String() = Item.Trim.Split(vbTab)
                                     Me.DGV.Rows.Add(cols)
                                 Else
-                                    Dim cols As String() = Item.Split(vbTab)
+                                    Dim cols As String() = Item.TrimStart(ControlChars.Lf).Split(vbTab)
                                     Dim r1 As DataGridViewRow = Me.DGV.Rows(Me.DGV.CurrentCell.RowIndex + rowIndex)
                                     For i = 0 To cols.Length - 1
                                         r1.Cells(Me.DGV.CurrentCell.ColumnIndex + i).Value = cols(i)
