@@ -176,8 +176,9 @@ Public Class SCH_SESSION
                         Ds.Tables(0).Rows.Cast(Of DataRow)().ToList().ForEach(Sub(r) r.SetModified()) '// Flag For Update
 
                         '// Update On Database
-                        Dim Cmd = New MySqlCommandBuilder(Da(0))
-                        Da(0).Update(Ds.Tables(0))
+                        Using Cmd = New MySqlCommandBuilder(Da(0))
+                            Da(0).Update(Ds.Tables(0))
+                        End Using
 
                         '// Collect revision
                         Dim LogIdColl() As Object = Ls.Select(Function(r) r.Cells(0).Value).ToArray()
@@ -219,15 +220,16 @@ Public Class SCH_SESSION
             If Not IsNothing(DGV.CurrentCell) Then
                 Dim Row = DGV.Rows(DGV.CurrentCell.RowIndex)
                 If Not IsNothing(Row) Then
-                    Dim Doc As New MT_UPLOAD()
-                    With Doc
-                        .Param.Add("SCH_SESSION")
-                        .Param.Add(CType(Row.Cells(0).Value, String))
-                        .ShowDialog()
+                    Using Doc As New MT_UPLOAD()
+                        With Doc
+                            .Param.Add("SCH_SESSION")
+                            .Param.Add(CType(Row.Cells(0).Value, String))
+                            .ShowDialog()
 
-                        '// MY ATTACH FILE
-                        Call CustomModule.MyAttachFile("SCH_SESSION\" & CustomModule.NullOK(Row.Cells(0).Value), "", M_ATTACH)
-                    End With
+                            '// MY ATTACH FILE
+                            Call CustomModule.MyAttachFile("SCH_SESSION\" & CustomModule.NullOK(Row.Cells(0).Value), "", M_ATTACH)
+                        End With
+                    End Using
 
                 End If
             End If
@@ -265,23 +267,25 @@ Public Class SCH_SESSION
             End If
         ElseIf sender Is M_IMPORT Then
 
-            Dim Imp As SYS_IE = New SYS_IE(SYS_IE.IMP_EXP.IMPORT, SYS_IE.FORM_NAME.Session, "session")
-            Imp.Text = "Session"
-            With Imp
-                If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    ' The list is reloaded only when the import dialog returns OK.
-                    Call Loading()
-                End If
-            End With
+            Using Imp As SYS_IE = New SYS_IE(SYS_IE.IMP_EXP.IMPORT, SYS_IE.FORM_NAME.Session, "session")
+                Imp.Text = "Session"
+                With Imp
+                    If .ShowDialog() = Windows.Forms.DialogResult.OK Then
+                        ' The list is reloaded only when the import dialog returns OK.
+                        Call Loading()
+                    End If
+                End With
+            End Using
 
 
         ElseIf sender Is M_EXPORT Then
 
-            Dim Exp As SYS_IE = New SYS_IE(SYS_IE.IMP_EXP.EXPORT, SYS_IE.FORM_NAME.Session, "session")
-            Exp.Text = "Session"
-            With Exp
-                .ShowDialog()
-            End With
+            Using Exp As SYS_IE = New SYS_IE(SYS_IE.IMP_EXP.EXPORT, SYS_IE.FORM_NAME.Session, "session")
+                Exp.Text = "Session"
+                With Exp
+                    .ShowDialog()
+                End With
+            End Using
 
         ElseIf sender Is MS_CLOSE Then
             Me.Close()
