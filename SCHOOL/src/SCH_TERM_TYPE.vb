@@ -147,9 +147,10 @@ Public Class SCH_TERM_TYPE
                         Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.SMS_EDIT, {"term type", String.Join(", ", v)})
                     End If
                 End If
-                ' Edited is reset only on this path. A failed validation or an exception leaves it
-                ' True.
-                ClearCtrl({T_ID, T_NAME, T_DESC, T_NUM_DAY, T_NUM_TERM, K_INA, COM_PERIOD}, True) : Ls.Clear() : Edited = False
+                ' Edited is reset only on this path, and grid edits still pending after an insert
+                ' keep it True. A failed validation or an exception leaves it True.
+                If T_ID.Text.Trim = "" Then Ls.Clear()
+                ClearCtrl({T_ID, T_NAME, T_DESC, T_NUM_DAY, T_NUM_TERM, K_INA, COM_PERIOD}, True) : Edited = Ls.Count > 0
             Catch ex As Exception
                 Loading_Message(MSG_TYPE.ERROR_, MSG_KEY.ERROR_MESSAGE, {ex.Message})
             End Try
