@@ -431,10 +431,12 @@ Public Class FL_USER_PER
                 Dim DT As DataTable = TryCast(DGV2.DataSource, DataTable)
                 ' Writes column 4 of the underlying rows, which is the report permission.
                 DT.Rows.Cast(Of DataRow).ToList.ForEach(Sub(r As DataRow) r(4) = Checked)
+                Edited = True
                 DGV2.DataSource = DT
             Case 2
                 Dim DT As DataTable = TryCast(DGV3.DataSource, DataTable)
                 DT.Rows.Cast(Of DataRow).ToList.ForEach(Sub(r As DataRow) r(2) = Checked)
+                Edited = True
                 DGV3.DataSource = DT
         End Select
     End Sub
