@@ -328,9 +328,9 @@ Public Class MT_PMT_TERM
                         Loading_Message(MSG_TYPE.SUC, MSG_KEY.UPDATE, {"payment term", String.Join(", ", Str)})
                     End If
                 End If
+                If T_ID.Text.Trim = "" Then Ls.Clear()
                 ClearCtrl({T_ID, T_NAME, T_DAY_DISC1, T_DAY_DUE1, T_DISC1, T_DAY_DISC2, T_DAY_DUE2, T_DISC2, T_MIN_PAY, T_DAY_DUE1, K_INA, C_TYPE}, True)
-                Ls.Clear()
-                Edited = False
+                Edited = Ls.Count > 0
                 ' A modal caller receives Yes after a successful save, and the form closes.
                 If Modal = True Then DialogResult = Windows.Forms.DialogResult.Yes : Exit Sub
             Catch ex As Exception
@@ -394,8 +394,8 @@ Public Class MT_PMT_TERM
                     Loading_Message(MSG_TYPE.SUC, MSG_KEY.DELE1, {"payment term", COD})
                     DGV.SelectedRows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) DGV.Rows.Remove(r))
                     ClearCtrl({T_ID, T_NAME, T_DAY_DISC1, T_DAY_DUE1, T_DISC1, T_DAY_DISC2, T_DAY_DUE2, T_DISC2, T_MIN_PAY, T_DAY_DUE1, K_INA}, True)
-                    Ls.Clear()
-                    Edited = False
+                    Ls.RemoveAll(Function(r) NullOK(r.Cells(0).Value) = COD)
+                    Edited = Ls.Count > 0
                 End If
             End If
         ElseIf sender Is M_PS Then
