@@ -267,12 +267,13 @@ Public Class MT_PREFIX
         ' Only DGV1 is committed here before Edited is read.
         DGV1.EndEdit()
         If Edited Then
-            ' e.Cancel is set only for Cancel. Yes saves first and then lets the form close, and
-            ' No closes without saving.
+            ' e.Cancel is set for Cancel, and for Yes when the save did not complete. Yes saves
+            ' first and then lets the form close, and No closes without saving.
             Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, AppMsg)
                 Case MsgBoxResult.Yes
                     ' PerformClick goes through M_SAVE_Click and runs MyInsert_Detail.
                     M_SAVE.PerformClick()
+                    If Edited Then e.Cancel = True
                 Case MsgBoxResult.Cancel
                     e.Cancel = True
             End Select
