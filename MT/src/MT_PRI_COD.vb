@@ -65,7 +65,7 @@ Public Class MT_PRI_COD
   ''' </summary>
   Private Sub MS_SAVE_Click(sender As Object, e As EventArgs) Handles M_SAVE.Click, M_NEW.Click, M_DELETE.Click, M_CLOSE.Click, M_IMPORT.Click, M_EXPORT.Click, M_DUP.Click, M_ATTACH.Click
     If sender Is M_NEW Then
-      If MyPermission(FrmRep.Normal, Permission.Edit, UCase(Name)) = True Then Exit Sub
+      If MyPermission(FrmRep.Normal, Permission.Add, UCase(Name)) = True Then Exit Sub
       DGV.EndEdit()
       If Edited = True Then
         Select Case MsgBox("Do you want to save your changes?", vbQuestion + vbYesNoCancel, AppMsg)
@@ -89,9 +89,9 @@ Public Class MT_PRI_COD
       Try
 
         If T_ID.Text.Trim <> "" Then
-          If MyPermission(FrmRep.Normal, Permission.Edit, UCase(Name)) = True Then Exit Sub
-        Else
           If MyPermission(FrmRep.Normal, Permission.Add, UCase(Name)) = True Then Exit Sub
+        Else
+          If MyPermission(FrmRep.Normal, Permission.Edit, UCase(Name)) = True Then Exit Sub
         End If
 
         If Permission_Save() = True Then Exit Sub
@@ -148,9 +148,9 @@ Public Class MT_PRI_COD
 
         End If
 
+        If T_ID.Text.Trim = "" Then Ls.Clear()
         Call ClearCtrl({T_ID, T_NAME, T_DESC, K_DEF, K_INA}, True)
-        Ls.Clear()
-        Edited = False
+        Edited = Ls.Count > 0
         If Modal = True Then Me.DialogResult = Windows.Forms.DialogResult.Yes
 
       Catch ex As Exception
@@ -158,7 +158,7 @@ Public Class MT_PRI_COD
       End Try
 
     ElseIf sender Is M_DUP Then
-      If MyPermission(FrmRep.Normal, Permission.Edit, UCase(Name)) = True Then Exit Sub
+      If MyPermission(FrmRep.Normal, Permission.Add, UCase(Name)) = True Then Exit Sub
       If IsNothing(DGV.CurrentCell) = False Then
         With DGV.Rows(DGV.CurrentCell.RowIndex)
           T_ID.Text = NullOK(.Cells(0).Value)
