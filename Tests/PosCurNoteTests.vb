@@ -35,7 +35,7 @@ Public Class PosCurNoteTests
                    Dim Rows = Query("SELECT int_id, var_cur, var_name, var_desc, dou_conv, tin_inactive FROM pos_cur_note ORDER BY dou_conv")
                    Assert.Equal(2, Rows.Rows.Count)
                    Dim Ten = Rows.Rows(0)
-                   Assert.Equal({"10", "eur", "Ten", "Ten note", "10", "0"}, Ten.ItemArray.Select(Function(v) CStr(v)).ToArray)
+                   Assert.Equal({"2", "eur", "Ten", "Ten note", "10", "0"}, Ten.ItemArray.Select(Function(v) CStr(v)).ToArray)
                    Form.Close()
                    Dim Again = Open()
                    Assert.Equal({"eur", "USD"}, Again.DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells("Currency Code").Value)).ToArray)

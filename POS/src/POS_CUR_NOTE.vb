@@ -81,7 +81,7 @@ Public Class POS_CUR_NOTE
                 If Not row.IsNewRow Then
                     ' Values are given in table column order. The conversion is rounded to 2
                     ' places, the same rounding the duplicate check uses.
-                    Ds.Tables(0).Rows.Add(ToDouble(row.Cells("Notes Conversion").Value, 2), row.Cells("Currency Code").Value, row.Cells("Notes Name").Value, row.Cells("Description").Value, ToDouble(row.Cells("Notes Conversion").Value, 2), ToBoolean(row.Cells("Inactive").Value))
+                    Ds.Tables(0).Rows.Add(row.Index + 1, row.Cells("Currency Code").Value, row.Cells("Notes Name").Value, row.Cells("Description").Value, ToDouble(row.Cells("Notes Conversion").Value, 2), ToBoolean(row.Cells("Inactive").Value))
                 End If
             Next
 
