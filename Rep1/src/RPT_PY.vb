@@ -145,6 +145,7 @@ Public Class RPT_PY
                 DTS.Tables(1).Rows.Cast(Of DataRow).Where(Function(r1 As DataRow) ToDouble(r1.Item("int_line"), 0) = 0).ToList.ForEach(Sub(r1 As DataRow) DGV.Rows.Add(r1.ItemArray))
             End If
         Catch ex As Exception
+            Loading_Message(MSG_TYPE.Critical, MSG_KEY.Custom, {ex.Message})
         End Try
     End Sub
 
@@ -412,16 +413,17 @@ Public Class RPT_PY
         If EditMode And PrintMode Then
             Dim vR As CrystalReportViewer = TryCast(sender, CrystalReportViewer)
             If vR.Cursor <> Cursors.WaitCursor Then
+                RemoveHandler vR.CursorChanged, AddressOf Delegate_MyResetSignature
                 MyResetSignature()
             End If
         End If
     End Sub
     ''' <summary>
-    ''' Writes the loaded signature rows back over the live edits. Template editing is skipped
+    ''' Writes the loaded signature rows back over the live edits. A saved template is skipped
     ''' because Save stores the grid on purpose.
     ''' </summary>
     Public Sub MyResetSignature()
-        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple And DialogResult = DialogResult.OK Then
         Else
             DGV.EndEdit()
             ' All grid rows share one int_line, taken from column 7 of the first row. An empty
