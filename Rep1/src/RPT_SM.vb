@@ -149,7 +149,7 @@ Public Class RPT_SM
                 Call (From r1 As DataRow In DTS.Tables(1).Rows Where ToDouble(r1("int_line"), 0) = 0).ToList.ForEach(Sub(r1) DGV.Rows.Add(r1.ItemArray))
             End If
         Catch ex As Exception
-
+            Loading_Message(MSG_TYPE.Error, MSG_KEY.Exception, ex.Message)
         End Try
     End Sub
 
@@ -434,6 +434,7 @@ Public Class RPT_SM
             Dim CRV = TryCast(sender, CrystalDecisions.Windows.Forms.CrystalReportViewer)
             ' The viewer shows WaitCursor while the report is loading.
             If CRV.Cursor <> Cursors.WaitCursor Then
+                RemoveHandler CRV.CursorChanged, AddressOf Delegate_MyResetSignature
                 MyResetSignature()
             End If
         End If
