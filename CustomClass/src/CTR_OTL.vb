@@ -55,7 +55,7 @@ Public Class CTR_OTL
             OTL.Text = "ITE_" & I
             OTL.Image = Nothing
             OTL.Dock = DockStyle.Fill
-            TBL.Controls.Add(OTL, I - 1, 0)
+            TBL.Controls.Add(OTL, (I - 1) Mod COL_COUNT, (I - 1) \ COL_COUNT)
         Next
         If PAGE_COUNT = 1 Then
             MyPage1.Visible = False
