@@ -40,6 +40,7 @@ Public Class TileTests
                    Host(Outlets)
                    Outlets.LOAD_DATA("G5")
                    Assert.Equal({"Table 1", "Table 2"}, Shown(Outlets.TBL))
+                   Assert.Equal(New TableLayoutPanelCellPosition(1, 2), Outlets.TBL.GetCellPosition(Outlets.TBL.Controls(9)))
                    Dim First = CType(Outlets.TBL.Controls(0), MyOtl)
                    Assert.Equal(3.0, First.CUS_COUNT)
                    Assert.Equal(New DateTime(2026, 12, 15, 12, 30, 0), CDate(First.DAT_START))
@@ -61,6 +62,7 @@ Public Class TileTests
                    Items.LOAD_DATA("DRINK")
                    Assert.Equal({"Coffee", "Tea"}, Shown(Items.TBL))
                    Assert.False(Items.MyPage1.Visible)
+                   Assert.Equal(New TableLayoutPanelCellPosition(0, 1), Items.TBL.GetCellPosition(Items.TBL.Controls(4)))
                    Dim Coffee = CType(Items.TBL.Controls(0), MyItem)
                    Assert.True(Coffee.Is_VAT)
                    Assert.True(CType(Items.TBL.Controls(1), MyItem).No_Disc)
@@ -73,13 +75,14 @@ Public Class TileTests
     <Fact>
     Public Sub TakeAwayOrdersShowTheirCustomersAndRefreshKeepsThePage()
         Ui.Run(Sub()
-                   Query("DELETE FROM pos_take_away; UPDATE pos_menu_layout SET int_col = 2, int_row = 1 WHERE var_id = 'TAKE_AWAY';
+                   Query("DELETE FROM pos_take_away; UPDATE pos_menu_layout SET int_col = 1, int_row = 2 WHERE var_id = 'TAKE_AWAY';
                           INSERT INTO pos_take_away (var_id, var_name, var_cusname, var_tel, dat_date) VALUES ('O1','Order 1','Dara','012','2026-12-15 10:00:00'),('O2','Order 2',NULL,NULL,NULL),('O3','Order 3','Sok','099','2026-12-15 11:00:00')")
                    Try
                        Dim Orders As New CTR_TAKE_AWAY
                        Host(Orders)
                        Orders.LOAD_DATA()
                        Assert.Equal({"Order 1", "Order 2"}, Shown(Orders.TBL))
+                       Assert.Equal(New TableLayoutPanelCellPosition(0, 1), Orders.TBL.GetCellPosition(Orders.TBL.Controls(1)))
                        Assert.Equal("Dara", CType(Orders.TBL.Controls(0), MyTakeAway).CUS_NAME)
                        Assert.Equal("", CType(Orders.TBL.Controls(1), MyTakeAway).CUS_NAME)
                        Orders.MyPage1.P_Performclick(CType(Orders.MyPage1.TBL.Controls(1), PictureBox))
