@@ -174,7 +174,7 @@ Public Class RPT_CS
             End If
 
         Catch ex As Exception
-
+            Loading_Message(MSG_TYPE.Critical, MSG_KEY.Custom, ex.Message)
         End Try
     End Sub
 
@@ -435,13 +435,14 @@ Public Class RPT_CS
             ' The viewer shows the wait cursor while the report loads. The edited lines are
             ' restored only after that, so the report prints with them.
             If CRV.Cursor <> Cursors.WaitCursor Then
+                RemoveHandler CRV.CursorChanged, AddressOf Delegate_MyResetSignature
                 MyResetSignature()
             End If
         End If
     End Sub
     Public Sub MyResetSignature()
-        ' In template editing, Save writes the lines itself, so no restore is done.
-        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Exit Sub
+        ' A saved template had its lines written by Save, so no restore is done.
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple And Me.DialogResult = Windows.Forms.DialogResult.OK Then Exit Sub
 
         DGV.EndEdit()
 

@@ -133,6 +133,7 @@ Public Class RPT_JC_JOB
                 Call (From r1 As DataRow In Me.DTS.Tables(1).Rows Where ToDouble(r1("int_line"), 0) = 0).ToList.ForEach(Sub(r1) Me.DGV.Rows.Add(r1.ItemArray))
             End If
         Catch ex As Exception
+            Loading_Message(MSG_TYPE.Value, MSG_KEY.Exception, ex.Message)
         End Try
     End Sub
 
@@ -356,14 +357,15 @@ Public Class RPT_JC_JOB
         If Me.EditMode And Me.PrintMode Then
             Dim CRV As CrystalDecisions.Windows.Forms.CrystalReportViewer = TryCast(sender, CrystalDecisions.Windows.Forms.CrystalReportViewer)
             If CRV.Cursor <> Cursors.WaitCursor Then
+                RemoveHandler CRV.CursorChanged, AddressOf Delegate_MyResetSignature
                 MyResetSignature()
             End If
         End If
     End Sub
 
     Sub MyResetSignature()
-        ' Template editing saves its own lines, so there is nothing to restore here.
-        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then Return
+        ' A saved template had its lines written by Save, so there is nothing to restore here.
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple And Me.DialogResult = Windows.Forms.DialogResult.OK Then Return
         Me.DGV.EndEdit()
         ' Nothing is restored if the grid has no rows.
         Dim ic As DataGridViewCell = (From r As DataGridViewRow In Me.DGV.Rows Select r.Cells(7)).FirstOrDefault

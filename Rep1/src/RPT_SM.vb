@@ -441,7 +441,7 @@ Public Class RPT_SM
     End Sub
 
     Public Sub MyResetSignature()
-        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple Then
+        If C_PRO_PRINT.DropDownStyle = ComboBoxStyle.Simple And DialogResult = Windows.Forms.DialogResult.OK Then
 
         Else
             DGV.EndEdit()
