@@ -200,6 +200,7 @@ Public Class FL_USER_PER
             Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, AppMsg)
                 Case MsgBoxResult.Yes
                     M_SAVE.PerformClick()
+                    If Edited Then e.Cancel = True
                 Case MsgBoxResult.No
                     DialogResult = Windows.Forms.DialogResult.Cancel
                 Case MsgBoxResult.Cancel

@@ -109,6 +109,7 @@ Public Class POS_CUR_NOTE
             Select Case MsgBox("Do you want to save your changes?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, AppMsg)
                 Case MsgBoxResult.Yes
                     M_SAVE.PerformClick()
+                    If Edited Then e.Cancel = True
                 Case MsgBoxResult.No
                 Case MsgBoxResult.Cancel
                     e.Cancel = True
