@@ -6,8 +6,8 @@ Public Class RepTests
         Return DirectCast(Form.Controls.Find(Name, True).FirstOrDefault, T)
     End Function
 
-    Private Shared Function Sign(ByVal Modid As String) As String
-        Return CStr(Query("SELECT CONCAT_WS(' ', var_desc1, var_empid) FROM dorvolio_sys_sign WHERE var_id = '" & Modid & "' AND int_line = 1 AND int_sortor = 1").Rows(0)(0))
+    Private Shared Function Sign(ByVal Modid As String, Optional ByVal Line As Integer = 1) As String
+        Return CStr(Query("SELECT CONCAT_WS(' ', var_desc1, var_empid) FROM dorvolio_sys_sign WHERE var_id = '" & Modid & "' AND int_line = " & Line & " AND int_sortor = 1").Rows(0)(0)).Trim
     End Function
 
     <Theory>
@@ -32,6 +32,12 @@ Public Class RepTests
                    Assert.EndsWith(File, Viewer.RepPath)
                    Viewer.Close()
                    Query("DELETE FROM dorvolio_sys_pro_pri_2 WHERE var_modid = '" & Modid & "'")
+                   ' A template closed unsaved puts back what its signature edits wrote to the shown lines.
+                   Use(Item("TPL"), Work:=Sub(Form)
+                           Ctl(Of DataGridView)(Form, "DGV").Rows(0).Cells("Employee ID").Value = "E9"
+                           Form.Close()
+                       End Sub)
+                   Assert.Equal("Prepared by", Sign(Modid, 0))
                    Assert.Equal({"The template name cannot be blank. Please specify a name."}, Use(Item("TPL"), Work:=Sub(Form)
                            Dim Save = DirectCast(CallByName(Form, "M_SAVE", CallType.Get), ToolStripItem)
                            Save.PerformClick()
