@@ -183,9 +183,9 @@ Public Class MT_LOC
                 End If
                 ' These lines are reached only when the save completed. Edited stays True after
                 ' any early exit, which FormClosing relies on.
+                If T_ID.Text.Trim = "" Then Ls.Clear()
                 Call ClearCtrl(New Control() {T_ID, T_NAME, T_ADDR, T_DESC, K_INA, K_POS}, True)
-                Ls.Clear()
-                Edited = False
+                Edited = Ls.Count > 0
             Catch ex As Exception
                 Call Loading_Message(MSG_TYPE._Error_, MSG_KEY._V009, New String() {ex.Message})
             End Try
@@ -238,8 +238,8 @@ Public Class MT_LOC
 
                     DGV.SelectedRows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) DGV.Rows.Remove(r))
                     Call ClearCtrl(New Control() {T_ID, T_NAME, T_ADDR, T_DESC, K_INA, K_POS}, True)
-                    Ls.Clear()
-                    Edited = False
+                    Ls.RemoveAll(Function(r) NullOK(r.Cells(0).Value) = ID)
+                    Edited = Ls.Count > 0
                 End If
             End If
         ElseIf sender Is M_IMPORT Then

@@ -147,8 +147,9 @@ Public Class MT_OPT
                 End If
                 ' This runs only when no exception was thrown. After a failure, Edited stays True
                 ' and the pending edits remain in Ls.
+                If T_NAME.Text.Trim = "" Then Ls.Clear()
                 ClearCtrl({T_NAME, T_DESC, T_SORT, K_ITE, K_EMP, K_CUS, K_VEN, K_REQ, K_INA, C_TYPE}, True)
-                Ls.Clear() : Edited = False
+                Edited = Ls.Count > 0
             Catch ex As Exception
                 Loading_Message(MSG_TYPE.Error_Message, MSG_KEY.Customize, ex.Message)
             End Try
@@ -197,7 +198,7 @@ Public Class MT_OPT
                     ' The grid row is removed only after the database delete and the log entry.
                     DGV.SelectedRows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) DGV.Rows.Remove(r))
                     ClearCtrl({T_NAME, T_DESC, T_SORT, K_ITE, K_EMP, K_CUS, K_VEN, K_REQ, K_INA, C_TYPE}, True)
-                    Ls.Clear() : Edited = False
+                    Ls.RemoveAll(Function(r) NullOK(r.Cells(0).Value) = pk) : Edited = Ls.Count > 0
                 End If
             End If
         ElseIf sender Is M_IMPORT Then

@@ -136,9 +136,9 @@ Public Class MT_PMT_METH
                         Call Loading_Message(MSG_TYPE.Information, MSG_KEY.Sys_Edited, {"payment method", String.Join(", ", KeyValue)})
                     End If
                 End If
+                If T_ID.Text.Trim = "" Then Ls.Clear()
                 ClearCtrl({T_ID, T_NAME, T_DESC, K_INA}, True)
-                Ls.Clear()
-                Edited = False
+                Edited = Ls.Count > 0
                 ' Setting DialogResult closes the form when it was shown modally.
                 If Me.Modal = True Then Me.DialogResult = Windows.Forms.DialogResult.Yes
             Catch ex As Exception
@@ -187,8 +187,8 @@ Public Class MT_PMT_METH
                     Call Loading_Message(MSG_TYPE.Information, MSG_KEY.Sys_Deleted, {"payment method", KeyId})
                     DGV.SelectedRows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) DGV.Rows.Remove(r))
                     ClearCtrl({T_ID, T_NAME, T_DESC, K_INA}, True)
-                    Ls.Clear()
-                    Edited = False
+                    Ls.RemoveAll(Function(r) NullOK(r.Cells(0).Value) = KeyId)
+                    Edited = Ls.Count > 0
                 End If
             End If
         ElseIf sender Is M_IMPORT Then

@@ -179,10 +179,10 @@ Public Class MT_POS
                         Loading_Message(MSG_TYPE.Success, MSG_KEY.UpdateSuccess, {"position", String.Join(", ", ls_tmp)})
                     End If
                 End If
-                ' Both save paths end here, leaving no pending edits.
+                ' Both save paths end here. Grid edits still pending after an insert stay pending.
+                If T_ID.Text.Trim = "" Then Ls.Clear()
                 ClearCtrl({T_ID, T_NAME, T_ADDR, T_DESC, K_INA}, True)
-                Ls.Clear()
-                Edited = False
+                Edited = Ls.Count > 0
             Catch ex As Exception
                 Loading_Message(MSG_TYPE.Critical, MSG_KEY.ErrorSaving, {ex.Message})
             End Try
@@ -231,8 +231,8 @@ Public Class MT_POS
                     DGV.SelectedRows.Cast(Of DataGridViewRow)().ToList.ForEach(Sub(r) DGV.Rows.Remove(r))
 
                     ClearCtrl({T_ID, T_NAME, T_ADDR, T_DESC, K_INA}, True)
-                    Ls.Clear()
-                    Edited = False
+                    Ls.RemoveAll(Function(r) NullOK(r.Cells(0).Value) = ID)
+                    Edited = Ls.Count > 0
                 End If
             End If
         ElseIf sender Is M_IMPORT Then

@@ -203,7 +203,7 @@ Public Class MT_PRI_COD
           DGV.SelectedRows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) DGV.Rows.Remove(r))
 
           Call ClearCtrl({T_ID, T_NAME, T_DESC, K_DEF, K_INA}, True)
-          Ls.Clear() : Edited = False
+          Ls.RemoveAll(Function(r) NullOK(r.Cells(0).Value) = Val) : Edited = Ls.Count > 0
         End If
       End If
 

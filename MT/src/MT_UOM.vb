@@ -168,7 +168,8 @@ Public Class MT_UOM
                 End If
 
                 '--> RESET
-                Call ClearCtrl(New Control() {T_ID, T_NAME, T_DESC, K_INA}, True) : Call Ls.Clear() : Edited = False
+                If T_ID.Text.Trim() = "" Then Call Ls.Clear()
+                Call ClearCtrl(New Control() {T_ID, T_NAME, T_DESC, K_INA}, True) : Edited = Ls.Count > 0
 
             Catch ex As Exception
                 Call Loading_Message(MSG_TYPE.ERR, MSG_KEY.ERROR, {ex.Message})
@@ -224,7 +225,7 @@ Public Class MT_UOM
 
                     '-- DISPLAY & RESET & SELECT
                     Call DGV.SelectedRows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) DGV.Rows.Remove(r))
-                    Call ClearCtrl(New Control() {T_ID, T_NAME, T_DESC, K_INA}, True) : Call Ls.Clear() : Edited = False
+                    Call ClearCtrl(New Control() {T_ID, T_NAME, T_DESC, K_INA}, True) : Call Ls.RemoveAll(Function(r) NullOK(r.Cells(0).Value) = BusinessId) : Edited = Ls.Count > 0
                 End If
             End If
 

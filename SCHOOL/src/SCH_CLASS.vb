@@ -245,11 +245,11 @@ Public Class SCH_CLASS
 
                     End If
                 End If
+                If T_ID.Text.Trim = "" Then Ls.Clear()
                 ClearCtrl(New Control() {T_ID, T_NAME, T_DESC, T_PROG_TYPE, T_PROG_TYPE_NAME, T_GRADE, T_GRADE_NAME, T_SESSION, T_SESS_NAME, K_INA}, True)
-                Ls.Clear()
                 ' Edited is cleared only after a save completes. Every early exit leaves it True,
                 ' which Form_FormClosing relies on.
-                Edited = False
+                Edited = Ls.Count > 0
             Catch ex As Exception
                 Loading_Message(MSG_TYPE.ErrorSave, MSG_KEY.errSave, New String() {ex.Message})
             End Try
@@ -309,8 +309,8 @@ Public Class SCH_CLASS
                     'REMOVE DELETED ROWS ON CUSTOM DATAGRIDVIEW
                     CType(DGV.SelectedRows, DataGridViewSelectedRowCollection).Cast(Of DataGridViewRow)().ToList().ForEach(Sub(r) DGV.Rows.Remove(r))
                     ClearCtrl(New Control() {T_ID, T_NAME, T_DESC, T_PROG_TYPE, T_PROG_TYPE_NAME, T_GRADE, T_GRADE_NAME, T_SESSION, T_SESS_NAME, K_INA}, True)
-                    Ls.Clear()
-                    Edited = False
+                    Ls.RemoveAll(Function(r) NullOK(r.Cells(0).Value) = ID)
+                    Edited = Ls.Count > 0
                 End If
             End If
         ElseIf sender Is M_IMPORT Then

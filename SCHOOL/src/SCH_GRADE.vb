@@ -234,9 +234,9 @@ Public Class SCH_GRADE
 
                 ' Reached only when nothing threw. Form closing relies on Edited staying True
                 ' after a failed or stopped save.
+                If T_ID.Text.Trim = "" Then Ls.Clear()
                 ClearCtrl({T_ID, T_NAME, T_DESC, T_TERM_TYPE, T_TERM_TYPE_NAME, K_INA}, True)
-                Ls.Clear()
-                Edited = False
+                Edited = Ls.Count > 0
             Catch ex As Exception
                 Loading_Message(MSG_TYPE.MSG_Error, MSG_KEY.Msg_29, {ex.Message})
             End Try
@@ -296,8 +296,8 @@ Public Class SCH_GRADE
                     ' The row is removed locally instead of reloading the page.
                     DGV.SelectedRows.Cast(Of DataGridViewRow).ToList().ForEach(Sub(r) DGV.Rows.Remove(r))
                     ClearCtrl({T_ID, T_NAME, T_DESC, T_TERM_TYPE, T_TERM_TYPE_NAME, K_INA}, True)
-                    Ls.Clear()
-                    Edited = False
+                    Ls.RemoveAll(Function(r) NullOK(r.Cells(0).Value) = ID)
+                    Edited = Ls.Count > 0
                 End If
             End If
         ElseIf sender Is M_IMPORT Then

@@ -170,9 +170,9 @@ Public Class SCH_PROG_TYPE
                 End If
                 ' Reached only when no step above exited or threw, so Edited stays True after a
                 ' refused or failed save.
+                If T_ID.Text.Trim = "" Then Ls.Clear()
                 ClearCtrl({T_ID, T_NAME, T_DESC, T_TERM_TYPE, T_TERM_TYPE_NAME, K_INA}, True)
-                Ls.Clear()
-                Edited = False
+                Edited = Ls.Count > 0
             Catch ex As Exception
                 Loading_Message(MSG_TYPE.Critical, MSG_KEY.ErrSys, ex.Message)
             End Try
@@ -218,8 +218,8 @@ Public Class SCH_PROG_TYPE
                     Loading_Message(MSG_TYPE.Information, MSG_KEY.Delete, "Program Type", Str)
                     DGV.SelectedRows.Cast(Of DataGridViewRow)().ToList().ForEach(Sub(r As DataGridViewRow) DGV.Rows.Remove(r))
                     ClearCtrl({T_ID, T_NAME, T_DESC, T_TERM_TYPE, T_TERM_TYPE_NAME, K_INA}, True)
-                    Ls.Clear()
-                    Edited = False
+                    Ls.RemoveAll(Function(r) NullOK(r.Cells(0).Value) = Str)
+                    Edited = Ls.Count > 0
                 End If
             End If
         ElseIf sender Is M_IMPORT Then

@@ -194,9 +194,9 @@ Public Class SCH_SESSION
                 End If
 
                 '// CLEAR FORM
+                If T_ID.Text.Trim = "" Then Ls.Clear() '// Clear item save cache
                 ClearCtrl({T_ID, T_NAME, T_DESC, K_INA}, True)
-                Ls.Clear() '// Clear item save cache
-                Edited = False
+                Edited = Ls.Count > 0
             Catch ex As Exception
                 Call CustomModule.Loading_Message(CustomModule.MSG_TYPE.Err, CustomModule.MSG_KEY.None, {ex.Message})
             End Try
@@ -260,8 +260,8 @@ Public Class SCH_SESSION
 
                     '// Clear form control
                     ClearCtrl({T_ID, T_NAME, T_DESC, K_INA}, True)
-                    Ls.Clear() '// Clear item save cache
-                    Edited = False
+                    Ls.RemoveAll(Function(r) NullOK(r.Cells(0).Value) = ItemId) '// Drop the deleted item from the save cache
+                    Edited = Ls.Count > 0
                 End If
 
             End If

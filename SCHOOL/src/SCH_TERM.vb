@@ -340,8 +340,10 @@ Public Class SCH_TERM
                         Loading_Message(MSG_TYPE.Complete, MSG_KEY.K0002, "school term", String.Join(", ", To_String))
                     End If
                 End If
-                ' Reached only when nothing above exited early. Clearing Edited here is what lets
-                ' New and form closing proceed after a save.
+                ' Reached only when nothing above exited early. Clearing Edited here, unless grid
+                ' edits are still pending after an insert, is what lets New and form closing
+                ' proceed after a save.
+                If T_ID.Text.Trim = "" Then Ls.Clear()
                 Call ClearCtrl(New Control() {T_ID,
                                               T_NAME,
                                               T_DESC,
@@ -352,8 +354,7 @@ Public Class SCH_TERM
                                               D_DATE_END,
                                               D_DATE_BEG_ACC,
                                               D_DATE_END_ACC}, True)
-                Ls.Clear()
-                Edited = False
+                Edited = Ls.Count > 0
             Catch ex As Exception
                 ' On an exception, Edited and the pending rows are kept, so closing the form still
                 ' prompts.
@@ -432,8 +433,8 @@ Public Class SCH_TERM
                                                   D_DATE_BEG_ACC,
                                                   D_DATE_END_ACC}, True)
 
-                    Ls.Clear()
-                    Edited = False
+                    Ls.RemoveAll(Function(r) NullOK(r.Cells(0).Value) = Work.Code)
+                    Edited = Ls.Count > 0
                 End If
             End If
         ElseIf sender Is M_IMPORT Then

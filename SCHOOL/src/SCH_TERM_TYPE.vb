@@ -194,7 +194,7 @@ Public Class SCH_TERM_TYPE
                     Loading_Message(MSG_TYPE.INFORMATION, MSG_KEY.SMS_DELETE, {"Term Type", Id})
                     ' Grid rows are removed only after the database delete and the log entry.
                     DGV.SelectedRows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r) DGV.Rows.Remove(r))
-                    ClearCtrl({T_ID, T_NAME, T_DESC, T_NUM_DAY, T_NUM_TERM, K_INA, COM_PERIOD}, True) : Ls.Clear() : Edited = False
+                    ClearCtrl({T_ID, T_NAME, T_DESC, T_NUM_DAY, T_NUM_TERM, K_INA, COM_PERIOD}, True) : Ls.RemoveAll(Function(r) NullOK(r.Cells(0).Value) = Id) : Edited = Ls.Count > 0
                 End If
             End If
         ElseIf sender Is M_IMPORT Then
