@@ -157,6 +157,11 @@ Public Class MtSetupTests
                        Units.T_ID.Text = "" : Units.DGV.Rows(0).Cells(1).Value = "Kilo"
                        Assert.Equal({"The unit of measure: 'KG' is updated successfully."}, Act(Units.M_SAVE))
                        Assert.Equal({"KG Kilo"}, Rows("SELECT var_id, var_name FROM dorvolio_mt_uom"))
+                       Query("UPDATE dorvolio_user_per_frm SET tin_per2 = 1 WHERE int_id = 2 AND var_modid = 'MT_PRI_COD'")
+                       Main.M_MT_PRI_COD.PerformClick()
+                       Dim Prices = Main.MdiChildren.OfType(Of MT_PRI_COD).Last
+                       Prices.T_ID.Text = "P9" : Prices.T_NAME.Text = "Promo"
+                       Assert.Equal({"You have no permission to ADD in MT_PRI_COD."}, Act(Prices.M_SAVE))
                        Query("DELETE FROM dorvolio_mt_of_list")
                        Using Values As New MT_OPT_VAL(1)
                            Values.Show() : Values.DGV.Rows.Add("Red")
