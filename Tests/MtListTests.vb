@@ -83,6 +83,10 @@ Public Class MtListTests
                    Grid(Form).CurrentCell = Grid(Form).Rows(0).Cells(1)
                    Act(Menu(Form, "M_DUP"))
                    Assert.Equal({"A1", "Alpha"}, {Ctl(Of TextBox)(Form, "T_ID").Text, Ctl(Of TextBox)(Form, "T_NAME").Text})
+                   ' A grid edit still pending when a new code is saved is saved next.
+                   Grid(Form).Rows(1).Cells(1).Value = "Beta"
+                   Assert.Equal({"The " & Noun & ": 'C1' is saved successfully."}, Add(Form, "C1", "Charlie"))
+                   Assert.Equal({"The " & Noun & ": 'B1' is updated successfully."}, Act(Menu(Form, "M_SAVE")))
                End Sub)
     End Sub
 

@@ -91,9 +91,12 @@ Public Class SchoolTests
                    DGV.CurrentCell = DGV.Rows(0).Cells(1)
                    Act(MtListTests.Menu(Form, "M_DUP"))
                    Assert.Equal({"A1", "Alpha"}, {Ctl(Of TextBox)(Form, "T_ID").Text, Ctl(Of TextBox)(Form, "T_NAME").Text})
+                   DGV.Rows(0).Cells(1).Value = "Able"
                    DGV.CurrentCell = DGV.Rows(1).Cells(1)
                    Assert.Equal({"Do you want to delete the " & Deleted & ": 'B1'?", "The " & Deleted & ": 'B1' is deleted successfully."}, Act(MtListTests.Menu(Form, "M_DELETE"), "Yes"))
                    Assert.Equal({"A1"}, MtListTests.Codes(Form))
+                   ' The grid edit still pending when another row is deleted is saved next.
+                   Assert.Equal({"The " & Updated & ": 'A1' is updated successfully."}, Act(MtListTests.Menu(Form, "M_SAVE")))
                End Sub)
     End Sub
 
