@@ -81,7 +81,7 @@ Public Module Ui
                                       Click(Box, If(Box.Controls.OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = Answer), Answer, "OK"))
                                   ElseIf Not ChooseFile(Box, File) AndAlso TypeOf Box Is IE.SYS_IE AndAlso Application.OpenForms.Count = 3 Then
                                       DirectCast(Box, IE.SYS_IE).R_1.Checked = Update
-                                      Click(Box, If(Started, "Close", "OK")) : Started = True
+                                      Dim Choice = If(Started, "Close", "OK") : Started = True : Click(Box, Choice)
                                   End If
                               End Sub)
         Item.PerformClick()
