@@ -114,7 +114,13 @@ Public Class MtListTests
                        Raise(Ctl(Of TextBox)(Form, "T_ID"), "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
                        Assert.Equal(10, Grid(Form).RowCount)
                        Assert.All(Codes(Form), Sub(c) Assert.StartsWith("U11", c))
+                       Ctl(Of TextBox)(Form, "T_ID").Text = "U0"
+                       Raise(Ctl(Of TextBox)(Form, "T_ID"), "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
                    End If
+                   ' The pager keeps the search, also after another list was opened.
+                   Open("M_MT_UOM")
+                   Menu(Form, "B_N").PerformClick()
+                   Assert.Equal({"U051", If(Searches, "U099", "U100")}, {Codes(Form)(0), Codes(Form).Last})
                End Sub)
     End Sub
 

@@ -68,6 +68,12 @@ Public Class MtUomTests
                    Form.T_Id_KeyPress(Form.T_ID, New KeyPressEventArgs(ChrW(Keys.Return)))
                    Assert.Equal({"U110", "U111", "U112", "U113", "U114", "U115", "U116", "U117", "U118", "U119"}, Codes(Form))
                    Assert.Equal("", Form.T_ID.Text)
+                   ' The pager keeps the search, also after another list was opened.
+                   Form.T_ID.Text = "U0"
+                   Form.T_Id_KeyPress(Form.T_ID, New KeyPressEventArgs(ChrW(Keys.Return)))
+                   MtListTests.Open("M_MT_POS")
+                   Form.B_N.PerformClick()
+                   Assert.Equal({"U051", "U099"}, {Codes(Form)(0), Codes(Form).Last})
                End Sub)
     End Sub
 

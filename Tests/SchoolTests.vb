@@ -121,6 +121,12 @@ Public Class SchoolTests
                    Ctl(Of TextBox)(Form, "T_ID").Text = "U11"
                    Raise(Ctl(Of TextBox)(Form, "T_ID"), "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
                    Assert.Equal(10, MtListTests.Grid(Form).RowCount)
+                   ' The pager keeps the search, also after another list was opened.
+                   Ctl(Of TextBox)(Form, "T_ID").Text = "U0"
+                   Raise(Ctl(Of TextBox)(Form, "T_ID"), "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
+                   MtListTests.Open("M_MT_UOM")
+                   MtListTests.Menu(Form, "B_N").PerformClick()
+                   Assert.Equal({"U051", "U099"}, {MtListTests.Codes(Form)(0), MtListTests.Codes(Form).Last})
                End Sub)
     End Sub
 

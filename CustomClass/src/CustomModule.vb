@@ -20,7 +20,7 @@ Public Module CustomModule
     Public AttachFolder As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, If(ConfigurationManager.AppSettings("AttachFolder"), "Attachments"))
     ''' <summary>Rows in a page of Pagination_GridView.</summary>
     Public PageSize As Integer = 50
-    ''' <summary>Procedure and parameters (P1, P2, ... in order) of the list that Pagination_GridView pages.</summary>
+    ''' <summary>Procedure and parameters (P1, P2, ... in order) of the list that Pagination_GridView loads.</summary>
     Public Pro_ProcedureName As String
     Public Param As New List(Of Object)
     ''' <summary>The same list as Param: the forms fill it under this name and index it under the other.</summary>
@@ -29,6 +29,8 @@ Public Module CustomModule
             Return Param
         End Get
     End Property
+    ''' <summary>The procedure and parameters that each grid's list was last loaded with.</summary>
+    Private ReadOnly Lists As New Runtime.CompilerServices.ConditionalWeakTable(Of DataGridView, Tuple(Of String, List(Of Object)))
 
     ''' <summary>Kind of message, under each form's spelling; CON asks Yes or No.</summary>
     Public Enum MSG_TYPE
@@ -708,10 +710,13 @@ Public Module CustomModule
     ''' <summary>
     ''' Fills the grid with a page of Pro_ProcedureName, called with Param as P1, P2, ... then the page
     ''' and PageSize. Mode 2 and 3 show page Page (0 is the first), mode 4 the last. The procedure
-    ''' returns the rows, then the record count, the page it shows and the page count.
+    ''' returns the rows, then the record count, the page it shows and the page count. Mode 2 loads
+    ''' the list; modes 3 and 4 page the grid's last loaded list, as another form may have set both since.
     ''' </summary>
     Public Sub Pagination_GridView(ByVal DGV As DataGridView, ByVal T_Page As ToolStripItem, ByVal L_Page As ToolStripItem, ByVal Mode As Integer, Optional ByVal Page As Integer = 0)
-        Dim Ds = GetProcedure(Pro_ProcedureName, Numbered(Param.Concat(New Object() {If(Mode = 4, Integer.MaxValue, Math.Max(Page, 1)), PageSize})))
+        If Mode = 2 Then Lists.Remove(DGV)
+        Dim List = Lists.GetValue(DGV, Function(g) Tuple.Create(Pro_ProcedureName, Param.ToList))
+        Dim Ds = GetProcedure(List.Item1, Numbered(List.Item2.Concat(New Object() {If(Mode = 4, Integer.MaxValue, Math.Max(Page, 1)), PageSize})))
         Dim Rows As New List(Of DataGridViewRow)
         For Each r As DataRow In Ds.Tables(0).Rows
             Dim Row As New DataGridViewRow

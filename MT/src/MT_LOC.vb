@@ -295,7 +295,6 @@ Public Class MT_LOC
 
     Sub GridView_Pagination_Click(sender As Object, e As EventArgs) Handles B_F.Click, B_N.Click, B_P.Click, B_L.Click
 
-        Param(0) = T_ID.Text.Trim
         If sender Is B_F Then
             ' At page 1, First and Previous do nothing, so no reload happens.
             If Val(T_Page.Text) <> 1 Then

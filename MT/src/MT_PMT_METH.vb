@@ -228,8 +228,6 @@ Public Class MT_PMT_METH
         End If
     End Sub
     Public Sub GridView_Pagination_Click(sender As Object, e As EventArgs) Handles B_L.Click, B_P.Click, B_N.Click, B_F.Click
-        ' The current T_ID text is used as the filter for every page request.
-        Param(0) = T_ID.Text.Trim
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then T_Page.Text = 1 : Pagination_GridView(DGV, T_Page, L_Page, 3, 0)
         ElseIf sender Is B_P Then

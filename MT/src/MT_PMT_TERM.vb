@@ -457,7 +457,6 @@ Public Class MT_PMT_TERM
         End If
     End Sub
     Public Sub GridView_Pagination_Click(sender As Object, e As EventArgs) Handles B_P.Click, B_N.Click, B_L.Click, B_F.Click
-        Param(0) = T_ID.Text.Trim
         If sender Is B_F Then
             ' First reloads only when not already on page 1. Previous never goes below page 1.
             If Val(T_Page.Text) <> 1 Then

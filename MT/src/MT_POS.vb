@@ -279,7 +279,6 @@ Public Class MT_POS
     End Sub
 
     Sub GridView_Pagination_Click(ByVal sender As Object, ByVal e As EventArgs) Handles B_L.Click, B_N.Click, B_P.Click, B_F.Click
-        Param(0) = T_ID.Text.Trim
         If sender Is B_F Then
             ' First page only reloads when not already on page 1, and Previous never goes below 1.
             If Val(T_Page.Text) <> 1 Then

@@ -254,9 +254,7 @@ Public Class MT_PRI_COD
   End Sub
 
   Public Sub GridView_Pagination_Click(sender As Object, e As EventArgs) Handles B_L.Click, B_N.Click, B_P.Click, B_F.Click
-    ' The filter is refreshed from T_ID before each page move. Ls is not cleared here, so edits
-    ' made on an earlier page stay queued for save.
-    Param.Item(0) = T_ID.Text.Trim
+    ' Ls is not cleared here, so edits made on an earlier page stay queued for save.
 
     If sender Is B_F Then
       If Val(T_Page.Text) <> 1 Then T_Page.Text = 1 : Call Pagination_GridView(DGV, T_Page, L_Page, 3, 0)

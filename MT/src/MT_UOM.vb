@@ -272,7 +272,6 @@ Public Class MT_UOM
 
     End Sub
     Sub GridView_Pagination_Click(sender As Object, e As EventArgs) Handles B_N.Click, B_L.Click, B_P.Click, B_F.Click
-        Param(0) = T_ID.Text.Trim()
         If sender Is B_F Then
             ' The first-page button reloads only when another page is showing.
             If Val(T_Page.Text) <> 1 Then

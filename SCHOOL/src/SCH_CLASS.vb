@@ -684,8 +684,6 @@ Public Class SCH_CLASS
 #Region "PAGING"
 
     Public Sub GridView_Pagination_Click(sender As Object, e As EventArgs) Handles B_L.Click, B_N.Click, B_P.Click, B_F.Click
-        ' The first parameter is re-read from T_ID before every page move.
-        Param(0) = T_ID.Text.Trim
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then
                 T_Page.Text = CStr(1)

@@ -340,8 +340,6 @@ Public Class SCH_GRADE
     End Sub
 
     Public Sub GridView_Pagination_Click(sender As Object, e As EventArgs) Handles B_F.Click, B_P.Click, B_N.Click, B_L.Click
-        ' Keeps the filter parameter in step with T_ID while paging.
-        Param.Item(0) = T_ID.Text.Trim
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then
                 T_Page.Text = 1

@@ -271,7 +271,6 @@ Public Class SCH_PROG_TYPE
     End Sub
 
     Sub GridView_Pagination_Click(ByVal sender As Object, ByVal e As EventArgs) Handles B_F.Click, B_L.Click, B_N.Click, B_P.Click
-        Param(0) = T_ID.Text.Trim
         If sender Is B_F Then
             ' Page 1 is not reloaded when it is already shown.
             If Not Val(T_Page.Text) = 1 Then T_Page.Text = 1 : Pagination_GridView(DGV, T_Page, L_Page, 3, 0)

@@ -321,8 +321,6 @@ Public Class SCH_SESSION
 
     Public Sub GridView_Pagination_Click(ByVal sender As Object, ByVal e As EventArgs) Handles B_F.Click, B_P.Click, B_N.Click, B_L.Click
 
-        CustomModule.Param(0) = T_ID.Text.Trim()
-
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then
                 T_Page.Text = 1

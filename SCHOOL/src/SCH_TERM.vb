@@ -484,7 +484,6 @@ Public Class SCH_TERM
     ''' order.
     ''' </summary>
     Sub GridView_Pagination_Click(sender As Object, e As EventArgs) Handles B_F.Click, B_P.Click, B_N.Click, B_L.Click
-        Param(0) = T_ID.Text.Trim
         If sender Is B_F Then
             If Val(T_Page.Text) <> 1 Then
                 T_Page.Text = 1

@@ -234,7 +234,6 @@ Public Class SCH_TERM_TYPE
         End If
     End Sub
     Sub GridView_Pagination_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles B_L.Click, B_P.Click, B_N.Click, B_F.Click
-        Param(0) = T_ID.Text.Trim
         If sender Is B_F Then
             ' First page only reloads when not already on page 1. Previous stops at page 1.
             If Val(T_Page.Text) <> 1 Then
