@@ -90,6 +90,10 @@ Public Class MtSetupTests
                    Timer.Stop()
                    Assert.Equal({"The prefix id is in use. It can't be deleted."}, Messages)
                    Assert.Equal(2, Again.DGV2.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+                   ' A prefix id given twice in a tab is refused by the table, and no stored prefix is lost.
+                   Again.DGV2.Rows.Add("INV2", "Again", "IC", 4, 1)
+                   Assert.Contains("Duplicate entry", String.Join("", Act(Again.M_SAVE)))
+                   Assert.Equal(9, Query("SELECT * FROM dorvolio_sys_prefix_custom").Rows.Count)
                End Sub)
     End Sub
 

@@ -40,6 +40,10 @@ Public Class PosCurNoteTests
                    Dim Again = Open()
                    Assert.Equal({"eur", "USD"}, Again.DGV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells("Currency Code").Value)).ToArray)
                    Assert.Equal(100.0, CDbl(Again.DGV.Rows(1).Cells("Notes Conversion").Value))
+                   ' A save that the table refuses keeps the stored list.
+                   Again.DGV.Rows(0).Cells("Notes Name").Value = New String("x"c, 101)
+                   Assert.Contains("Data too long", String.Join("", Save(Again)))
+                   Assert.Equal({"Hundred", "Ten"}, Ui.Rows("SELECT var_name FROM pos_cur_note ORDER BY var_name"))
                End Sub)
     End Sub
 

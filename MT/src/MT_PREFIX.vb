@@ -181,9 +181,6 @@ Public Class MT_PREFIX
             End If
 
             Dim SQL As MySqlCommandBuilder
-            ' A save replaces the whole contents of dorvolio_sys_prefix_custom with the rows now in
-            ' DGV2 to DGV9, so each row is written again on every save.
-            DeleteTable("dorvolio_sys_prefix_custom", Nothing)
             Ds.Tables(0).Rows.Clear() : Ds.Tables(1).Rows.Clear()
             '--Save Prefix
             DGV1.Rows.Cast(Of DataGridViewRow).ToList.ForEach(Sub(r)
@@ -244,17 +241,24 @@ Public Class MT_PREFIX
                                                                   r.SetModified()
                                                               End Sub)
             ' Every custom row is marked Added so the adapter INSERTs it into the table emptied
-            ' above.
+            ' below.
             Ds.Tables(1).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r)
                                                                   r.SetAdded()
                                                               End Sub)
-            ' The command builder creates the UPDATE and INSERT commands from each adapter's
-            ' select, so the select must include the primary key.
-            SQL = New MySqlCommandBuilder(Da(0))
-            Da(0).Update(Ds.Tables(0))
+            ' A save replaces the whole contents of dorvolio_sys_prefix_custom with the rows now in
+            ' DGV2 to DGV9, so each row is written again on every save. A write that fails undoes
+            ' the whole save.
+            Using Scope As New Transactions.TransactionScope
+                DeleteTable("dorvolio_sys_prefix_custom", Nothing)
+                ' The command builder creates the UPDATE and INSERT commands from each adapter's
+                ' select, so the select must include the primary key.
+                SQL = New MySqlCommandBuilder(Da(0))
+                Da(0).Update(Ds.Tables(0))
 
-            SQL = New MySqlCommandBuilder(Da(1))
-            Da(1).Update(Ds.Tables(1))
+                SQL = New MySqlCommandBuilder(Da(1))
+                Da(1).Update(Ds.Tables(1))
+                Scope.Complete()
+            End Using
 
 
             Loading_Message(MSG_TYPE.Information, MSG_KEY.Save)

@@ -91,12 +91,15 @@ Public Class POS_CUR_NOTE
             Ds.Tables(0).Rows.Cast(Of DataRow).ToList.ForEach(Sub(r) r.SetAdded())
 
             ' The stored list is emptied first, so the grid contents replace it completely rather
-            ' than being merged with it.
-            DeleteTable("pos_cur_note")
-            ' The builder creates the INSERT command for Da(0) from its select statement. It must
-            ' exist before Update runs.
-            Dim CMB As New MySqlCommandBuilder(Da(0))
-            Da(0).Update(Ds.Tables(0))
+            ' than being merged with it. An insert that fails undoes the whole save.
+            Using Scope As New Transactions.TransactionScope
+                DeleteTable("pos_cur_note")
+                ' The builder creates the INSERT command for Da(0) from its select statement. It must
+                ' exist before Update runs.
+                Dim CMB As New MySqlCommandBuilder(Da(0))
+                Da(0).Update(Ds.Tables(0))
+                Scope.Complete()
+            End Using
             Loading_Message(MSG_TYPE.Info, MSG_KEY.Add_Save)
             Edited = False
         Catch ex As Exception
