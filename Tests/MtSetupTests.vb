@@ -44,6 +44,15 @@ Public Class MtSetupTests
                    Form.DGV.Rows(0).Cells("Description").Value = "Body colour"
                    Assert.Equal({"The Field Name: 'Colour' is updated successfully."}, Act(Form.M_SAVE))
                    Assert.Equal("Body colour", Query("SELECT var_desc FROM dorvolio_mt_of").Rows(0)(0))
+
+                   ' A field saved on the vendors' list stays a vendor field after a grid edit.
+                   Dim Vendors As New MT_OPT With {.Tag = "MT_OPT_VEN", .MdiParent = Form.MdiParent}
+                   Vendors.Show()
+                   Vendors.T_NAME.Text = "Rating" : Vendors.C_TYPE.SelectedItem = "LIST"
+                   Act(Vendors.M_SAVE)
+                   Vendors.DGV.Rows(Vendors.DGV.RowCount - 1).Cells("Description").Value = "Stars"
+                   Act(Vendors.M_SAVE)
+                   Assert.Equal({"Stars 1"}, Rows("SELECT CONCAT(var_desc, ' ', tin_ven) FROM dorvolio_mt_of WHERE var_name = 'Rating'"))
                End Sub)
     End Sub
 

@@ -112,7 +112,7 @@ Public Class MT_OPT
                     Call InsertTable("dorvolio_mt_of", "int_id", _id, "var_name", T_NAME.Text.Trim, "var_desc", T_DESC.Text.Trim, "var_type", C_TYPE.SelectedItem, "var_par_type", C_P_TYPE.SelectedItem, "int_sort", ToDouble(T_SORT.Text.Trim), "tin_ven", If(d_ven = True, 1, 0), "tin_cus", If(d_cus = True, 1, 0), "tin_emp", If(d_emp = True, 1, 0), "tin_item", If(d_ite = True, 1, 0), "tin_req", If(K_REQ.Checked = True, 1, 0), "tin_inactive", If(K_INA.Checked = True, 1, 0))
                     MyLog(ModuleType.MT_OPT, ActionType.Add, _id)
                     Loading_Message(MSG_TYPE.Success, MSG_KEY.Successfully_Saved, "Field Name", T_NAME.Text.Trim)
-                    DGV.Rows.Add(_id, T_NAME.Text.Trim, C_TYPE.SelectedItem, C_P_TYPE.SelectedItem, T_DESC.Text.Trim, ToDouble(T_SORT.Text.Trim), K_ITE.Checked, K_EMP.Checked, K_CUS.Checked, K_VEN.Checked, K_REQ.Checked, K_INA.Checked)
+                    DGV.Rows.Add(_id, T_NAME.Text.Trim, C_TYPE.SelectedItem, C_P_TYPE.SelectedItem, T_DESC.Text.Trim, ToDouble(T_SORT.Text.Trim), d_ite, d_emp, d_cus, d_ven, K_REQ.Checked, K_INA.Checked)
                     DGV.CurrentCell = DGV.Rows(DGV.RowCount - 1).Cells(1) : DGV.FirstDisplayedScrollingRowIndex = DGV.RowCount - 1
                 Else
                     DGV.EndEdit()
